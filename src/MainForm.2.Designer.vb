@@ -1,0 +1,56 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataLogToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EventLogToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RunPIUpdateCurrentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrPIRead As System.Windows.Forms.Timer
+    Friend WithEvents lblDEventsList As System.Windows.Forms.Label
+    Friend WithEvents lblPIData As System.Windows.Forms.Label
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrPIRecord As System.Windows.Forms.Timer
+    Friend WithEvents DiagnosticToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RS485BusConfigurationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewHelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripStatusLabel11 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tmrSincAll As System.Windows.Forms.Timer
+    Friend WithEvents RunPIUpdateAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrAllPIRead As System.Windows.Forms.Timer
+    Friend WithEvents tmrAllPIRecord As System.Windows.Forms.Timer
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lblStanby As System.Windows.Forms.Label
+    Friend WithEvents cmdResetDER As System.Windows.Forms.Button
+    Friend WithEvents txtEvRegister As System.Windows.Forms.TextBox
+    Friend WithEvents btnPILogControl As System.Windows.Forms.Button
+    Friend WithEvents GlobalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetPointToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PSPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RunToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,489 @@
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Public strAllPI_SP_Address As String
+
+    Friend AllPI_SP_Index As Integer   'to store index of a PI to request setpoint
+    Friend AllPI_SP_Value As String   'to store the set point value
+
+
+    ''' <summary>
+    ''' Rebuilds the whole device table, one row per entry of AllPIDevIndexes up to TotalPIDev.
+    ''' Every per-row array must hold at least TotalPIDev elements. A negative device index leaves
+    ''' that row's text blank.
+    ''' </summary>
+    Friend Sub InitializeTableLayout()
+        Dim k As Integer
+        Dim i As Integer
+        Dim j As Integer
+        Dim EngUnit As String
+        Dim dot As Integer
+        Dim TotalUnits As String
+        EngUnit = ""
+
+        GroupBox1.Visible = True
+
+        ' Layout is suspended while dozens of controls are added, so the panel lays out once at
+        ' ResumeLayout.
+        TableLayoutPanel1.SuspendLayout()
+        TableLayoutPanel1.Controls.Clear()
+
+        TableLayoutPanel1.Size = New Size(737, 25)
+        TableLayoutPanel1.MaximumSize = New Size(767, 325)
+        Me.Refresh()
+
+        ' Two more columns, temperature and temperature alarm, appear only when NumOfControllers
+        ' is above zero, and the panel widens for them.
+        If NumOfControllers > 0 Then
+            TableLayoutPanel1.ColumnCount = 9
+            TableLayoutPanel1.Size = New Size(857, 25)
+            TableLayoutPanel1.MaximumSize = New Size(880, 325)
+            Label11.Location = New Point(790, 13)
+            Label10.Location = New Point(730, 13)
+            Label10.Visible = True
+            Label11.Visible = True
+        Else
+            TableLayoutPanel1.ColumnCount = 7
+            TableLayoutPanel1.Size = New Size(740, 25)
+            TableLayoutPanel1.MaximumSize = New Size(770, 325)
+            Label10.Visible = False
+            Label11.Visible = False
+        End If
+        TableLayoutPanel1.RowCount = TotalPIDev
+        TableLayoutPanel1.CellBorderStyle = TableLayoutPanelCellBorderStyle.OutsetDouble
+        Me.Refresh()
+
+        ' Column styles apply in the order they are added, so this order must match the column
+        ' numbers used in Controls.Add. The widths are 40, 140, 120, 160, 120, 50 and 70 (700 in
+        ' all), plus 50 and 50 for the temperature columns.
+        TableLayoutPanel1.ColumnStyles.Clear()
+
+        Dim cs5 As New ColumnStyle()
+        cs5.SizeType = SizeType.Absolute
+        cs5.Width = 40
+        TableLayoutPanel1.ColumnStyles.Add(cs5)
+
+        Dim cs0 As New ColumnStyle()
+        cs0.SizeType = SizeType.Absolute
+        cs0.Width = 140
+        TableLayoutPanel1.ColumnStyles.Add(cs0)
+
+        Dim cs1 As New ColumnStyle()
+        cs1.SizeType = SizeType.Absolute
+        cs1.Width = 120
+        TableLayoutPanel1.ColumnStyles.Add(cs1)
+
+        Dim cs2 As New ColumnStyle()
+        cs2.SizeType = SizeType.Absolute
+        cs2.Width = 160
+        TableLayoutPanel1.ColumnStyles.Add(cs2)
+
+        Dim cs3 As New ColumnStyle()
+        cs3.SizeType = SizeType.Absolute
+        cs3.Width = 120
+        TableLayoutPanel1.ColumnStyles.Add(cs3)
+
+        Dim cs4 As New ColumnStyle()
+        cs4.SizeType = SizeType.Absolute
+        cs4.Width = 50
+        TableLayoutPanel1.ColumnStyles.Add(cs4)
+
+        Dim cs8 As New ColumnStyle()
+        cs8.SizeType = SizeType.Absolute
+        cs8.Width = 70
+        TableLayoutPanel1.ColumnStyles.Add(cs8)
+
+        If NumOfControllers > 0 Then
+            Dim cs11 As New ColumnStyle()
+            cs11.SizeType = SizeType.Absolute
+            cs11.Width = 50
+            TableLayoutPanel1.ColumnStyles.Add(cs11)
+
+            Dim cs10 As New ColumnStyle()
+            cs10.SizeType = SizeType.Absolute
+            cs10.Width = 50
+            TableLayoutPanel1.ColumnStyles.Add(cs10)
+        End If
+
+        TableLayoutPanel1.RowStyles.Clear()
+
+        ' Every row is a fixed 24 pixels high.
+        For k = 0 To (TableLayoutPanel1.RowCount - 1)
+            Dim cs6 As New RowStyle()
+            cs6.SizeType = SizeType.Absolute
+            cs6.Height = 24
+            TableLayoutPanel1.RowStyles.Add(cs6)
+        Next
+
+        For i = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(i)
+            DeviceNum(i) = New Label()
+            DeviceNum(i).Size = New Size(34, 14)
+            DeviceNum(i).TextAlign = ContentAlignment.BottomLeft
+            Dim devMargin As Padding = DeviceNum(i).Margin
+            DeviceNum(i).Margin = New Padding(devMargin.Left, 4, devMargin.Right, devMargin.Bottom)
+            ' Shows the device number one-based, so index 0 is shown as 1.
+            If j >= 0 Then DeviceNum(i).Text = (j + 1)
+            TableLayoutPanel1.Controls.Add(DeviceNum(i), 0, i)
+        Next
+
+        For k1 = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(k1)
+            TagName(k1) = New Label()
+            TagName(k1).Size = New Size(135, 14)
+            TagName(k1).TextAlign = ContentAlignment.BottomLeft
+            TagName(k1).Margin = New Padding(0, 4, 0, 0)
+            If j >= 0 Then TagName(k1).Text = myDeviceName(j)
+            TableLayoutPanel1.Controls.Add(TagName(k1), 1, k1)
+        Next
+
+        For k2 = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(k2)
+            FlowRate(k2) = New Label()
+            FlowRate(k2).Size = New Size(115, 14)
+            FlowRate(k2).TextAlign = ContentAlignment.BottomLeft
+            FlowRate(k2).Margin = New Padding(0, 4, 0, 0)
+            If j >= 0 Then FlowRate(k2).Text = (allPiDevices(j).VolFlow & " " & allGiDevices(j).VolFlowUnits)
+            TableLayoutPanel1.Controls.Add(FlowRate(k2), 2, k2)
+        Next
+
+        For k10 = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(k10)
+
+            Totalizer(k10) = New Label()
+            Totalizer(k10).Size = New Size(128, 14)
+            Totalizer(k10).TextAlign = ContentAlignment.BottomLeft
+            Totalizer(k10).Margin = New Padding(0, 4, 0, 0)
+            Totalizer(k10).Anchor = AnchorStyles.Left
+            Totalizer(k10).Location = New Point(0, 2)
+
+            If j >= 0 Then
+                TotalUnits = GetTotalUnitsAllPI(j)
+
+                Totalizer(k10).Text = (allPiDevices(j).Total1Reading & " " & TotalUnits)
+            End If
+
+            ' The label and its on/off button share one panel so they fit a single cell. The
+            ' button is anchored right at 138, which is the panel width 158 minus the button width
+            ' 20.
+            Tot1Panel(k10) = New Panel()
+            Tot1Panel(k10).Size = New Size(158, 20)
+
+            Tot1OnOff(k10) = New Button()
+            Tot1OnOff(k10).Size = New Size(20, 20)
+
+
+            Tot1OnOff(k10).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            Tot1OnOff(k10).Margin = New Padding(0, 0, 0, 0)
+
+            ' Only mode "D" shows red "D". Any other value shows green "E".
+            If allGiDevices(j).Total1Mode = "D" Then
+                Tot1OnOff(k10).BackColor = System.Drawing.Color.Red
+                Tot1OnOff(k10).Text = "D"
+            Else
+                Tot1OnOff(k10).BackColor = System.Drawing.Color.GreenYellow
+                Tot1OnOff(k10).Text = "E"
+            End If
+
+            Tot1OnOff(k10).Anchor = AnchorStyles.Right
+            Tot1OnOff(k10).Location = New Point(138, 0)
+            ' Per-row controls are numbered k * 4 + 51 and up, so that the setpoint handler can
+            ' recover the row from TabIndex.
+            Tot1OnOff(k10).TabIndex = k10 * 4 + 51
+
+            AddHandler Tot1OnOff(k10).Click, New EventHandler(AddressOf Tot1_OnOff_All_Click)
+            Tot1Panel(k10).Controls.Add(Totalizer(k10))
+            Tot1Panel(k10).Controls.Add(Tot1OnOff(k10))
+            toolTip1.SetToolTip(Tot1OnOff(k10), "Main Totalizer On/Off control") 'attaching tool tip
+
+            TableLayoutPanel1.Controls.Add(Tot1Panel(k10), 3, k10)
+
+        Next
+
+        For k12 = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(k12)
+
+            Totalizer2(k12) = New Label()
+            Totalizer2(k12).Size = New Size(88, 14)
+            Totalizer2(k12).TextAlign = ContentAlignment.BottomLeft
+            Totalizer2(k12).Margin = New Padding(0, 4, 0, 0)
+            Totalizer2(k12).Anchor = AnchorStyles.Left
+            Totalizer2(k12).Location = New Point(0, 2)
+            If j >= 0 Then
+                TotalUnits = GetTotalUnitsAllPI(j)
+
+                Totalizer2(k12).Text = (allPiDevices(j).Total2Reading & " " & TotalUnits)
+            End If
+
+            Tot2Panel(k12) = New Panel()
+            ' 118 - 20 = 98 puts the button at the panel's right edge.
+            Tot2Panel(k12).Size = New Size(118, 20)
+
+            Tot2OnOff(k12) = New Button()
+            Tot2OnOff(k12).Size = New Size(20, 20)
+            Tot2OnOff(k12).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            Tot2OnOff(k12).Margin = New Padding(0, 0, 0, 0)
+            If allGiDevices(j).Total2Mode = "D" Then
+                Tot2OnOff(k12).BackColor = System.Drawing.Color.Red
+                Tot2OnOff(k12).Text = "D"
+            Else
+                Tot2OnOff(k12).BackColor = System.Drawing.Color.GreenYellow
+                Tot2OnOff(k12).Text = "E"
+            End If
+
+
+            Tot2OnOff(k12).Anchor = AnchorStyles.Right
+            Tot2OnOff(k12).Location = New Point(98, 0)
+            Tot2OnOff(k12).TabIndex = k12 * 4 + 52
+            AddHandler Tot2OnOff(k12).Click, New EventHandler(AddressOf Tot2_OnOff_All_Click)
+            Tot2Panel(k12).Controls.Add(Totalizer2(k12))
+            Tot2Panel(k12).Controls.Add(Tot2OnOff(k12))
+            toolTip1.SetToolTip(Tot2OnOff(k12), "Pilot Totalizer#2 On/Off control") 'attaching tool tip
+
+            TableLayoutPanel1.Controls.Add(Tot2Panel(k12), 4, k12)
+
+        Next
+
+        For k13 = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(k13)
+
+            FlowAlarm(k13) = New Label()
+            FlowAlarm(k13).Size = New Size(18, 14)
+            FlowAlarm(k13).TextAlign = ContentAlignment.BottomLeft
+            FlowAlarm(k13).Margin = New Padding(0, 0, 0, 0)
+            If j >= 0 Then FlowAlarm(k13).Text = allPiDevices(j).FlowAlarmReading
+
+            AlmPanel(k13) = New Panel()
+            AlmPanel(k13).Size = New Size(49, 20)
+
+            AlmOnOff(k13) = New Button()
+            AlmOnOff(k13).Size = New Size(20, 20)
+            AlmOnOff(k13).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            AlmOnOff(k13).Margin = New Padding(0, 0, 0, 0)
+
+            If allGiDevices(j).FlowAlarmMode = "D" Then
+                AlmOnOff(k13).BackColor = System.Drawing.Color.Red
+                AlmOnOff(k13).Text = "D"
+            Else
+                AlmOnOff(k13).BackColor = System.Drawing.Color.GreenYellow
+                AlmOnOff(k13).Text = "E"
+            End If
+
+            AlmOnOff(k13).Anchor = AnchorStyles.Right
+            AlmOnOff(k13).Location = New Point(28, 0)
+            AlmOnOff(k13).TabIndex = k13 * 4 + 53
+            AddHandler AlmOnOff(k13).Click, New EventHandler(AddressOf Alm_OnOff_All_Click)
+            AlmPanel(k13).Controls.Add(FlowAlarm(k13))
+            AlmPanel(k13).Controls.Add(AlmOnOff(k13))
+            toolTip1.SetToolTip(AlmOnOff(k13), "Alarm On/Off control")
+
+            TableLayoutPanel1.Controls.Add(AlmPanel(k13), 5, k13)
+
+        Next
+
+        For k14 = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(k14)
+
+            cboEngUnit(k14) = New ComboBox()
+            cboEngUnit(k14).Size = New Size(65, 10)
+            cboEngUnit(k14).DropDownStyle = ComboBoxStyle.DropDownList
+
+            ' The handler is attached before SelectedItem is assigned below, so setting the
+            ' initial unit already raises cboEngUnit_All_SelectedIndexChanged during layout.
+            AddHandler cboEngUnit(k14).SelectedIndexChanged, AddressOf cboEngUnit_All_SelectedIndexChanged
+            cboEngUnit(k14).Margin = New Padding(2, 0, 0, 0)
+            cboEngUnit(k14).TabIndex = k14 * 4 + 54
+
+            If j >= 0 Then
+                ' A freshly created combo is always empty, so the unit list is filled once per
+                ' row.
+                If cboEngUnit(k14).Items.Count = 0 Then
+                    cboEngUnit(k14).Items.AddRange(New Object() {"%", "ml/sec", "ml/min", "ml/hr", "L/sec", "L/min", "L/hr", "m3/sec", "m3/min", "m3/hr", "f3/sec", "f3/min", "f3/hr", "Gl/sec", "Gl/Min", "Gal/hr", "g/sec", "g/min", "g/hr", "kg/sec", "kg/min", "kg/hr", "Lb/sec", "Lb/min", "Lb/hr", "t/sec", "t/min", "t/hr", "User"})
+                    If Len(allGiDevices(j).VolFlowUnits) > 0 Then
+                        EngUnit = allGiDevices(j).VolFlowUnits
+                        ' Removes every space so the device's unit text can match a list item,
+                        ' e.g. "ml / min" becomes "ml/min".
+                        Do
+                            dot = InStr(EngUnit, " ")
+                            If dot <> 0 Then
+                                EngUnit = Strings.Left(EngUnit, dot - 1) & Mid(EngUnit, dot + 1)
+                            End If
+                        Loop Until dot = 0
+                        cboEngUnit(k14).SelectedItem = EngUnit
+                    Else
+                        ' With no unit reported, the combo falls back to "%".
+                        cboEngUnit(k14).SelectedItem = "%"
+                    End If
+                End If
+            End If
+
+            TableLayoutPanel1.Controls.Add(cboEngUnit(k14), 6, k14)
+
+        Next
+
+        If NumOfControllers > 0 Then
+
+            For k8 = 0 To (TableLayoutPanel1.RowCount - 1)
+
+                TempReading(k8) = New Label()
+                TempReading(k8).Size = New Size(49, 14)
+                TempReading(k8).TextAlign = ContentAlignment.BottomLeft
+                TempReading(k8).Margin = New Padding(0, 4, 0, 0)
+                TempReading(k8).Text = "70.1 F"
+                TableLayoutPanel1.Controls.Add(TempReading(k8), 7, k8)
+
+            Next
+
+            For k9 = 0 To (TableLayoutPanel1.RowCount - 1)
+                j = AllPIDevIndexes(k9)
+
+                TempAlarm(k9) = New Label()
+                TempAlarm(k9).Size = New Size(18, 14)
+                TempAlarm(k9).TextAlign = ContentAlignment.BottomLeft
+                TempAlarm(k9).Margin = New Padding(0, 0, 0, 0)
+                If j >= 0 Then TempAlarm(k9).Text = allPiDevices(j).TempAlarmReading
+
+                TAlmPanel(k9) = New Panel()
+                TAlmPanel(k9).Size = New Size(49, 20)
+
+                TAlmOnOff(k9) = New Button()
+                TAlmOnOff(k9).Size = New Size(20, 20)
+                TAlmOnOff(k9).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+                TAlmOnOff(k9).Margin = New Padding(0, 0, 0, 0)
+
+                If allGiDevices(j).TempAlarmMode = "D" Then
+                    TAlmOnOff(k9).BackColor = System.Drawing.Color.Red
+                    TAlmOnOff(k9).Text = "D"
+                Else
+                    TAlmOnOff(k9).BackColor = System.Drawing.Color.GreenYellow
+                    TAlmOnOff(k9).Text = "E"
+                End If
+
+                TAlmOnOff(k9).Anchor = AnchorStyles.Right
+                TAlmOnOff(k9).Location = New Point(28, 0)
+                TAlmOnOff(k9).TabIndex = k9 * 4 + 55
+                AddHandler TAlmOnOff(k9).Click, New EventHandler(AddressOf TAlm_OnOff_All_Click)
+                TAlmPanel(k9).Controls.Add(TempAlarm(k9))
+                TAlmPanel(k9).Controls.Add(TAlmOnOff(k9))
+                toolTip1.SetToolTip(TAlmOnOff(k9), "Temperature Alarm On/Off control")
+
+                TableLayoutPanel1.Controls.Add(TAlmPanel(k9), 8, k9)
+
+            Next
+        End If
+
+        TableLayoutPanel1.ResumeLayout()
+
+        Me.Refresh()
+
+    End Sub
+
+
+    Friend Sub SetPText_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim j As Integer
+        Dim c As Integer
+
+        ' Keys values are compared with character codes. Back is 8 (backspace), Enter is 13
+        ' (carriage return) and Delete is 46, which is also the code of '.', so a decimal point
+        ' gets through. Digits pass too; every other key is swallowed through c = 0.
+        c = Asc(e.KeyChar)
+        If Not (IsNumeric(Chr(c)) = True _
+                Or c = Keys.Back _
+                Or c = Keys.Delete) Then
+
+            If c = Keys.Enter Then
+
+                Dim iFromTabIndex As Integer
+                ' Walks down nested containers to the control that actually has focus. Only
+                ' controls whose TabIndex is 50 or more take part in setpoint entry.
+                With FindFocussedControl(Me)
+                    If .TabIndex >= 50 Then
+                        ' Maps a tab index back to its table row using the k * 4 + 50 numbering
+                        ' from InitializeTableLayout, so 62 gives row 3. "/" divides as floating
+                        ' point and the Integer assignment rounds, so the row comes back exactly
+                        ' only when TabIndex - 50 is a multiple of 4.
+                        iFromTabIndex = (.TabIndex - 50) / 4
+                        j = AllPIDevIndexes(iFromTabIndex)
+
+
+                        ' An empty setpoint box queues nothing.
+                        If Len(SetPoint(iFromTabIndex).Text.ToString) > 0 Then
+
+                            AllPI_SP_Index = j
+
+                            strAllPI_SP_Address = allGiDevices(j).RS845Address
+
+                            ' Val reads only the leading numeric part, so "12.5x" gives 12.5. The
+                            ' Double is then stored as text.
+                            AllPI_SP_Value = Val(SetPoint(iFromTabIndex).Text)
+
+                            ' The flag is set only after index, address and value are stored, so
+                            ' anything acting on it finds all three filled in.
+                            AllPISPRequest = True
+                            Exit Sub
+                        Else
+                            Exit Sub
+                        End If
+                    Else
+                        Exit Sub
+                    End If
+                End With
+
+            Else
+
+                c = 0
+            End If
+        End If
+
+        ' Marking the key handled stops it reaching the text box.
+        If c = 0 Then e.Handled = True
+    End Sub
+
+    Friend Sub SetPText_KeyPressCurrent(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim c As Integer
+
+        c = Asc(e.KeyChar)
+        If Not (IsNumeric(Chr(c)) = True _
+                Or c = Keys.Back _
+                Or c = Keys.Delete) Then
+
+            If c = Keys.Enter Then
+
+
+                ' Applies only to row 0 and the device at CurDevInd. The value is sent at once as
+                ' "s,<value>", e.g. "s,12.5", rather than being flagged for later.
+                If Len(SetPoint(0).Text.ToString) > 0 Then
+
+                    allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text)
+                    ' The address is stored before queuing; the command text itself carries only
+                    ' the value.
+                    strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+                    SendComandToTxQueue("s" & "," & allPiDevices(CurDevInd).SetPoint)
+                    Exit Sub
+
+                End If
+            Else
+
+                c = 0
+            End If
+        End If
+
+        If c = 0 Then e.Handled = True
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Follows ActiveControl through nested ContainerControls and returns the innermost one. It
+    ''' returns Nothing when a container has no active control.
+    ''' </summary>
+    Public Function FindFocussedControl(ByVal ctr As Control) As Control
+        Dim cc As ContainerControl = TryCast(ctr, ContainerControl)
+        While cc IsNot Nothing
+            ctr = cc.ActiveControl
+            cc = TryCast(ctr, ContainerControl)
+        End While
+        Return ctr
+    End Function
+
+End Class
