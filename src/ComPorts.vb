@@ -75,6 +75,8 @@ Partial Public Class ComPorts
 
     Private SerialDataReceivedEventHandler1 As New SerialDataReceivedEventHandler(AddressOf DataReceived)
     Private SerialErrorReceivedEventHandler1 As New SerialErrorReceivedEventHandler(AddressOf ErrorReceived)
+    ' Mono never raises SerialPort.DataReceived, so there the open port is polled for received bytes.
+    Private WithEvents MonoRxPoll As New System.Timers.Timer(20) With {.AutoReset = False}
     Private WritenText As String
     Private TxCommand As String = ""
     Private m_RxString As String    'Declared at module level so that it is available for any functions in the module.
@@ -221,6 +223,7 @@ Partial Public Class ComPorts
                 'Close the port if it's open.
                 If portToClose.IsOpen Then
                     portToClose.Close()
+                    If portToClose Is SelectedPort Then MonoRxPoll.Stop()
                     RaiseEvent UserInterfaceData("DisplayCurrentSettings", "", Color.Black)
                 End If
             End If
@@ -262,6 +265,11 @@ Partial Public Class ComPorts
         Catch ex As Exception
             DisplayException(ModuleName, ex)
         End Try
+    End Sub
+
+    Private Sub MonoRxPoll_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles MonoRxPoll.Elapsed
+        If SelectedPort.IsOpen AndAlso SelectedPort.BytesToRead > 0 Then DataReceived(SelectedPort, Nothing)
+        If SelectedPort.IsOpen Then MonoRxPoll.Start()
     End Sub
 
     Private Sub DisplayException(ByVal sourceModule As String, ByVal ex As Exception)
@@ -329,6 +337,7 @@ Partial Public Class ComPorts
                         SelectedPort.WriteTimeout = 5000
                         AddHandler SelectedPort.DataReceived, SerialDataReceivedEventHandler1
                         AddHandler SelectedPort.ErrorReceived, SerialErrorReceivedEventHandler1
+                        If Type.GetType("Mono.Runtime") IsNot Nothing Then MonoRxPoll.Start()
                         RaiseEvent UserInterfaceData("DisplayCurrentSettings", "", Color.Black)
                         RaiseEvent UserInterfaceData("DisplayStatus", "", Color.Black)
                         comPortOpen = True

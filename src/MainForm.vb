@@ -90,6 +90,46 @@ Partial Public Class MainForm
 
     Friend PressAlarm(64) As System.Windows.Forms.Label
 
+    Private Const ModuleName As String = "MainForm"
+    Friend Const ButtonTextOpenPort As String = "Open Port"
+    Friend Const ButtonTextClosePort As String = "Close Port"
+    Private maximumTextBoxLength As Integer
+    Private IncomingBuffer As String = ""
+    Private strRxTerm As String = ""
+    Private blFlagCR As Boolean
+    Private myColor As Color
+    Private AccessFormMarshalDelegate1 As AccessFormMarshalDelegate
+    Private monitorTextLength As Integer
+
+    Friend savedOpenPortOnStartup As Boolean
+    Friend savedTxRxMonitor As Boolean
+    Friend savedErrorRep As Boolean
+    Friend savedNumOfErrors As Integer
+    Friend savedTxTimeInterval As Integer
+    Friend savedLogSampleInt As Integer
+    Friend savedRxTimeOut As Integer
+
+    Friend FAlarmStatusHold As String = ""
+    Friend AllPI_TM1_Index As Integer
+    Friend AllPI_TM1_RawIndex As Integer
+    Friend AllPI_TM1_Value As String
+    Friend strAllPI_TM1_Address As String
+    Friend AllPI_TM2_Index As Integer
+    Friend AllPI_TM2_RawIndex As Integer
+    Friend AllPI_TM2_Value As String
+    Friend strAllPI_TM2_Address As String
+    Friend AllPI_Alm_Index As Integer
+    Friend AllPI_Alm_RawIndex As Integer
+    Friend AllPI_Alm_Value As String
+    Friend strAllPI_Alm_Address As String
+    Friend AllPI_TAlm_Index As Integer
+    Friend AllPI_TAlm_RawIndex As Integer
+    Friend AllPI_TAlm_Value As String
+    Friend strAllPI_TAlm_Address As String
+    Friend AllPI_EU_Index As Integer
+    Friend AllPI_EU_Value As String
+    Friend strAllPI_EU_Address As String
+
     Private colorReceive As Drawing.Color = Color.Green
     Private colorTransmit As Drawing.Color = Color.Red
     Friend RunPIupdateActive As Boolean = False
