@@ -34,18 +34,12 @@ exe=$here/ElmeniaMeter/bin/Release/net48/ElmeniaMeter.exe
 if [ -e "$link" ]; then echo "$link exists already (not started by this script?)" >&2; exit 1; fi
 ( flock 9; [ -f "$exe" ] || dotnet build "$here/ElmeniaMeter" -c Release >&2 ) 9> /tmp/elmenia-build.lock
 
-# /etc/mono/config with the MonoPosixHelper line replaced: set_signal (DTR/RTS, an ioctl a pty
-# refuses) maps to isatty.
+# /etc/mono/config with set_signal (DTR/RTS, an ioctl a pty refuses) of MonoPosixHelper mapped to
+# isatty; every other MonoPosixHelper function stays where it was (Mono reads the later line first).
 tmp=$(mktemp /tmp/elmenia-mono-config.XXXXXX)
 while IFS= read -r l; do
   if [[ $l == *'dll="MonoPosixHelper"'* ]]; then
-    printf '\t<dllmap dll="MonoPosixHelper">\n'
-    for f in CreateZStream CloseZStream Flush ReadZStream WriteZStream open_serial read_serial poll_serial \
-      write_serial close_serial set_attributes get_bytes_in_buffer discard_buffer get_signals breakprop \
-      is_baud_rate_legal CreateNLSocket ReadEvents CloseNLSocket; do
-      printf '\t\t<dllentry dll="/usr/lib/libMonoPosixHelper.so" name="%s" target="%s"/>\n' "$f" "$f"
-    done
-    printf '\t\t<dllentry dll="libc.so.6" name="set_signal" target="isatty"/>\n\t</dllmap>\n'
+    printf '\t<dllmap dll="MonoPosixHelper">\n\t\t<dllentry dll="libc.so.6" name="set_signal" target="isatty"/>\n\t</dllmap>\n%s\n' "$l"
   else
     printf '%s\n' "$l"
   fi
