@@ -51,3 +51,40 @@ Friend Module Program
         Return False
     End Function
 End Module
+
+''' <summary>
+''' The program's port on the stand-in's serial line (tests/run.sh starts it on ELMENIA_PORT).
+''' </summary>
+Friend Module Line
+    Friend ReadOnly Property PortName As String
+        Get
+            Return If(Environment.GetEnvironmentVariable("ELMENIA_PORT"), "/dev/ttyACM0")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Chooses the stand-in's port and the interface in Port Settings, presses OK and opens the
+    ''' port with Commands > Open Port, as a user does. RS-485 talks to meter 11 (device 1).
+    ''' </summary>
+    Friend Function OpenPort(rs485 As Boolean) As MelsaNia.MainForm
+        Dim f = Program.Main()
+        Run(Sub()
+                Dim dlg = f.MyPortSettingsDialog
+                dlg.Show()
+                dlg.DisplayComPorts()
+                dlg.SelectComPort(PortName)
+                dlg.SelectInterfaceType(rs485)
+                dlg.cmdOK.PerformClick()
+                If f.mnuCommands_OpenOrClosePort1.Text Is MelsaNia.MainForm.ButtonTextOpenPort Then f.mnuCommands_OpenOrClosePort1.PerformClick()
+                f.UserPort1.ReadyToTransmit = True
+                MelsaNia.ComPorts.TxQueueTailIndex = 0
+            End Sub)
+        Assert.True(Run(Function() f.UserPort1.SelectedPort.IsOpen AndAlso f.UserPort1.SelectedPort.PortName = PortName))
+        Return f
+    End Function
+
+    ''' <summary>Waits until the transmit queue is empty and the last reply is in.</summary>
+    Friend Function WaitIdle(f As MelsaNia.MainForm, Optional ms As Integer = 20000) As Boolean
+        Return WaitFor(Function() MelsaNia.ComPorts.TxQueueTailIndex = 0 AndAlso f.UserPort1.ReadyToTransmit, ms)
+    End Function
+End Module

@@ -1,0 +1,49 @@
+Imports MelsaNia
+
+''' <summary>
+''' The program's own port, queue and reply parsers against the device stand-in.
+''' </summary>
+Public Class SerialTests
+
+    <Fact>
+    Public Sub SynchroniseCurrentFillsTheDeviceRecord()
+        Dim f = OpenPort(rs485:=True)
+        Run(Sub()
+                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS845Address = "11"}
+                f.strCurrentAddress = "11"
+                f.CurDevInd = 0
+                f.SynchroniseCurrentToolStripMenuItem.PerformClick()
+            End Sub)
+        Assert.True(WaitIdle(f))
+        Dim d = Run(Function() ComPorts.allGiDevices(0))
+        Assert.Equal("EL14001211", d.SerialNumber)
+        Assert.Equal(37.854, Val(d.FullScaleFlow), 3)
+        Assert.Equal("L/min", d.VolFlowUnits)
+        Assert.Equal("E", d.FlowAlarmMode)
+        Assert.Equal(90.0, d.HighFlowAlarmLimit)
+        Assert.Equal("E", d.Total1Mode)
+        Assert.Equal(10000.0, d.Total1VolLimit)
+        Assert.Contains("S/N: EL14001211", Run(Function() f.ToolStripStatusLabel6.Text))
+    End Sub
+
+    <Fact>
+    Public Sub ReadFlowOnRs232ShowsTheReply()
+        Dim f = OpenPort(rs485:=False)
+        Run(Sub() f.ReadFlowToolStripMenuItem.PerformClick())
+        Assert.True(WaitFor(Function() Val(f.lblRs.Text) > 24 AndAlso Val(f.lblRs.Text) < 26))
+    End Sub
+
+    <Fact>
+    Public Sub AddressNobodyAnswersCountsACommunicationError()
+        Dim f = OpenPort(rs485:=True)
+        Run(Sub()
+                f.CommErrorCounter = 0
+                f.strCurrentAddress = "98"
+                ComPorts.SendComandToTxQueue("f")
+            End Sub)
+        Assert.True(WaitFor(Function() f.CommErrorCounter = 1 AndAlso f.ToolStripStatusLabel5.Text = "EC:1"))
+        Assert.True(WaitIdle(f))
+        Run(Sub() f.strCurrentAddress = "11")
+    End Sub
+
+End Class
