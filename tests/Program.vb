@@ -32,6 +32,45 @@ Friend Module Program
         host.Invoke(a)
     End Sub
 
+    ''' <summary>Starts a on the program's thread without waiting, for work that opens a modal box.</summary>
+    Friend Sub Post(a As Action)
+        EnsureStarted()
+        host.BeginInvoke(a)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for a message box or other modal form whose text contains caption, clicks its button
+    ''' whose text is button (OK, Cancel, Yes, No, ...) and returns the form's message text.
+    ''' </summary>
+    Friend Function Answer(caption As String, button As String, Optional ms As Integer = 10000) As String
+        Dim message As String = Nothing
+        Assert.True(WaitFor(Function()
+                                For Each w As Form In Application.OpenForms
+                                    If w.Visible AndAlso w.Text.Contains(caption) Then
+                                        Dim all As New List(Of Control)
+                                        Dim pending As New Queue(Of Control)({w})
+                                        While pending.Count > 0
+                                            Dim c = pending.Dequeue()
+                                            all.Add(c)
+                                            For Each child As Control In c.Controls
+                                                pending.Enqueue(child)
+                                            Next
+                                        End While
+                                        Dim b = all.OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = button)
+                                        If b Is Nothing Then Continue For
+                                        ' Mono's message box draws its text itself and keeps it in msgbox_text.
+                                        Dim text = w.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                        message = If(text?.GetValue(w), "") & " " & String.Join(" ", all.OfType(Of Label).Select(Function(x) x.Text)) & " " & w.Text
+                                        If TypeOf w Is MelsaNia.MainForm Then Continue For
+                                        b.PerformClick()
+                                        Return True
+                                    End If
+                                Next
+                                Return False
+                            End Function, ms), "no window '" & caption & "' with a " & button & " button")
+        Return message
+    End Function
+
     ''' <summary>The main window, started once as My.Application starts it.</summary>
     Friend Function Main() As MelsaNia.MainForm
         Return Run(Function()
