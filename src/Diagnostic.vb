@@ -74,7 +74,7 @@ Public Class Diagnostic
 
         ' The form is hidden rather than closed, so the selections and arrays are still there the
         ' next time it is shown.
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
     Friend Sub CheckBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim m As Byte = 0

@@ -39,7 +39,7 @@ Public Class EE_Access
         GroupBox2.Enabled = 0
         ' The form is hidden, not closed, so the instance persists. Write access is reset here so
         ' the next showing asks for confirmation again.
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub btnRead_Click(sender As System.Object, e As System.EventArgs) Handles btnRead.Click

@@ -402,7 +402,7 @@ Public Class EditConfig
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         MainForm.tmrTxQueue.Interval = 250
         ReadyToReadEE = False
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
 
@@ -506,7 +506,7 @@ Public Class EditConfig
             MessageBox.Show("Meter Configuration Parameters have been Up Loaded to the EEPROM." & vbNewLine & _
             "Click [OK] to continue.", "System Monitor")
             ReadyToReadEE = False
-            Me.Hide()
+            Me.DialogResult = DialogResult.Cancel
         End If
     End Sub
 

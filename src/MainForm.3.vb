@@ -446,14 +446,14 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Sends what the user types into the terminal to the port. Typed text is inserted at the caret
-    ''' in the transmit colour while the box has the focus; received text is appended in the receive
-    ''' colour and trimming replaces the whole text, so neither is sent. Enter sends a CR.
+    ''' in the transmit colour; received text is appended in the receive colour and trimming
+    ''' replaces the whole text, so neither is sent. Enter sends a CR.
     ''' </summary>
     Private Sub ProcessTextboxInput()
         Dim added As Integer = rtbMonitor.TextLength - monitorTextLength
         monitorTextLength = rtbMonitor.TextLength
-        If added <= 0 OrElse added > rtbMonitor.SelectionStart OrElse Not rtbMonitor.Focused Then Exit Sub
-        If rtbMonitor.SelectionColor <> colorTransmit OrElse Not UserPort1.PortOpen Then Exit Sub
+        If added <= 0 OrElse added > rtbMonitor.SelectionStart Then Exit Sub
+        If rtbMonitor.SelectionColor.ToArgb <> colorTransmit.ToArgb Then Exit Sub
         UserPort1.WriteToComPort(rtbMonitor.Text.Substring(rtbMonitor.SelectionStart - added, added).Replace(vbLf, vbCr))
     End Sub
 

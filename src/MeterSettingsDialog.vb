@@ -1,10 +1,10 @@
 Public Class MeterSettingsDialog
 
     ''' <summary>
-    ''' The form has no control box, so this button is the way out. Hide keeps the form instance.
+    ''' The form has no control box, so this button is the way out. Ending the dialog keeps the form instance.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        Me.Hide()             'dismiss the dialogue 
+        Me.DialogResult = DialogResult.Cancel             'dismiss the dialogue 
 
         ' Clearing the nodes means a later InitializeTreeView starts from an empty tree instead of
         ' adding a second "Device Parameters" root.

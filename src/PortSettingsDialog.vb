@@ -111,11 +111,6 @@ Public Class PortSettingsDialog
             RaiseEvent UserInterfaceControlSettings(chkErrorRep.Checked, CInt(numErrEventLimit.Value), CInt(Val(txtSampleInterval.Text)), CInt(Val(txtLogSampleInterval.Text)), CInt(Val(txtRxTimeOut.Text)), GetPIlogMask(), CInt(Val(txtTxTimeInterval.Text)))
             RaiseEvent UserInterfaceData("DisplayCurrentSettings", "", Color.Black)
         End If
-        Me.Hide()
-    End Sub
-
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Hide()
     End Sub
 
 End Class

@@ -61,7 +61,7 @@ Public Class SetSpanForm
                 ComPorts.SendComandToTxQueue("mm," & MainForm.MeasureModeHold)         '1
                 ComPorts.SendComandToTxQueue("i," & MainForm.PulseMeasureIntervalHold) '2
             End If
-            Me.Hide()
+            Me.DialogResult = DialogResult.Cancel
         End If
     End Sub
 
@@ -75,7 +75,7 @@ Public Class SetSpanForm
             ComPorts.SendComandToTxQueue("mm," & MainForm.MeasureModeHold)         '1
             ComPorts.SendComandToTxQueue("i," & MainForm.PulseMeasureIntervalHold) '2
         End If
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click

@@ -102,18 +102,30 @@ Friend Module Line
     End Property
 
     ''' <summary>
-    ''' Chooses the stand-in's port and the interface in Port Settings, presses OK and opens the
-    ''' port with Commands > Open Port, as a user does. RS-485 talks to meter 11 (device 1).
+    ''' Opens Properties > Port Settings as a user does, lets change set the dialog's controls and
+    ''' presses OK.
+    ''' </summary>
+    Friend Sub PortSettings(f As MelsaNia.MainForm, change As Action(Of MelsaNia.PortSettingsDialog))
+        Post(Sub() f.mnuProperties_PortSettings1.PerformClick())
+        Assert.True(WaitFor(Function() f.MyPortSettingsDialog.cmdOK.CanSelect))
+        Run(Sub()
+                change(f.MyPortSettingsDialog)
+                f.MyPortSettingsDialog.cmdOK.PerformClick()
+            End Sub)
+        Assert.True(WaitFor(Function() Not f.MyPortSettingsDialog.Visible))
+    End Sub
+
+    ''' <summary>
+    ''' Chooses the stand-in's port and the interface in Port Settings and opens the port with
+    ''' Commands > Open Port, as a user does. RS-485 talks to meter 11 (device 1).
     ''' </summary>
     Friend Function OpenPort(rs485 As Boolean) As MelsaNia.MainForm
         Dim f = Program.Main()
+        PortSettings(f, Sub(dlg)
+                            dlg.SelectComPort(PortName)
+                            dlg.SelectInterfaceType(rs485)
+                        End Sub)
         Run(Sub()
-                Dim dlg = f.MyPortSettingsDialog
-                dlg.Show()
-                dlg.DisplayComPorts()
-                dlg.SelectComPort(PortName)
-                dlg.SelectInterfaceType(rs485)
-                dlg.cmdOK.PerformClick()
                 If f.mnuCommands_OpenOrClosePort1.Text Is MelsaNia.MainForm.ButtonTextOpenPort Then f.mnuCommands_OpenOrClosePort1.PerformClick()
                 f.UserPort1.ReadyToTransmit = True
                 MelsaNia.ComPorts.TxQueueTailIndex = 0

@@ -5,6 +5,8 @@
 set -u
 cd "$(dirname "$0")/.."
 export ELMENIA_PORT=${ELMENIA_PORT:-/dev/ttyACM0} MONO_IOMAP=all
+# the program's user settings start from their defaults on every run
+export XDG_DATA_HOME=$(mktemp -d)
 dotnet build tests/MelsaNia.Tests.vbproj -c Release -nologo -v q -clp:ErrorsOnly || exit 1
 eval "$(bash stubs/serial-line.sh "$ELMENIA_PORT" 11 12 13 14)" || exit 1
 trap 'bash stubs/serial-line.sh stop "$ELMENIA_PORT"' EXIT
