@@ -89,7 +89,14 @@ Public Class MainWindowTests
             Run(Sub() f.cboEngUnit(0).SelectedItem = "Gl/Min")
             Assert.True(WaitFor(Function() ComPorts.allGiDevices(0).VolFlowUnits = "Gl/Min" AndAlso Val(f.FlowRate(0).Text) > 6 AndAlso Val(f.FlowRate(0).Text) < 7), "units")
             Run(Sub() f.cboEngUnit(0).SelectedItem = "L/min")
-            Run(Sub() f.cmdResetDER.PerformClick())
+            ' a high flow alarm sets an event; Reset Events Register clears it
+            Run(Sub() ComPorts.SendComandToTxQueue("fa,h,10.0"))
+            Assert.True(WaitFor(Function() f.cmdResetDER.Visible AndAlso f.txtEvRegister.Visible), "events shown")
+            Run(Sub()
+                    ComPorts.SendComandToTxQueue("fa,h,90.0")
+                    f.cmdResetDER.PerformClick()
+                End Sub)
+            Assert.True(WaitFor(Function() Not f.cmdResetDER.Visible), "events cleared")
         Finally
             Run(Sub() f.RunPIUpdateCurrentToolStripMenuItem.PerformClick())
         End Try
