@@ -19,6 +19,7 @@ Partial Class CF_Import
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.btnOpen = New System.Windows.Forms.Button()
         Me.lblFileName = New System.Windows.Forms.Label()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
@@ -28,6 +29,8 @@ Partial Class CF_Import
         Me.lblStatus = New System.Windows.Forms.Label()
         Me.btnWrite = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -90,6 +93,7 @@ Partial Class CF_Import
         '
         'btnWrite
         '
+        Me.btnWrite.Enabled = False
         Me.btnWrite.Location = New System.Drawing.Point(12, 363)
         Me.btnWrite.Name = "btnWrite"
         Me.btnWrite.Size = New System.Drawing.Size(100, 25)
@@ -105,6 +109,14 @@ Partial Class CF_Import
         Me.btnClose.TabIndex = 6
         Me.btnClose.Text = "Close"
         Me.btnClose.UseVisualStyleBackColor = True
+        '
+        'Timer1
+        '
+        Me.Timer1.Interval = 200
+        '
+        'OpenFileDialog1
+        '
+        Me.OpenFileDialog1.Filter = "ELMENIA Configuration Files (*.CFG)|*.cfg|All Files (*.*)|*.*"
         '
         'CF_Import
         '
@@ -139,5 +151,7 @@ Partial Class CF_Import
     Friend WithEvents lblStatus As System.Windows.Forms.Label
     Friend WithEvents btnWrite As System.Windows.Forms.Button
     Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
 
 End Class
