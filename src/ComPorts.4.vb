@@ -378,15 +378,15 @@ Partial Public Class ComPorts
                             End If
                         End If
                         If MainForm.RunAllPIupdateActive Then
-                            ' The forced read is one-shot. The unit is stored for AllPI_TM2_Index,
+                            ' The forced read is one-shot. The unit is stored for AllPI_EU_Index,
                             ' and the status bar follows only when that device is the one shown.
                             ' Then the request and its command text are cleared.
                             If MainForm.AllPI_EU_Request Then ' forced read of device parameters for All PI devices 
-                                If MainForm.CurDevIndexTmp = MainForm.AllPI_TM2_Index Then
-                                    allGiDevices(MainForm.AllPI_TM2_Index).VolFlowUnits = ELMENIAReply
+                                If MainForm.CurDevIndexTmp = MainForm.AllPI_EU_Index Then
+                                    allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = ELMENIAReply
                                     MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                                 Else
-                                    allGiDevices(MainForm.AllPI_TM2_Index).VolFlowUnits = ELMENIAReply
+                                    allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = ELMENIAReply
                                 End If
                                 MainForm.EU_All_PI_Command = ""
                                 MainForm.AllPI_EU_Request = False

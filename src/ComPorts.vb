@@ -392,10 +392,10 @@ Partial Public Class ComPorts
 
                     FindCharNum3 = InStr(TxCommand, TerminatorString)
 
-                    ' Only text that starts with "!" has its address checked. "!00,..." leaves
-                    ' ReadyToTransmit True and keeps the queue head. Any other address, or a
-                    ' command sent without the "!" prefix (RS232 mode), clears ReadyToTransmit and
-                    ' removes the queue head.
+                    ' Only text that starts with "!" has its address checked. "!00,..." (no
+                    ' reply) leaves ReadyToTransmit True. Any other address, or a command sent
+                    ' without the "!" prefix (RS232 mode), clears ReadyToTransmit. Either way the
+                    ' queue head is removed.
                     If FindCharNum3 = 1 Then
                         ' Takes the two address characters after "!". For "!05,mt" followed by CR
                         ' this gives "05".
@@ -410,6 +410,7 @@ Partial Public Class ComPorts
                             End If
                         Else
                             ReadyToTransmit = True
+                            If ComPorts.TxQueueTailIndex > 0 Then RecupTxQueue()
                         End If
                     Else
                         ReadyToTransmit = False
@@ -577,7 +578,10 @@ Partial Public Class ComPorts
                 ' In RS232 mode DevAddress stays empty, so the command is sent without an "!AA,"
                 ' prefix.
                 If MainForm.RS232 = False Then
-                    If MainForm.RunAllPIupdateActive And MainForm.AllPI_TM1_Request Then
+                    If MainForm.AllPI_Glob_Request And ComPorts.TxQueue(0) = MainForm.strGlobalCommand Then
+                        ' A Global command goes to every meter at once (address 00).
+                        DevAddress = "!00,"
+                    ElseIf MainForm.RunAllPIupdateActive And MainForm.AllPI_TM1_Request Then
                         ' While the all-PI update is running, only "mt,D" or "mt,E" go to the TM1
                         ' address, matched exactly and case-sensitively. Every other command goes
                         ' to the current address. The branches below follow the same pattern.

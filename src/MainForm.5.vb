@@ -196,17 +196,7 @@ Partial Public Class MainForm
             tmrPIRead.Start()
             Exit Sub
         End If
-        'read flow rate
-        SendComandToTxQueue("f")
-        SendComandToTxQueue("fa,r")
-        If allGiDevices(CurDevInd).TPoption = "Y" Then
-            SendComandToTxQueue("t")
-            SendComandToTxQueue("ta,r")
-        End If
-        'read totalizer
-        SendComandToTxQueue("de")
-        SendComandToTxQueue("pt,r")
-        SendComandToTxQueue("mt,r")
+        QueuePIReads()
         'Refresh labels
         If TableLayoutInitialized Then PITable = GetPITable()
         'check alarms
@@ -224,6 +214,55 @@ Partial Public Class MainForm
             EventCodeHold = 0
             btnPILogControl.Enabled = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Run PI Update (All): each tick serves at most one pending row request (ProcessTxQueue routes
+    ''' only the first pending kind to its row's address), then reads the device being polled. The
+    ''' mt,r reply refreshes the table, moves to the next device and restarts this timer.
+    ''' </summary>
+    Private Sub tmrAllPIRead_Tick(sender As System.Object, e As System.EventArgs) Handles tmrAllPIRead.Tick
+        tmrAllPIRead.Stop()
+        If TxQueueTailIndex > 17 Then
+            tmrAllPIRead.Start()
+            Exit Sub
+        End If
+        If Not RunAllPIupdateActive Then Exit Sub
+        If AllPI_TM1_Request Then
+            SendComandToTxQueue("mt," & AllPI_TM1_Value)
+        ElseIf AllPI_TM2_Request Then
+            SendComandToTxQueue("pt," & AllPI_TM2_Value)
+        ElseIf AllPI_EU_Request Then
+            If EU_All_PI_Command = "UD" Then
+                ' Never blanks: k-factor 1.0, minutes and no density unless the device holds valid ones.
+                With allGiDevices(AllPI_EU_Index)
+                    SendComandToTxQueue("u," & AllPI_EU_Value & "," & If(Val(.UDUnitKfactor) > 0.0, .UDUnitKfactor, "1.0") & "," &
+                                        If(.UDUnitTimeBase = "S" Or .UDUnitTimeBase = "H", .UDUnitTimeBase, "M") & "," & If(.UDUnitUseDensity = "Y", "Y", "N"))
+                End With
+            Else
+                SendComandToTxQueue("u," & AllPI_EU_Value)
+            End If
+        ElseIf AllPI_Alm_Request Then
+            SendComandToTxQueue("fa," & AllPI_Alm_Value)
+        ElseIf AllPI_TAlm_Request Then
+            SendComandToTxQueue("ta," & AllPI_TAlm_Value)
+        End If
+        QueuePIReads()
+    End Sub
+
+    ''' <summary>Queues the reads of device CurDevInd, temperature only when fitted, mt,r last.</summary>
+    Private Sub QueuePIReads()
+        'read flow rate
+        SendComandToTxQueue("f")
+        SendComandToTxQueue("fa,r")
+        If allGiDevices(CurDevInd).TPoption = "Y" Then
+            SendComandToTxQueue("t")
+            SendComandToTxQueue("ta,r")
+        End If
+        'read totalizer
+        SendComandToTxQueue("de")
+        SendComandToTxQueue("pt,r")
+        SendComandToTxQueue("mt,r")
     End Sub
 
     Private Sub dataGridView1_CellBeginEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs)

@@ -566,6 +566,42 @@ Partial Public Class MainForm
 
     End Sub
 
+    ''' <summary>The Global command waiting in the queue; ProcessTxQueue sends it to address 00.</summary>
+    Friend strGlobalCommand As String = ""
+
+    ''' <summary>
+    ''' Commands > Global: queues cmd once for every meter. While AllPI_Glob_Request is set,
+    ''' ProcessTxQueue sends it as "!00,cmd", which no meter answers; showing that frame clears the
+    ''' flag. The Global*Request set by the caller makes the all-devices table show the new mode.
+    ''' </summary>
+    Private Sub SendGlobal(ByVal cmd As String)
+        If UserPort1.PortOpen = False Then
+            UserPort1.PortOpen = UserPort1.OpenComPort()
+            UserPort1.ReadyToTransmit = True
+            Call AccessForm("DisplayCurrentSettings", "", Color.Black)
+            Call AccessForm("DisplayStatus", "", Color.Black)
+        End If
+        strGlobalCommand = cmd
+        AllPI_Glob_Request = True
+        SendComandToTxQueue(cmd)
+    End Sub
+
+    ''' <summary>Commands > Global > Flow Alarm, Main Totalizer, Pilot Totalizer, Digital Output #1 / #2 items.</summary>
+    Private Sub GlobalItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnableToolStripMenuItem.Click, DisableToolStripMenuItem2.Click, RunToolStripMenuItem.Click, StopToolStripMenuItem.Click, EnableToolStripMenuItem1.Click, DisableToolStripMenuItem3.Click, DisableToolStripMenuItem.Click, ManualOnToolStripMenuItem.Click, DisableToolStripMenuItem1.Click, ManualOnToolStripMenuItem1.Click
+        Select Case True
+            Case sender Is EnableToolStripMenuItem : GlobalAlarmRequest = "E" : SendGlobal("fa,E")
+            Case sender Is DisableToolStripMenuItem2 : GlobalAlarmRequest = "D" : SendGlobal("fa,D")
+            Case sender Is RunToolStripMenuItem : GlobalTotalizerRequest = "E" : SendGlobal("mt,E")
+            Case sender Is StopToolStripMenuItem : GlobalTotalizerRequest = "D" : SendGlobal("mt,D")
+            Case sender Is EnableToolStripMenuItem1 : GlobalPTotalizerRequest = "E" : SendGlobal("pt,E")
+            Case sender Is DisableToolStripMenuItem3 : GlobalPTotalizerRequest = "D" : SendGlobal("pt,D")
+            Case sender Is DisableToolStripMenuItem : SendGlobal("o,1,D")
+            Case sender Is ManualOnToolStripMenuItem : SendGlobal("o,1,MC")
+            Case sender Is DisableToolStripMenuItem1 : SendGlobal("o,2,D")
+            Case sender Is ManualOnToolStripMenuItem1 : SendGlobal("o,2,MC")
+        End Select
+    End Sub
+
     Private Sub GasMixtureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         MixtureActive = True
