@@ -131,4 +131,25 @@ Public Class MainWindowTests
         Answer("About", "OK")
     End Sub
 
+    <Fact>
+    Public Sub ExitClosesThePortAndSavesTheSettings()
+        Dim f = OpenPort(rs485:=False)
+        Dim port = Run(Function() f.UserPort1.SelectedPort)
+        Run(Sub() f.ExitToolStripMenuItem1.PerformClick())
+        Try
+            Assert.True(Run(Function() f.IsDisposed))
+            Assert.False(port.IsOpen)
+            Assert.Equal(PortName, Run(Function() MelsaNia.My.MySettings.Default.ComPort))
+            Assert.False(Run(Function() MelsaNia.My.MySettings.Default.InterfaceType))
+        Finally
+            ' The closed window's handlers stay on the Shared events; the next window (My.Forms
+            ' makes a new one) adds its own.
+            Dim staticField = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+            GetType(ComPorts).GetField("UserInterfaceDataEvent", staticField).SetValue(Nothing, Nothing)
+            For Each name In {"UserInterfaceDataEvent", "UserInterfacePortSettingsEvent", "UserInterfaceControlSettingsEvent"}
+                GetType(PortSettingsDialog).GetField(name, staticField).SetValue(Nothing, Nothing)
+            Next
+        End Try
+    End Sub
+
 End Class
