@@ -313,9 +313,9 @@ Partial Public Class ComPorts
 
 
                             If (AnalogOutCalDialog.ProgCurrentInd = 1) Then
-
+                                AnalogOutCalDialog.lblFlowReading.Text = tmpStr
                             Else
-
+                                AnalogOutCalDialog.lblTempReading.Text = tmpStr
                             End If
 
                         End If
@@ -398,7 +398,7 @@ Partial Public Class ComPorts
                     ParamIndex = InStr(tmpStr, "H")
                     If (ParamIndex > 0) Then
                         tmpVal = Mid(tmpStr, 1, ParamIndex - 1)
-                        SetSpanForm.lblSensReading.Text = Format(Val(tmpVal), "###0.0#")
+                        LTCalibration.lblSensReading.Text = Format(Val(tmpVal), "###0.0#")
                         If Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) > 0 Then
                             flowLPM = Val(tmpVal) * 60 * 3.785412 / Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow)
                             LTCalibration.lblSensorCounts.Text = Format(flowLPM, "###0.0#")

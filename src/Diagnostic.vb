@@ -21,9 +21,10 @@ Public Class Diagnostic
     Public EU_Hold As String = "%"
     Public AZ_Hold As String = "N"
 
-    Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim n As Byte = 0
         ComNum = 0
+        InitializeUserControls()
 
         ' chkMask slots 0 to 11 must be filled before this runs, or the loop fails on a missing
         ' control.
@@ -59,7 +60,23 @@ Public Class Diagnostic
 
     End Sub
 
+    ''' <summary>
+    ''' Builds the 12 read rows once: unit caption, reply and poll check box. Row 0 polls "f" and
+    ''' row n "read,n-1"; Timer2 then puts the flow and count units on rows 0 and 1.
+    ''' </summary>
     Private Sub InitializeUserControls()
+        If FormCompLoaded Then Exit Sub
+        For n As Integer = 0 To 11
+            labels(n) = New Label With {.Text = If(n = 0, "Flow", "read," & n - 1), .TextAlign = ContentAlignment.MiddleLeft, .Anchor = AnchorStyles.Left}
+            lblDescr(n) = New Label With {.Size = New Size(125, 20), .BorderStyle = BorderStyle.FixedSingle, .BackColor = Color.White, .TextAlign = ContentAlignment.MiddleLeft}
+            chkMask(n) = New CheckBox With {.Size = New Size(20, 20)}
+            AddHandler chkMask(n).Click, AddressOf CheckBox_Click
+            TableLayoutPanel1.Controls.Add(labels(n), 0, n)
+            TableLayoutPanel1.Controls.Add(lblDescr(n), 1, n)
+            TableLayoutPanel1.Controls.Add(chkMask(n), 2, n)
+        Next
+        FormCompLoaded = True
+        Timer2.Start()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -72,9 +89,9 @@ Public Class Diagnostic
             CheckBox3.Checked = False
         End If
 
-        ' The form is hidden rather than closed, so the selections and arrays are still there the
-        ' next time it is shown.
-        Me.Hide()
+        ' Closing a modal form keeps it (and its selections and arrays) for the next showing; Hide
+        ' under Mono left the main window disabled.
+        Me.Close()
     End Sub
     Friend Sub CheckBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim m As Byte = 0
@@ -329,7 +346,7 @@ Public Class Diagnostic
         lblADUstatus.Text = ""
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
     End Sub
 
     Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -496,7 +496,6 @@ Public Class EditConfig
                     SendComandToTxQueue("mw," & CStr(ind + StateCounter) & "," & txtBoxes(StateCounter).Text)
             End Select
 
-            SendComandToTxQueue("mw," & CStr(ind + StateCounter) & "," & txtBoxes(StateCounter).Text)
             ProgressBar1.PerformStep()
             StateCounter += 1
             Timer1.Start()

@@ -19,6 +19,7 @@ Partial Class LTCalibration
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
@@ -31,6 +32,9 @@ Partial Class LTCalibration
         Me.lblFlowLPM = New System.Windows.Forms.Label()
         Me.Label7 = New System.Windows.Forms.Label()
         Me.lblSensorCounts = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.lblSensReading = New System.Windows.Forms.Label()
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.btnWrite = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
@@ -95,9 +99,11 @@ Partial Class LTCalibration
         Me.GroupBox2.Controls.Add(Me.lblFlowLPM)
         Me.GroupBox2.Controls.Add(Me.Label7)
         Me.GroupBox2.Controls.Add(Me.lblSensorCounts)
+        Me.GroupBox2.Controls.Add(Me.Label8)
+        Me.GroupBox2.Controls.Add(Me.lblSensReading)
         Me.GroupBox2.Location = New System.Drawing.Point(325, 12)
         Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(183, 115)
+        Me.GroupBox2.Size = New System.Drawing.Size(183, 145)
         Me.GroupBox2.TabIndex = 1
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Live Reading"
@@ -142,9 +148,9 @@ Partial Class LTCalibration
         Me.Label7.AutoSize = True
         Me.Label7.Location = New System.Drawing.Point(10, 85)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(80, 13)
+        Me.Label7.Size = New System.Drawing.Size(77, 13)
         Me.Label7.TabIndex = 4
-        Me.Label7.Text = "Sensor Counts:"
+        Me.Label7.Text = "K [Pulse/Gal]:"
         '
         'lblSensorCounts
         '
@@ -154,6 +160,28 @@ Partial Class LTCalibration
         Me.lblSensorCounts.Name = "lblSensorCounts"
         Me.lblSensorCounts.Size = New System.Drawing.Size(70, 18)
         Me.lblSensorCounts.TabIndex = 5
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.Location = New System.Drawing.Point(10, 115)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(84, 13)
+        Me.Label8.TabIndex = 6
+        Me.Label8.Text = "Frequency [Hz]:"
+        '
+        'lblSensReading
+        '
+        Me.lblSensReading.BackColor = System.Drawing.Color.White
+        Me.lblSensReading.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lblSensReading.Location = New System.Drawing.Point(100, 114)
+        Me.lblSensReading.Name = "lblSensReading"
+        Me.lblSensReading.Size = New System.Drawing.Size(70, 18)
+        Me.lblSensReading.TabIndex = 7
+        '
+        'Timer1
+        '
+        Me.Timer1.Interval = 500
         '
         'ProgressBar1
         '
@@ -218,6 +246,9 @@ Partial Class LTCalibration
     Friend WithEvents lblFlowLPM As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents lblSensorCounts As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents lblSensReading As System.Windows.Forms.Label
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents btnWrite As System.Windows.Forms.Button
     Friend WithEvents btnClose As System.Windows.Forms.Button

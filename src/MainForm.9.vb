@@ -133,6 +133,41 @@ Partial Public Class MainForm
         EE_Access.ShowDialog()
     End Sub
 
+    Private Sub DiagnosticToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiagnosticToolStripMenuItem.Click
+        If UserPort1.PortOpen = False Then
+            UserPort1.PortOpen = UserPort1.OpenComPort()
+            UserPort1.ReadyToTransmit = True
+            Call AccessForm("DisplayCurrentSettings", "", Color.Black)
+            Call AccessForm("DisplayStatus", "", Color.Black)
+        End If
+
+        Diagnostic.ShowDialog()
+    End Sub
+
+    Private Sub GasTableCalibrationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GasTableCalibrationToolStripMenuItem.Click
+        Dim msg, defaultValue As String
+        Dim style As MsgBoxStyle
+        Dim response As MsgBoxResult
+        If UserPort1.PortOpen = False Then
+            UserPort1.PortOpen = UserPort1.OpenComPort()
+            UserPort1.ReadyToTransmit = True
+            Call AccessForm("DisplayCurrentSettings", "", Color.Black)
+            Call AccessForm("DisplayStatus", "", Color.Black)
+        End If
+
+        msg = "WARNING: Proceeding with this may cause loosing of the meter original Linearizer Table!" & vbCrLf &
+        "Do You Want to perform Linearizer Table Calibration?"    ' Define message.
+        style = MsgBoxStyle.DefaultButton2 Or _
+                MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
+        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+
+        response = MsgBox(msg, style, defaultValue)
+
+        If response = MsgBoxResult.Ok Then
+            LTCalibration.ShowDialog()
+        End If
+    End Sub
+
     ''' <summary>
     ''' The port is opened before the warning, so it stays open even if the user cancels.
     ''' </summary>

@@ -48,13 +48,17 @@ Public Class Meter
     Private FcCond As String = "STD", DlMask As Integer = &H3FFF
     Private ReadOnly Fp As New Dictionary(Of String, String) From {{"s", "72,15.48289"}, {"n", "32,14.69595"}, {"c", "70,14.69595"}}
     Private ZeroCounts As Integer = 2048, ZeroStart As Double = -1
+    ' Analog outputs (0 flow, 1 temperature): DAC counts; page "D" (write,4,D) is analog calibration.
+    Private ReadOnly Dac As Integer() = {819, 819}
+    Private AoCh As Integer, PageD As Boolean
 
     Public Sub New(address As String)
         Me.Address = address
         Dim init As String() = {"1", "EL140012" & address, "2", "ELM-TRB-06", "7", "6", "8", "MFG240115", "20", "1",
             "28", "15", "36", "1.0", "37", "60", "38", "N", "48", "1", "56", "37.854118", "59", "0.9982", "61", "1500",
             "95", "Water", "96", "J.SMITH", "97", "LAB-1", "98", "15/Jan/2024", "99", "15/Jan/2025", "100", "TAG-001",
-            "104", "0.9982", "105", "Water", "109", "15/Jan/2025"}
+            "104", "0.9982", "105", "Water", "109", "15/Jan/2025",
+            "10", "819", "11", "4094", "12", "819", "13", "4094"}
         For i = 0 To init.Length - 1 Step 2
             Mem(CInt(init(i))) = init(i + 1)
         Next
@@ -125,6 +129,14 @@ Public Class Meter
                 Dim w As Integer, p As Double
                 If Integer.TryParse(s1, w) Then Writes(w) = s2
                 If w = 7 AndAlso SetNum(s2, p, 0, 110) Then SetFlow = p * Fs() / 100
+                If w = 4 Then PageD = s2 = "D"
+                If w < 2 Then AoCh = w : SetInt(s2, Dac(w), 0, 4095)
+                ' A test value in %F.S. goes out through the calibration in memory 10..13.
+                If (w = 2 Or w = 3) AndAlso SetNum(s2, p, 0, 110) Then
+                    AoCh = w - 2
+                    Dim lo = Val(Mem(10 + 2 * AoCh))
+                    Dac(AoCh) = CInt(lo + (Val(Mem(11 + 2 * AoCh)) - lo) * p / 100)
+                End If
                 Return "OK"
             Case "s"
                 If n >= 1 Then SetPoint = s1
@@ -317,7 +329,11 @@ Public Class Meter
     Private Function ReadCmd(s As String) As String
         Dim hz = Double.Parse(Mem(61)) * ShownFlow() / 227.12472
         Select Case s
-            Case "0" : Return "CNT:" & Math.Round(hz * Interval / 1000)
+            Case "0"
+                ' In page "D": DAC counts, the output it gives (5 counts high) and its unit.
+                Dim mA = If(AoCh = 0, FlowOut, TempOut) = "C"
+                If PageD Then Return "AO:" & Dac(AoCh) & "," & ((Dac(AoCh) + 5) * If(mA, 20, 5) / 4094).ToString("0.000") & "," & If(mA, "mA", "V")
+                Return "CNT:" & Math.Round(hz * Interval / 1000)
             Case "1" : Return "FRQ:" & hz.ToString("0.0") & "Hz"
             Case "2" : Return "ADC:" & CInt((Temp + 50) * 4095 / 200)
             Case "10" : Return "PRS=0 counts"
