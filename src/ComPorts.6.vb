@@ -156,8 +156,8 @@ Partial Public Class ComPorts
                                                                 End If
                                                             End If
                                                             If (bTAL = False) Then
-                                                                FlowAlarmPanel.GetInstance().CheckBox2.Checked = allGiDevices(MainForm.CurDevInd).FlowAlarmLatch
-                                                                FlowAlarmPanel.GetInstance().CheckBox1.Checked = allGiDevices(MainForm.CurDevInd).FlowAlarmLatchHigh
+                                                                TempAlarmPanel.GetInstance().CheckBox2.Checked = allGiDevices(MainForm.CurDevInd).TempAlarmLatch
+                                                                TempAlarmPanel.GetInstance().CheckBox1.Checked = allGiDevices(MainForm.CurDevInd).TempAlarmLatchHigh
                                                             End If
                                                         Else
                                                             System.Console.WriteLine("Argument#5 is missing")

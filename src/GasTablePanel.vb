@@ -167,7 +167,7 @@ Partial Public Class GasTablePanel
     ''' <summary>
     ''' Returns True only if both values lie in [-20.1, 260] and Low &lt; Hi. Hi = Low = 100 fails.
     ''' </summary>
-    Private Function CheckLimits(ByVal HiLimit As String, ByVal LowLimit As String) As Boolean
+    Friend Shared Function CheckLimits(ByVal HiLimit As String, ByVal LowLimit As String) As Boolean
         Dim Hi, Low As Double
         CheckLimits = True
         Hi = Val(HiLimit)

@@ -4,6 +4,8 @@ Public Class MeterSettingsDialog
     ''' The form has no control box, so this button is the way out. Hide keeps the form instance.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
+        ' Ends ShowDialog; under Mono a plain Hide leaves the main window disabled.
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()             'dismiss the dialogue 
 
         ' Clearing the nodes means a later InitializeTreeView starts from an empty tree instead of

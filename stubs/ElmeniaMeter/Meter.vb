@@ -284,7 +284,7 @@ Public Class Meter
             Case "E", "D" : AlMode(k) = s1 : Return h & ":" & s1
             Case "l" : SetNum(s2, AlLow(k), -1000000.0, 1000000.0) : Return h & "L:" & N1(AlLow(k))
             Case "h" : SetNum(s2, AlHigh(k), -1000000.0, 1000000.0) : Return h & "H:" & N1(AlHigh(k))
-            Case "a" : SetInt(s2, AlDelay(k), 0, 99) : Return h & "A:" & AlDelay(k)
+            Case "a" : SetInt(s2, AlDelay(k), 0, 3600) : Return h & "A:" & AlDelay(k)
             Case "b" : SetInt(s2, AlLatch(k), 0, 3) : Return h & "B:" & AlLatch(k)
         End Select
         Return h & "S:" & AlMode(k) & "," & N1(AlLow(k)) & "," & N1(AlHigh(k)) & "," & AlDelay(k) & "," & AlLatch(k)
