@@ -20,7 +20,11 @@ Public Class DeviceSettingsTests
                 f.strCurrentAddress = "12"
                 f.CurDevInd = 1
             End Sub)
-        Post(Sub() f.MeterSettingsToolStripMenuItem.PerformClick())
+        Dim closed = False
+        Post(Sub()
+                 f.MeterSettingsToolStripMenuItem.PerformClick()
+                 closed = True
+             End Sub)
         Assert.True(WaitFor(Function() Dialog().Visible AndAlso Dialog().TreeView1.Nodes.Count > 0))
         Try
             Run(Sub() Dialog().TreeView1.SelectedNode = Find(Dialog().TreeView1.Nodes, node))
@@ -28,6 +32,7 @@ Public Class DeviceSettingsTests
             body(Run(Function() Dialog().SplitContainer1.Panel2.Controls.OfType(Of T)().FirstOrDefault()), f)
         Finally
             Run(Sub() Dialog().btnCancel.PerformClick())
+            Assert.True(WaitFor(Function() closed))
         End Try
     End Sub
 
@@ -45,11 +50,15 @@ Public Class DeviceSettingsTests
         Assert.True(WaitIdle(f))
     End Sub
 
-    ''' <summary>Posts a click that opens a message box and answers it; returns the box's text.</summary>
-    Private Shared Function Confirm(f As MainForm, b As Button, caption As String, answer As String) As String
-        Post(Sub() b.PerformClick())
-        Dim text = Program.Answer(caption, answer)
-        Assert.True(WaitIdle(f))
+    ''' <summary>Posts a click that opens message boxes, answers each in turn and returns their text.</summary>
+    Private Shared Function Confirm(f As MainForm, b As Button, caption As String, ParamArray answers() As String) As String
+        Dim done = False
+        Post(Sub()
+                 b.PerformClick()
+                 done = True
+             End Sub)
+        Dim text = String.Join(" ", answers.Select(Function(a) Program.Answer(caption, a)).ToArray())
+        Assert.True(WaitFor(Function() done) AndAlso WaitIdle(f))
         Return text
     End Function
 
@@ -61,7 +70,8 @@ Public Class DeviceSettingsTests
                 Assert.Equal("ELMENIA Settings: Device Number: 2    RS-485 Address: 12", Run(Function() Dialog().Text))
                 Assert.Equal(10, Run(Function() Dialog().TreeView1.GetNodeCount(True) - 3))
             End Sub, tp:="N")
-        Assert.True(WaitFor(Function() Not Dialog().Visible AndAlso Program.Main().Enabled, 3000))
+        Dim m = Program.Main()
+        Assert.True(Run(Function() Not Dialog().Visible AndAlso m.Enabled))
     End Sub
 
     <Fact>
@@ -162,6 +172,119 @@ Public Class DeviceSettingsTests
                          End Sub)
                 Assert.Equal("True 3.5 750.0", Run(Function() String.Join(" ", p.RadioButton1.Checked, p.txtAlarmHFL.Text, p.txtAlarmLFL.Text)))
                 Assert.True(Val(Run(Function() p.lblToalReading.Text)) > 12)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralInfoPanelShowsTheMetersIdentity()
+        WithPanel(Of CopyFilePanel)("General Info",
+            Sub(p, f)
+                Assert.Equal("EL14001212 ELM-TRB-06 37.854118", Run(Function() String.Join(" ", p.lblSerialNumber.Text, p.lblModelNumber.Text, p.lblMeterFullScale.Text)))
+                Apply(f, Sub()
+                             p.lblSerialNumber.Text = "" : p.lblMeterFullScale.Text = ""
+                             p.ResetValuesButton.PerformClick()
+                         End Sub)
+                Assert.Equal("EL14001212 37.854118", Run(Function() p.lblSerialNumber.Text & " " & p.lblMeterFullScale.Text))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MeasuringUnitsPanelSendsIntervalAndModeAndRefusesAnIntervalOutOfRange()
+        WithPanel(Of FindDirectoriesPanel)("Measuring Units & FM Mode",
+            Sub(p, f)
+                Assert.Equal("1000 True", Run(Function() p.txtUDKfactor.Text & " " & p.RadioButton1.Checked))
+                Run(Sub() p.txtUDKfactor.Text = "100")
+                Assert.Contains("[500-60000]", Confirm(f, p.ExececuteMethodButton, "", "OK"))
+                Apply(f, Sub()
+                             p.txtUDKfactor.Text = "2000" : p.RadioButton2.Checked = True
+                             p.ExececuteMethodButton.PerformClick()
+                         End Sub)
+                Apply(f, Sub()
+                             p.txtUDKfactor.Text = "" : p.RadioButton1.Checked = True
+                             p.ResetValuesButton.PerformClick()
+                         End Sub)
+                Assert.Equal("2000 True", Run(Function() p.txtUDKfactor.Text & " " & p.RadioButton2.Checked))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalibrationPanelSendsTheChangesAndRefusesValuesOutOfRange()
+        WithPanel(Of GasTablePanel)("Calibration Parameters",
+            Sub(p, f)
+                Assert.Equal("1500 Water", Run(Function() p.txtKalfactor.Text & " " & p.txtOperatingFluidName.Text))
+                Run(Sub()
+                        p.txtKalfactor.Text = "5" : p.txtLowFlowCutOff.Text = "20" : p.txtFluidSTDdensity.Text = "2000"
+                    End Sub)
+                Dim text = Confirm(f, p.ExececuteMethodButton, "", "OK", "OK", "OK")
+                For Each range In {"[10-5000]: 5", "[0-10.0]: 20", "[0-1000.0]: 2000"}
+                    Assert.Contains(range, text)
+                Next
+                Apply(f, Sub()
+                             p.txtKalfactor.Text = "1600" : p.txtLowFlowCutOff.Text = "2" : p.txtFluidSTDdensity.Text = "0.9982" : p.txtOperatingFluidName.Text = "Oil"
+                             p.ExececuteMethodButton.PerformClick()
+                         End Sub)
+                Apply(f, Sub()
+                             p.txtKalfactor.Text = "" : p.txtOperatingFluidName.Text = ""
+                             p.ResetValuesButton.PerformClick()
+                         End Sub)
+                Assert.Equal("1600 2.0 0.9982 Oil", Run(Function() String.Join(" ", p.txtKalfactor.Text, p.txtLowFlowCutOff.Text, p.txtFluidSTDdensity.Text, p.txtOperatingFluidName.Text)))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OptOutputPanelSendsAUsersPick()
+        WithPanel(Of OptOutPanel)("Opt. Output Assignment",
+            Sub(p, f)
+                Assert.Equal("High Flow Alarm Disabled", Run(Function() p.cmbOptOut1.Text & " " & p.cmbOptOut2.Text))
+                Apply(f, Sub()
+                             p.cmbOptOut2.SelectedIndex = 9
+                             GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.cmbOptOut2, {EventArgs.Empty})
+                         End Sub)
+                Apply(f, Sub()
+                             p.cmbOptOut2.SelectedIndex = 0
+                             p.ResetValuesButton.PerformClick()
+                         End Sub)
+                Assert.Equal("Diagnostic Events", Run(Function() p.cmbOptOut2.Text))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralSettingsPanelSendsTheChangesAndResetsTheTimerOnlyOnOk()
+        WithPanel(Of FUC_Panel)("General Settings",
+            Sub(p, f)
+                Assert.Equal("50 TAG-001", Run(Function() p.NumericUpDown1.Value & " " & p.txtUserTagName.Text))
+                Assert.True(Val(Run(Function() p.lblMaintTimer.Text)) > 123)
+                Apply(f, Sub()
+                             p.NumericUpDown1.Value = 60 : p.txtUserTagName.Text = "TAG-012"
+                             p.ExececuteMethodButton.PerformClick()
+                         End Sub)
+                Apply(f, Sub()
+                             p.NumericUpDown1.Value = 0 : p.txtUserTagName.Text = ""
+                             p.ResetValuesButton.PerformClick()
+                         End Sub)
+                Assert.Equal("60 TAG-012", Run(Function() p.NumericUpDown1.Value & " " & p.txtUserTagName.Text))
+                Confirm(f, p.btnReset, "Click [OK]", "Cancel")
+                Apply(f, Sub() p.btnRead.PerformClick())
+                Assert.True(Val(Run(Function() p.lblMaintTimer.Text)) > 123)
+                Confirm(f, p.btnReset, "Click [OK]", "OK")
+                Assert.True(Val(Run(Function() p.lblMaintTimer.Text)) < 1)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DiagnosticEventsPanelSetsTheEventMask()
+        WithPanel(Of AER_Panel)("Diagnostic Events Register",
+            Sub(p, f)
+                Assert.True(Run(Function() p.chkMask.Take(16).All(Function(c) c.Checked)))
+                Apply(f, Sub()
+                             p.chkMask(0).Checked = False : p.chkMask(10).Checked = False
+                             p.Button1.PerformClick()
+                         End Sub)
+                Apply(f, Sub()
+                             p.chkMask(0).Checked = True
+                             p.ResetValuesButton.PerformClick()
+                         End Sub)
+                Assert.Equal("False False 14", Run(Function() p.chkMask(0).Checked & " " & p.chkMask(10).Checked & " " & p.chkMask.Take(16).Count(Function(c) c.Checked)))
             End Sub)
     End Sub
 
