@@ -32,7 +32,7 @@ exe=$here/ElmeniaMeter/bin/Release/net48/ElmeniaMeter.exe
 
 [ -f "$pidfile" ] && bash "$0" stop "$link"
 if [ -e "$link" ]; then echo "$link exists already (not started by this script?)" >&2; exit 1; fi
-( flock 9; [ -f "$exe" ] || dotnet build "$here/ElmeniaMeter" -c Release >&2 ) 9> /tmp/elmenia-build.lock
+( flock 9; dotnet build "$here/ElmeniaMeter" -c Release -v q -clp:ErrorsOnly >&2 ) 9> /tmp/elmenia-build.lock
 
 # /etc/mono/config with set_signal (DTR/RTS, an ioctl a pty refuses) of MonoPosixHelper mapped to
 # isatty; every other MonoPosixHelper function stays where it was (Mono reads the later line first).
