@@ -26,4 +26,59 @@ Public Class BusSettingsDialog
         Return table
     End Function
 
+    Private Sub BusSettingsDialog_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
+        If Not Visible Then Return
+        DataGridView1.DataSource = GetBusTable()
+        DataGridView1.Columns("Device").ReadOnly = True
+        DataGridView1.Columns("Active").HeaderText = "Active (1/0)"
+    End Sub
+
+    ' Only the Address column (Integer) can refuse a value.
+    Private Sub DataGridView1_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
+        MsgBox("The address must be a number.", MsgBoxStyle.Exclamation, "RS-485 Address")
+    End Sub
+
+    Private Sub cmdOK_Click(sender As System.Object, e As System.EventArgs) Handles cmdOK.Click
+        DataGridView1.EndEdit()
+        Dim table As DataTable = CType(DataGridView1.DataSource, DataTable)
+        Dim addresses As New List(Of Integer)
+        For Each row As DataRow In table.Rows
+            If IsDBNull(row("Address")) OrElse CInt(row("Address")) < 0 Then
+                MsgBox("Device " & row("Device").ToString & " needs an address of 0 or more.", MsgBoxStyle.Exclamation, "RS-485 Address")
+                Return
+            ElseIf addresses.Contains(CInt(row("Address"))) Then
+                MsgBox("Address " & row("Address").ToString & " is given twice. Each device needs its own address.", MsgBoxStyle.Exclamation, "RS-485 Address")
+                Return
+            End If
+            addresses.Add(CInt(row("Address")))
+        Next
+        SaveBusTable(table)
+        DialogResult = DialogResult.OK
+    End Sub
+
+    ''' <summary>
+    ''' Saves the table into My.Settings.RS485Bus in address order, numbered from 1 (the address list
+    ''' is sorted by address and its position indexes allGiDevices), then shows it in the main
+    ''' window as at start: PresentOnBus, addresses, "Total Devices: n/m" and the address list.
+    ''' </summary>
+    Friend Sub SaveBusTable(table As DataTable)
+        My.Settings.RS485Bus.Clear()
+        For Each row As DataRow In table.Select("Address >= 0", "Address ASC")
+            My.Settings.RS485Bus.Add(My.Settings.RS485Bus.Count + 1 & "," & row("Address").ToString & "," & row("Name").ToString & "," & row("Active").ToString)
+        Next
+        With MainForm
+            .RS485BusTable = GetBusTable()
+            ActiveDeviceNumber = 0
+            For i = 0 To .RS485BusTable.Rows.Count - 1
+                ComPorts.allGiDevices(i).PresentOnBus = .RS485BusTable.Rows(i)("Active").ToString <> "0"
+                ComPorts.allGiDevices(i).RS845Address = .RS485BusTable.Rows(i)("Address").ToString
+                If ComPorts.allGiDevices(i).PresentOnBus Then ActiveDeviceNumber += 1
+            Next
+            .ToolStripStatusLabel8.Text = "Total Devices: " & .RS485BusTable.Rows.Count & "/" & ActiveDeviceNumber
+            .ToolStripComboBox1.Items.Clear()
+            .DisplayDeviceAddresses()
+            .ToolStripStatusLabel7.Text = "Current Device: " & .ToolStripComboBox1.SelectedIndex + 1
+        End With
+    End Sub
+
 End Class

@@ -19,6 +19,8 @@ Partial Class HW_RS485Find
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.tmrStep = New System.Windows.Forms.Timer(Me.components)
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.btnSearch = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -129,6 +131,10 @@ Partial Class HW_RS485Find
         Me.btnClose.Text = "Close"
         Me.btnClose.UseVisualStyleBackColor = True
         '
+        'tmrStep
+        '
+        Me.tmrStep.Interval = 100
+        '
         'HW_RS485Find
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -161,5 +167,6 @@ Partial Class HW_RS485Find
     Friend WithEvents btnChange As System.Windows.Forms.Button
     Friend WithEvents lblNotify1 As System.Windows.Forms.Label
     Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents tmrStep As System.Windows.Forms.Timer
 
 End Class

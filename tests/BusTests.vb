@@ -1,0 +1,147 @@
+Imports MelsaNia
+
+''' <summary>
+''' The RS-485 bus: File > Create RS-485 DB, the bus configuration dialog, the hardware address
+''' dialog and choosing the current device, against the stand-in's meters 11-14.
+''' </summary>
+Public Class BusTests
+
+    ' Bus table of four devices, the first active, as File > Create RS-485 DB leaves it.
+    Private Shared Function DefaultBus(f As MainForm) As MainForm
+        Post(Sub() f.mnuFile_Create.PerformClick())
+        Assert.Contains("Reset RS-485 Bus DataBase", Answer("Click [OK] to Proceed", "OK"))
+        Assert.True(WaitIdle(f))
+        Return f
+    End Function
+
+    Private Shared Function BusLines() As String()
+        Return Run(Function() MelsaNia.My.MySettings.Default.RS485Bus.Cast(Of String)().ToArray())
+    End Function
+
+    ' The saved lines, the address list, "Total Devices" and PresentOnBus all show the table given.
+    Private Shared Sub AssertBus(f As MainForm, lines As String())
+        Dim fields = lines.Select(Function(l) l.Split(","c)).ToArray()
+        Assert.Equal(lines, BusLines())
+        Assert.Equal(fields.Select(Function(x) x(1)).ToArray(), Run(Function() f.ToolStripComboBox1.Items.Cast(Of String)().ToArray()))
+        Assert.Equal("Total Devices: " & lines.Length & "/" & fields.Count(Function(x) x(3) = "1"), Run(Function() f.ToolStripStatusLabel8.Text))
+        Assert.Equal(fields.Select(Function(x) x(3) = "1").ToArray(), Run(Function() ComPorts.allGiDevices.Take(lines.Length).Select(Function(d) d.PresentOnBus).ToArray()))
+    End Sub
+
+    ' Opens Properties > RS485 Bus Config. (toolbar button 5) on the default bus.
+    Private Shared Function OpenBusDialog(ByRef f As MainForm) As BusSettingsDialog
+        f = DefaultBus(OpenPort(rs485:=True))
+        Dim main = f
+        Post(Sub() main.ToolStripButton5.PerformClick())
+        Assert.True(WaitFor(Function() MelsaNia.My.MyProject.Forms.BusSettingsDialog.Visible))
+        Return Run(Function() MelsaNia.My.MyProject.Forms.BusSettingsDialog)
+    End Function
+
+    ' Clicks OK on the untitled message box (the device "not enabled" one) and returns its text.
+    Private Shared Function AnswerUntitled() As String
+        Dim box As Form = Nothing
+        Assert.True(WaitFor(Function()
+                                box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(w) w.Visible AndAlso w.GetType().Name = "MessageBoxForm")
+                                Return box IsNot Nothing
+                            End Function))
+        Return Run(Function()
+                       Dim text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                       box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                       Return text
+                   End Function)
+    End Function
+
+    <Fact>
+    Public Sub CreateRs485DbResetsTheBus()
+        Dim f = OpenPort(rs485:=True)
+        Run(Sub() ComPorts.allGiDevices(1).PresentOnBus = True)
+        DefaultBus(f)
+        AssertBus(f, {"1,11,ELMENIA #1,1", "2,12,ELMENIA #2,0", "3,13,ELMENIA #3,0", "4,14,ELMENIA #4,0"})
+    End Sub
+
+    <Fact>
+    Public Sub BusDialogSavesTheTableAndTheMainWindowFollows()
+        Dim f As MainForm = Nothing
+        Dim dlg = OpenBusDialog(f)
+        Run(Sub()
+                Dim rows = CType(dlg.DataGridView1.DataSource, DataTable).Rows
+                rows(0)("Address") = 15
+                rows(1)("Active") = "1"
+                rows(2)("Name") = "Boiler"
+                dlg.cmdOK.PerformClick()
+            End Sub)
+        Assert.True(WaitFor(Function() Not dlg.Visible))
+        Assert.True(WaitIdle(f))
+        AssertBus(f, {"1,12,ELMENIA #2,1", "2,13,Boiler,0", "3,14,ELMENIA #4,0", "4,15,ELMENIA #1,1"})
+        DefaultBus(f)
+    End Sub
+
+    <Fact>
+    Public Sub BusDialogRefusesAnAddressGivenTwice()
+        Dim f As MainForm = Nothing
+        Dim dlg = OpenBusDialog(f)
+        Post(Sub()
+                 CType(dlg.DataGridView1.DataSource, DataTable).Rows(3)("Address") = 12
+                 dlg.cmdOK.PerformClick()
+             End Sub)
+        Assert.Contains("Address 12 is given twice", Answer("RS-485 Address", "OK"))
+        Assert.True(Run(Function() dlg.Visible))
+        Run(Sub() dlg.cmdCancel.PerformClick())
+        Assert.True(WaitFor(Function() Not dlg.Visible))
+        Assert.Equal("4,14,ELMENIA #4,0", BusLines()(3))
+    End Sub
+
+    <Fact>
+    Public Sub HwAddressDialogFindsTheMeterAndChangesItsAddress()
+        Dim f = DefaultBus(OpenPort(rs485:=True))
+        Dim timeOut = Run(Function() f.tmrRxTimeOut.Interval)
+        Run(Sub()
+                f.tmrRxTimeOut.Interval = 300
+                ComPorts.allGiDevices(0).RS845Address = "09"
+            End Sub)
+        Post(Sub() f.HWRS485AddressToolStripMenuItem.PerformClick())
+        Assert.Contains("only One ELMENIA Flow Meter", Answer("Click [OK] to Proceed", "OK"))
+        Assert.True(WaitFor(Function() MelsaNia.My.MyProject.Forms.HW_RS485Find.Visible))
+        Dim dlg = Run(Function() MelsaNia.My.MyProject.Forms.HW_RS485Find)
+        ' 09, then 01 to 11: the first meter answering is 11.
+        Run(Sub() dlg.btnSearch.PerformClick())
+        Assert.True(WaitFor(Function() dlg.lblReply.Text = "Address: 11", 30000))
+        Assert.True(WaitIdle(f))
+        ' 10 and back to 11: the meter stays first in the list, so device 1 is synchronised there.
+        For Each address In {"10", "11"}
+            Run(Sub()
+                    dlg.txtNewAddress.Text = address
+                    dlg.btnChange.PerformClick()
+                End Sub)
+            Assert.True(WaitFor(Function() dlg.lblNotify1.Visible AndAlso dlg.lblNotify1.Text = "Success: new address is " & address))
+            Assert.True(WaitFor(Function() f.ToolStripComboBox1.Items.Contains(address)))
+            Assert.True(WaitIdle(f))
+            Assert.Equal("1," & address & ",ELMENIA #1,1", BusLines()(0))
+        Next
+        Run(Sub()
+                dlg.btnClose.PerformClick()
+                f.tmrRxTimeOut.Interval = timeOut
+            End Sub)
+        Assert.True(WaitFor(Function() Not dlg.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingADeviceNotEnabledIsRefusedAndAnEnabledOneIsSynchronised()
+        Dim f = DefaultBus(OpenPort(rs485:=True))
+        Post(Sub() f.ToolStripComboBox1.SelectedIndex = 1)
+        Assert.Contains("Currently selected device [#: 2] is not enabled", AnswerUntitled())
+        ' The current device stays device 1 (under Mono the list itself keeps showing the refused entry).
+        Assert.True(WaitFor(Function() f.CurDevInd = 0 AndAlso f.strCurrentAddress = "11"))
+        Assert.True(WaitIdle(f))
+        Run(Sub()
+                ComPorts.allGiDevices(2).PresentOnBus = True
+                ComPorts.allGiDevices(2).SerialNumber = ""
+                f.ToolStripComboBox1.SelectedIndex = 2
+            End Sub)
+        Assert.True(WaitIdle(f))
+        Assert.Equal("13", Run(Function() f.strCurrentAddress))
+        Assert.Equal("Current Device: 3", Run(Function() f.ToolStripStatusLabel7.Text))
+        Assert.Equal("EL14001213", Run(Function() ComPorts.allGiDevices(2).SerialNumber))
+        DefaultBus(f)
+    End Sub
+
+End Class
