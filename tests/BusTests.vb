@@ -32,7 +32,7 @@ Public Class BusTests
         f = DefaultBus(OpenPort(rs485:=True))
         Dim main = f
         Post(Sub() main.ToolStripButton5.PerformClick())
-        Assert.True(WaitFor(Function() MelsaNia.My.MyProject.Forms.BusSettingsDialog.Visible))
+        Assert.True(WaitFor(Function() MelsaNia.My.MyProject.Forms.BusSettingsDialog.cmdOK.CanSelect))
         Return Run(Function() MelsaNia.My.MyProject.Forms.BusSettingsDialog)
     End Function
 

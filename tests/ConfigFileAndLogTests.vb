@@ -63,6 +63,7 @@ Public Class ConfigFileAndLogTests
         Device(f, "11")
         ' As at start-up: no flow alarm read yet, so the run's first reading is a change to log.
         Run(Sub()
+                ComPorts.allGiDevices(0).PresentOnBus = True
                 f.MyPortSettingsDialog.CheckBox1.Checked = True
                 f.savedLogSampleInt = 1
                 ComPorts.allPiDevices(0).FlowAlarmReading = ""
@@ -76,7 +77,7 @@ Public Class ConfigFileAndLogTests
         Dim alarmLog = Run(Function() f.AlarmLogFileName), piLog = Run(Function() f.PILogFileName)
         Try
             Run(Sub() f.RunPIUpdateCurrentToolStripMenuItem.PerformClick())
-            Assert.True(WaitFor(Function() f.btnPILogControl.Enabled))
+            Assert.True(WaitFor(Function() f.btnPILogControl.Enabled), "PI log button")
             Run(Sub() f.btnPILogControl.PerformClick())
             Threading.Thread.Sleep(3500)
             Run(Sub()
@@ -105,6 +106,11 @@ Public Class ConfigFileAndLogTests
             Assert.Equal("N", Run(Function() Forms.EL_FromFile.DataGridView1.Rows(0).Cells(3).Value))
             Run(Sub() Forms.EL_FromFile.btnClose.PerformClick())
         Finally
+            Run(Sub()
+                    If f.RunPIupdateActive Then f.RunPIUpdateCurrentToolStripMenuItem.PerformClick()
+                    If f.AlarmLogFileOpened Then f.mnuFile_Read.PerformClick()
+                    If f.PILogFileOpened Then f.ToolStripMenuItem1.PerformClick()
+                End Sub)
             File.Delete(alarmLog)
             File.Delete(piLog)
         End Try

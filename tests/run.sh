@@ -12,7 +12,7 @@ eval "$(bash stubs/serial-line.sh "$ELMENIA_PORT" 11 12 13 14)" || exit 1
 trap 'bash stubs/serial-line.sh stop "$ELMENIA_PORT"' EXIT
 runner=$(find ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48 -name xunit.console.exe | head -1)
 log=$(mktemp)
-xvfb-run -a mono "$runner" tests/bin/Release/net48/MelsaNia.Tests.dll -parallel none -noshadow | tee "$log"
+xvfb-run -a mono "$runner" tests/bin/Release/net48/MelsaNia.Tests.dll -parallel none -noshadow ${XUNIT_ARGS:-} | tee "$log"
 rc=${PIPESTATUS[0]}
 read -r total errors failed skipped < <(sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/p' "$log" | tail -1)
 rm -f "$log"
