@@ -14,7 +14,10 @@ for class in $(sed -n 's/^Public Class \([A-Za-z]*\).*/\1/p' tests/*.vb); do
     # the program's user settings start from their defaults
     export XDG_DATA_HOME=$(mktemp -d)
     eval "$(bash stubs/serial-line.sh "$ELMENIA_PORT" 11 12 13 14)" || exit 1
-    xvfb-run -a mono "$runner" tests/bin/Release/net48/MelsaNia.Tests.dll -parallel none -noshadow -noappdomain -class "MelsaNia.Tests.$class" ${XUNIT_ARGS:-} | tee "$log"
+    # Without an app domain of its own a class is spared Mono's finalization time-out at unload;
+    # the About box test needs one, since My.Application.Info reads the domain's entry assembly.
+    domain=-noappdomain; [ "$class" = MainWindowTests ] && domain=
+    xvfb-run -a mono "$runner" tests/bin/Release/net48/MelsaNia.Tests.dll -parallel none -noshadow $domain -class "MelsaNia.Tests.$class" ${XUNIT_ARGS:-} | tee "$log"
     read -r total errors fails skipped < <(sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/p' "$log" | tail -1)
     if [ -z "${total:-}" ]; then failed=$((failed + 1)); continue; fi
     passed=$((passed + total - errors - fails - skipped)) failed=$((failed + errors + fails))
