@@ -7,9 +7,13 @@ Imports MelsaNia
 Public Class BusTests
 
     ' Bus table of four devices, the first active, as File > Create RS-485 DB leaves it.
+    ' The handler has ended once it has written "Total Devices" again (the message box's loop may
+    ' still run our next calls before it returns).
     Private Shared Function DefaultBus(f As MainForm) As MainForm
+        Run(Sub() f.ToolStripStatusLabel8.Text = "")
         Post(Sub() f.mnuFile_Create.PerformClick())
         Assert.Contains("Reset RS-485 Bus DataBase", Answer("Click [OK] to Proceed", "OK"))
+        Assert.True(WaitFor(Function() f.ToolStripStatusLabel8.Text <> ""))
         Assert.True(WaitIdle(f))
         Return f
     End Function
