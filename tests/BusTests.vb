@@ -40,20 +40,6 @@ Public Class BusTests
         Return Run(Function() MelsaNia.My.MyProject.Forms.BusSettingsDialog)
     End Function
 
-    ' Clicks OK on the untitled message box (the device "not enabled" one) and returns its text.
-    Private Shared Function AnswerUntitled() As String
-        Dim box As Form = Nothing
-        Assert.True(WaitFor(Function()
-                                box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(w) w.Visible AndAlso w.GetType().Name = "MessageBoxForm")
-                                Return box IsNot Nothing
-                            End Function))
-        Return Run(Function()
-                       Dim text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
-                       box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
-                       Return text
-                   End Function)
-    End Function
-
     <Fact>
     Public Sub CreateRs485DbResetsTheBus()
         Dim f = OpenPort(rs485:=True)
@@ -132,7 +118,7 @@ Public Class BusTests
     Public Sub ChoosingADeviceNotEnabledIsRefusedAndAnEnabledOneIsSynchronised()
         Dim f = DefaultBus(OpenPort(rs485:=True))
         Post(Sub() f.ToolStripComboBox1.SelectedIndex = 1)
-        Assert.Contains("Currently selected device [#: 2] is not enabled", AnswerUntitled())
+        Assert.Contains("Currently selected device [#: 2] is not enabled", Answer("", "OK"))
         ' The current device stays device 1 (under Mono the list itself keeps showing the refused entry).
         Assert.True(WaitFor(Function() f.CurDevInd = 0 AndAlso f.strCurrentAddress = "11"))
         Assert.True(WaitIdle(f))
