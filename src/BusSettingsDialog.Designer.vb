@@ -25,13 +25,15 @@ Partial Class BusSettingsDialog
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
+        Me.cmdAdd = New System.Windows.Forms.Button()
+        Me.cmdRemove = New System.Windows.Forms.Button()
         CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'DataGridView1
         '
         Me.DataGridView1.AllowUserToAddRows = False
-        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.AllowUserToDeleteRows = True
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView1.Location = New System.Drawing.Point(12, 12)
         Me.DataGridView1.Name = "DataGridView1"
@@ -57,12 +59,32 @@ Partial Class BusSettingsDialog
         Me.cmdCancel.Text = "Cancel"
         Me.cmdCancel.UseVisualStyleBackColor = True
         '
+        'cmdAdd
+        '
+        Me.cmdAdd.Location = New System.Drawing.Point(12, 275)
+        Me.cmdAdd.Name = "cmdAdd"
+        Me.cmdAdd.Size = New System.Drawing.Size(75, 23)
+        Me.cmdAdd.TabIndex = 3
+        Me.cmdAdd.Text = "Add"
+        Me.cmdAdd.UseVisualStyleBackColor = True
+        '
+        'cmdRemove
+        '
+        Me.cmdRemove.Location = New System.Drawing.Point(93, 275)
+        Me.cmdRemove.Name = "cmdRemove"
+        Me.cmdRemove.Size = New System.Drawing.Size(75, 23)
+        Me.cmdRemove.TabIndex = 4
+        Me.cmdRemove.Text = "Remove"
+        Me.cmdRemove.UseVisualStyleBackColor = True
+        '
         'BusSettingsDialog
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(484, 310)
+        Me.Controls.Add(Me.cmdRemove)
+        Me.Controls.Add(Me.cmdAdd)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.DataGridView1)
@@ -80,5 +102,7 @@ Partial Class BusSettingsDialog
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents cmdAdd As System.Windows.Forms.Button
+    Friend WithEvents cmdRemove As System.Windows.Forms.Button
 
 End Class

@@ -33,6 +33,23 @@ Public Class BusSettingsDialog
         DataGridView1.Columns("Active").HeaderText = "Active (1/0)"
     End Sub
 
+    ' A device added gets the next device number and is on the bus; the user gives its address
+    ' and name. Rows index allGiDevices and the per-device arrays, which hold devices 1 to 64.
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles cmdAdd.Click
+        Dim table As DataTable = CType(DataGridView1.DataSource, DataTable)
+        If table.Rows.Count >= UBound(ComPorts.allGiDevices) Then
+            MsgBox("The bus holds at most " & UBound(ComPorts.allGiDevices) & " devices.", MsgBoxStyle.Exclamation, "RS-485 Devices")
+            Return
+        End If
+        table.Rows.Add(table.Rows.Count + 1, DBNull.Value, "", "1")
+        DataGridView1.CurrentCell = DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells("Address")
+        DataGridView1.Focus()
+    End Sub
+
+    Private Sub cmdRemove_Click(sender As Object, e As EventArgs) Handles cmdRemove.Click
+        If DataGridView1.CurrentRow IsNot Nothing Then CType(DataGridView1.CurrentRow.DataBoundItem, DataRowView).Delete()
+    End Sub
+
     ' Only the Address column (Integer) can refuse a value.
     Private Sub DataGridView1_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
         MsgBox("The address must be a number.", MsgBoxStyle.Exclamation, "RS-485 Address")
@@ -43,7 +60,11 @@ Public Class BusSettingsDialog
         Dim table As DataTable = CType(DataGridView1.DataSource, DataTable)
         Dim addresses As New List(Of Integer)
         For Each row As DataRow In table.Rows
-            If IsDBNull(row("Address")) OrElse CInt(row("Address")) < 0 Then
+            ' A line of the bus table is "device,address,name,active".
+            If row("Name").ToString.Contains(",") Then
+                MsgBox("The name of device " & row("Device").ToString & " must not hold a comma.", MsgBoxStyle.Exclamation, "RS-485 Name")
+                Return
+            ElseIf IsDBNull(row("Address")) OrElse CInt(row("Address")) < 0 Then
                 MsgBox("Device " & row("Device").ToString & " needs an address of 0 or more.", MsgBoxStyle.Exclamation, "RS-485 Address")
                 Return
             ElseIf addresses.Contains(CInt(row("Address"))) Then
@@ -62,10 +83,12 @@ Public Class BusSettingsDialog
     ''' window as at start: PresentOnBus, addresses, "Total Devices: n/m" and the address list.
     ''' </summary>
     Friend Sub SaveBusTable(table As DataTable)
-        My.Settings.RS485Bus.Clear()
+        ' A new collection: one changed in place is saved empty under Mono.
+        Dim lines As New Specialized.StringCollection
         For Each row As DataRow In table.Select("Address >= 0", "Address ASC")
-            My.Settings.RS485Bus.Add(My.Settings.RS485Bus.Count + 1 & "," & row("Address").ToString & "," & row("Name").ToString & "," & row("Active").ToString)
+            lines.Add(lines.Count + 1 & "," & row("Address").ToString & "," & row("Name").ToString & "," & row("Active").ToString)
         Next
+        My.Settings.RS485Bus = lines
         With MainForm
             .RS485BusTable = GetBusTable()
             ActiveDeviceNumber = 0

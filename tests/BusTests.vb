@@ -54,30 +54,57 @@ Public Class BusTests
         Dim dlg = OpenBusDialog(f)
         Run(Sub()
                 Dim rows = CType(dlg.DataGridView1.DataSource, DataTable).Rows
-                rows(0)("Address") = 15
-                rows(1)("Active") = "1"
-                rows(2)("Name") = "Boiler"
+                Dim first = rows(0), second = rows(1), third = rows(2)
+                dlg.cmdAdd.PerformClick()
+                rows(4)("Address") = 16
+                rows(4)("Name") = "Pump"
+                dlg.DataGridView1.CurrentCell = dlg.DataGridView1.Rows(3).Cells(0)
+                dlg.cmdRemove.PerformClick()
+                first("Address") = 15
+                second("Active") = "1"
+                third("Name") = "Boiler"
                 dlg.cmdOK.PerformClick()
             End Sub)
         Assert.True(WaitFor(Function() Not dlg.Visible))
         Assert.True(WaitIdle(f))
-        AssertBus(f, {"1,12,ELMENIA #2,1", "2,13,Boiler,0", "3,14,ELMENIA #4,0", "4,15,ELMENIA #1,1"})
+        Dim lines = {"1,12,ELMENIA #2,1", "2,13,Boiler,0", "3,15,ELMENIA #1,1", "4,16,Pump,1"}
+        AssertBus(f, lines)
+        ' What File > Exit saves is what the next start reads.
+        Run(Sub()
+                MelsaNia.My.MySettings.Default.Save()
+                MelsaNia.My.MySettings.Default.Reload()
+            End Sub)
+        Assert.Equal(lines, BusLines())
         DefaultBus(f)
     End Sub
 
     <Fact>
-    Public Sub BusDialogRefusesAnAddressGivenTwice()
+    Public Sub BusDialogRefusesACommaInANameAnAddressGivenTwiceAndA65thDevice()
         Dim f As MainForm = Nothing
         Dim dlg = OpenBusDialog(f)
+        Dim rows = Run(Function() CType(dlg.DataGridView1.DataSource, DataTable).Rows)
         Post(Sub()
-                 CType(dlg.DataGridView1.DataSource, DataTable).Rows(3)("Address") = 12
+                 rows(1)("Name") = "Pump, east"
+                 dlg.cmdOK.PerformClick()
+             End Sub)
+        Assert.Contains("name of device 2 must not hold a comma", Answer("RS-485 Name", "OK"))
+        Post(Sub()
+                 rows(1)("Name") = "Pump east"
+                 rows(3)("Address") = 12
                  dlg.cmdOK.PerformClick()
              End Sub)
         Assert.Contains("Address 12 is given twice", Answer("RS-485 Address", "OK"))
+        Post(Sub()
+                 For i = 5 To 65
+                     dlg.cmdAdd.PerformClick()
+                 Next
+             End Sub)
+        Assert.Contains("at most 64 devices", Answer("RS-485 Devices", "OK"))
+        Assert.Equal(64, Run(Function() rows.Count))
         Assert.True(Run(Function() dlg.Visible))
         Run(Sub() dlg.cmdCancel.PerformClick())
         Assert.True(WaitFor(Function() Not dlg.Visible))
-        Assert.Equal("4,14,ELMENIA #4,0", BusLines()(3))
+        Assert.Equal({"2,12,ELMENIA #2,0", "4,14,ELMENIA #4,0"}, {BusLines()(1), BusLines()(3)})
     End Sub
 
     <Fact>
