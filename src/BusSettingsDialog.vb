@@ -97,6 +97,10 @@ Public Class BusSettingsDialog
                 ComPorts.allGiDevices(i).RS845Address = .RS485BusTable.Rows(i)("Address").ToString
                 If ComPorts.allGiDevices(i).PresentOnBus Then ActiveDeviceNumber += 1
             Next
+            ' A device removed is off the bus (synchronising looks at all records).
+            For i = .RS485BusTable.Rows.Count To UBound(ComPorts.allGiDevices)
+                ComPorts.allGiDevices(i).PresentOnBus = False
+            Next
             .ToolStripStatusLabel8.Text = "Total Devices: " & .RS485BusTable.Rows.Count & "/" & ActiveDeviceNumber
             .ToolStripComboBox1.Items.Clear()
             .DisplayDeviceAddresses()

@@ -22,13 +22,14 @@ Public Class BusTests
         Return Run(Function() MelsaNia.My.MySettings.Default.RS485Bus.Cast(Of String)().ToArray())
     End Function
 
-    ' The saved lines, the address list, "Total Devices" and PresentOnBus all show the table given.
+    ' The saved lines, the address list, "Total Devices" and PresentOnBus all show the table given
+    ' (no device past it is on the bus).
     Private Shared Sub AssertBus(f As MainForm, lines As String())
         Dim fields = lines.Select(Function(l) l.Split(","c)).ToArray()
         Assert.Equal(lines, BusLines())
         Assert.Equal(fields.Select(Function(x) x(1)).ToArray(), Run(Function() f.ToolStripComboBox1.Items.Cast(Of String)().ToArray()))
         Assert.Equal("Total Devices: " & lines.Length & "/" & fields.Count(Function(x) x(3) = "1"), Run(Function() f.ToolStripStatusLabel8.Text))
-        Assert.Equal(fields.Select(Function(x) x(3) = "1").ToArray(), Run(Function() ComPorts.allGiDevices.Take(lines.Length).Select(Function(d) d.PresentOnBus).ToArray()))
+        Assert.Equal(fields.Select(Function(x) x(3) = "1").Concat(Enumerable.Repeat(False, 65 - lines.Length)).ToArray(), Run(Function() ComPorts.allGiDevices.Select(Function(d) d.PresentOnBus).ToArray()))
     End Sub
 
     ' Opens Properties > RS485 Bus Config. (toolbar button 5) on the default bus.
@@ -53,21 +54,25 @@ Public Class BusTests
         Dim f As MainForm = Nothing
         Dim dlg = OpenBusDialog(f)
         Run(Sub()
+                ' device 4 was on the bus
+                ComPorts.allGiDevices(3).PresentOnBus = True
                 Dim rows = CType(dlg.DataGridView1.DataSource, DataTable).Rows
-                Dim first = rows(0), second = rows(1), third = rows(2)
+                Dim first = rows(0), second = rows(1)
                 dlg.cmdAdd.PerformClick()
                 rows(4)("Address") = 16
                 rows(4)("Name") = "Pump"
-                dlg.DataGridView1.CurrentCell = dlg.DataGridView1.Rows(3).Cells(0)
-                dlg.cmdRemove.PerformClick()
+                For Each device In {3, 2}
+                    dlg.DataGridView1.CurrentCell = dlg.DataGridView1.Rows(device).Cells(0)
+                    dlg.cmdRemove.PerformClick()
+                Next
                 first("Address") = 15
                 second("Active") = "1"
-                third("Name") = "Boiler"
+                second("Name") = "Boiler"
                 dlg.cmdOK.PerformClick()
             End Sub)
         Assert.True(WaitFor(Function() Not dlg.Visible))
         Assert.True(WaitIdle(f))
-        Dim lines = {"1,12,ELMENIA #2,1", "2,13,Boiler,0", "3,15,ELMENIA #1,1", "4,16,Pump,1"}
+        Dim lines = {"1,12,Boiler,1", "2,15,ELMENIA #1,1", "3,16,Pump,1"}
         AssertBus(f, lines)
         ' What File > Exit saves is what the next start reads.
         Run(Sub()
