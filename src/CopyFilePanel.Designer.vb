@@ -180,6 +180,7 @@ Partial Class CopyFilePanel
         Me.lblSerialNumber.Size = New System.Drawing.Size(49, 15)
         Me.lblSerialNumber.TabIndex = 11
         Me.lblSerialNumber.Text = "**********"
+        Me.lblSerialNumber.UseCompatibleTextRendering = True
         '
         'lblModelNumber
         '
@@ -191,6 +192,7 @@ Partial Class CopyFilePanel
         Me.lblModelNumber.Size = New System.Drawing.Size(49, 15)
         Me.lblModelNumber.TabIndex = 12
         Me.lblModelNumber.Text = "**********"
+        Me.lblModelNumber.UseCompatibleTextRendering = True
         '
         'lblTagNumber
         '
@@ -202,6 +204,7 @@ Partial Class CopyFilePanel
         Me.lblTagNumber.Size = New System.Drawing.Size(49, 15)
         Me.lblTagNumber.TabIndex = 13
         Me.lblTagNumber.Text = "**********"
+        Me.lblTagNumber.UseCompatibleTextRendering = True
         '
         'lblFlowingFluid
         '
@@ -213,6 +216,7 @@ Partial Class CopyFilePanel
         Me.lblFlowingFluid.Size = New System.Drawing.Size(49, 15)
         Me.lblFlowingFluid.TabIndex = 14
         Me.lblFlowingFluid.Text = "**********"
+        Me.lblFlowingFluid.UseCompatibleTextRendering = True
         '
         'lblDeviceFunction
         '
@@ -224,6 +228,7 @@ Partial Class CopyFilePanel
         Me.lblDeviceFunction.Size = New System.Drawing.Size(49, 15)
         Me.lblDeviceFunction.TabIndex = 15
         Me.lblDeviceFunction.Text = "**********"
+        Me.lblDeviceFunction.UseCompatibleTextRendering = True
         '
         'lblMeterFullScale
         '
@@ -235,6 +240,7 @@ Partial Class CopyFilePanel
         Me.lblMeterFullScale.Size = New System.Drawing.Size(49, 15)
         Me.lblMeterFullScale.TabIndex = 16
         Me.lblMeterFullScale.Text = "**********"
+        Me.lblMeterFullScale.UseCompatibleTextRendering = True
         '
         'lblTPOption
         '
@@ -246,6 +252,7 @@ Partial Class CopyFilePanel
         Me.lblTPOption.Size = New System.Drawing.Size(49, 15)
         Me.lblTPOption.TabIndex = 17
         Me.lblTPOption.Text = "**********"
+        Me.lblTPOption.UseCompatibleTextRendering = True
         '
         'Label8
         '
@@ -292,6 +299,7 @@ Partial Class CopyFilePanel
         Me.lblFlowLinearizer.Size = New System.Drawing.Size(49, 15)
         Me.lblFlowLinearizer.TabIndex = 22
         Me.lblFlowLinearizer.Text = "**********"
+        Me.lblFlowLinearizer.UseCompatibleTextRendering = True
         '
         'Label12
         '
@@ -312,6 +320,7 @@ Partial Class CopyFilePanel
         Me.lblRTD_Option.Size = New System.Drawing.Size(49, 15)
         Me.lblRTD_Option.TabIndex = 24
         Me.lblRTD_Option.Text = "**********"
+        Me.lblRTD_Option.UseCompatibleTextRendering = True
         '
         'CopyFilePanel
         '

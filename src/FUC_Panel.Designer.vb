@@ -59,6 +59,7 @@ Partial Class FUC_Panel
         '
         'btnReset
         '
+        Me.btnReset.AutoSize = True
         Me.btnReset.Location = New System.Drawing.Point(85, 52)
         Me.btnReset.Name = "btnReset"
         Me.btnReset.Size = New System.Drawing.Size(61, 21)
@@ -68,6 +69,7 @@ Partial Class FUC_Panel
         '
         'btnRead
         '
+        Me.btnRead.AutoSize = True
         Me.btnRead.Location = New System.Drawing.Point(6, 52)
         Me.btnRead.Name = "btnRead"
         Me.btnRead.Size = New System.Drawing.Size(61, 21)

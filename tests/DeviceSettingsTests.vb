@@ -180,6 +180,7 @@ Public Class DeviceSettingsTests
         WithPanel(Of CopyFilePanel)("General Info",
             Sub(p, f)
                 Assert.Equal("EL14001212 ELM-TRB-06 37.854118", Run(Function() String.Join(" ", p.lblSerialNumber.Text, p.lblModelNumber.Text, p.lblMeterFullScale.Text)))
+                Assert.All({p.lblSerialNumber, p.lblModelNumber, p.lblTagNumber, p.lblMeterFullScale, p.lblFlowingFluid, p.lblDeviceFunction, p.lblFlowLinearizer, p.lblRTD_Option, p.lblTPOption}, Sub(l) Assert.True(ShowsText(l), l.Name))
                 Apply(f, Sub()
                              p.lblSerialNumber.Text = "" : p.lblMeterFullScale.Text = ""
                              p.ResetValuesButton.PerformClick()
@@ -253,6 +254,7 @@ Public Class DeviceSettingsTests
         WithPanel(Of FUC_Panel)("General Settings",
             Sub(p, f)
                 Assert.Equal("50 TAG-001", Run(Function() p.NumericUpDown1.Value & " " & p.txtUserTagName.Text))
+                Assert.True(ShowsText(p.btnRead) AndAlso ShowsText(p.btnReset))
                 Assert.True(Val(Run(Function() p.lblMaintTimer.Text)) > 123)
                 Apply(f, Sub()
                              p.NumericUpDown1.Value = 60 : p.txtUserTagName.Text = "TAG-012"

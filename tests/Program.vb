@@ -11,6 +11,8 @@ Friend Module Program
     Private Sub EnsureStarted()
         If host IsNot Nothing Then Return
         Dim t As New Thread(Sub()
+                                ' as the program's Main does with My.Application's UseCompatibleTextRendering
+                                Application.SetCompatibleTextRenderingDefault(False)
                                 host = New Control()
                                 host.CreateControl()
                                 hostReady.Set()
@@ -77,6 +79,21 @@ Friend Module Program
                        Dim f = MelsaNia.My.MyProject.Forms.MainForm
                        If Not f.Visible Then f.Show()
                        Return f
+                   End Function)
+    End Function
+
+    ''' <summary>True when c, drawn as on screen, shows text: a dark pixel well inside its border.</summary>
+    Friend Function ShowsText(c As Control) As Boolean
+        Return Run(Function()
+                       Using b As New System.Drawing.Bitmap(c.Width, c.Height)
+                           c.DrawToBitmap(b, New System.Drawing.Rectangle(0, 0, c.Width, c.Height))
+                           For x = 2 To c.Width - 3
+                               For y = 2 To c.Height - 3
+                                   If b.GetPixel(x, y).GetBrightness() < 0.4 Then Return True
+                               Next
+                           Next
+                       End Using
+                       Return False
                    End Function)
     End Function
 
