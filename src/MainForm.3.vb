@@ -468,10 +468,12 @@ Partial Public Class MainForm
             DisplayStatus("COM port(s) found.", Color.Black)
 
             MyPortSettingsDialog.DisplayComPorts()
-            'Set the saved parameters (all port connectivity parameters)
-            MyPortSettingsDialog.SelectComPort(UserPort1.SavedPortName)
-            MyPortSettingsDialog.SelectBitRate(UserPort1.SavedBitRate)
-            MyPortSettingsDialog.SelectHandshaking(UserPort1.SavedHandshake)
+            ' As at a start with a port: all saved parameters go into the dialog and the port, the
+            ' port being the one the dialog shows, and the dialog keeps them to detect changes.
+            UsePreferencesToSelectParameters()
+            UserPort1.SelectedPort.PortName = CStr(MyPortSettingsDialog.cmbPort.SelectedItem)
+            MyPortSettingsDialog.SavePortParameters()
+            MyPortSettingsDialog.SaveControlParameters()
 
             SetPortParameters(UserPort1.SavedPortName, UserPort1.SavedBitRate, UserPort1.SavedHandshake, UserPort1.SavedInterface, UserPort1.SavedTxRxMonitor)
 

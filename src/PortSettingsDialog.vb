@@ -75,12 +75,15 @@ Public Class PortSettingsDialog
     ''' temperature alarm, diagnostic events (the order MainForm.UpdatePI_Mask reads them in).
     ''' </summary>
     Friend Function GetPIlogMask() As Integer
-        Dim boxes() As CheckBox = {CheckBox2, CheckBox3, CheckBox8, CheckBox5, CheckBox6, CheckBox4, CheckBox7}
         Dim mask As Integer = 0
-        For i As Integer = 0 To boxes.Length - 1
-            If boxes(i).Checked Then mask = mask Or (1 << i)
+        For i As Integer = 0 To PIlogBoxes.Length - 1
+            If PIlogBoxes(i).Checked Then mask = mask Or (1 << i)
         Next
         Return mask
+    End Function
+
+    Private Function PIlogBoxes() As CheckBox()
+        Return {CheckBox2, CheckBox3, CheckBox8, CheckBox5, CheckBox6, CheckBox4, CheckBox7}
     End Function
 
     Private Function PortSettingsText() As String
@@ -103,7 +106,22 @@ Public Class PortSettingsDialog
         oldControlSettings = ControlSettingsText()
     End Sub
 
+    ''' <summary>
+    ''' True when the box holds a whole number from 1 to max (a timer's interval); otherwise says so,
+    ''' naming the field, and puts the focus on the box.
+    ''' </summary>
+    Private Function IntervalInRange(ByVal box As TextBox, ByVal field As Label, ByVal max As Integer) As Boolean
+        Dim value As Integer
+        If Integer.TryParse(box.Text, value) AndAlso value >= 1 AndAlso value <= max Then Return True
+        MsgBox(field.Text.TrimEnd(":"c) & " Value is out of the range [1-" & max & "]: " & box.Text & vbCrLf & "Please correct the value and try again!", MsgBoxStyle.Exclamation, "Interval")
+        box.Focus()
+        Return False
+    End Function
+
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        ' The log sample interval is in seconds, so its timer takes it times 1000.
+        If Not (IntervalInRange(txtSampleInterval, Label6, Integer.MaxValue) AndAlso IntervalInRange(txtTxTimeInterval, Label7, Integer.MaxValue) AndAlso
+                IntervalInRange(txtLogSampleInterval, Label8, Integer.MaxValue \ 1000) AndAlso IntervalInRange(txtRxTimeOut, Label9, Integer.MaxValue)) Then Return
         If cmbPort.SelectedIndex > -1 Then
             ParameterChanged = PortSettingsText() <> oldPortSettings
             ControlParameterChanged = ControlSettingsText() <> oldControlSettings
@@ -111,6 +129,33 @@ Public Class PortSettingsDialog
             RaiseEvent UserInterfaceControlSettings(chkErrorRep.Checked, CInt(numErrEventLimit.Value), CInt(Val(txtSampleInterval.Text)), CInt(Val(txtLogSampleInterval.Text)), CInt(Val(txtRxTimeOut.Text)), GetPIlogMask(), CInt(Val(txtTxTimeInterval.Text)))
             RaiseEvent UserInterfaceData("DisplayCurrentSettings", "", Color.Black)
         End If
+        DialogResult = DialogResult.OK
+    End Sub
+
+    ''' <summary>
+    ''' Cancel (Esc, the close box) puts back the settings kept at the last OK or at start, so that
+    ''' the dialog holds the settings in force (MainForm saves the dialog's values at exit).
+    ''' </summary>
+    Private Sub PortSettingsDialog_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult = DialogResult.OK OrElse oldPortSettings = "" OrElse oldControlSettings = "" Then Return
+        Dim p() As String = oldPortSettings.Split("|"c)
+        Dim c() As String = oldControlSettings.Split("|"c)
+        SelectComPort(p(0))
+        SelectBitRate(CInt(p(1)))
+        SelectHandshaking(CType([Enum].Parse(GetType(Handshake), p(2)), Handshake))
+        cmbInterfaceType.SelectedItem = p(3)
+        chkMonitor.Checked = CBool(p(4))
+        chkOpenComPortOnStartup.Checked = CBool(p(5))
+        chkErrorRep.Checked = CBool(c(0))
+        numErrEventLimit.Value = CDec(c(1))
+        txtSampleInterval.Text = c(2)
+        txtLogSampleInterval.Text = c(3)
+        txtRxTimeOut.Text = c(4)
+        For i As Integer = 0 To PIlogBoxes.Length - 1
+            PIlogBoxes(i).Checked = (CInt(c(5)) And (1 << i)) <> 0
+        Next
+        txtTxTimeInterval.Text = c(6)
+        CheckBox1.Checked = CBool(c(7))
     End Sub
 
 End Class

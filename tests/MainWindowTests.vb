@@ -30,14 +30,56 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub PortFoundLaterIsReported()
+    Public Sub PortSettingsRefuseAnIntervalOutOfRangeAndCancelKeepsTheSettingsInForce()
+        Dim f = OpenPort(rs485:=False)
+        Dim dlg = f.MyPortSettingsDialog
+        Dim shown As Func(Of String) = Function() String.Join(" ", dlg.cmbInterfaceType.Text, dlg.txtSampleInterval.Text, dlg.txtRxTimeOut.Text, dlg.GetPIlogMask())
+        Dim inForce = Run(shown)
+        Post(Sub() f.mnuProperties_PortSettings1.PerformClick())
+        Assert.True(WaitFor(Function() dlg.cmdOK.CanSelect))
+        Post(Sub()
+                 dlg.txtRxTimeOut.Text = ""
+                 dlg.cmdOK.PerformClick()
+             End Sub)
+        Assert.Contains("Rx time-out [ms] Value is out of the range [1-2147483647]: ", Answer("Interval", "OK"))
+        Post(Sub()
+                 dlg.txtRxTimeOut.Text = "1500"
+                 dlg.txtSampleInterval.Text = "abc"
+                 dlg.SelectInterfaceType(True)
+                 dlg.CheckBox2.Checked = False
+                 dlg.cmdOK.PerformClick()
+             End Sub)
+        Assert.Contains("PV sample interval [ms] Value is out of the range [1-2147483647]: abc", Answer("Interval", "OK"))
+        Assert.True(Run(Function() dlg.Visible))
+        Run(Sub() dlg.cmdCancel.PerformClick())
+        Assert.True(WaitFor(Function() Not dlg.Visible))
+        Assert.Equal(inForce, Run(shown))
+        Assert.True(Run(Function() f.RS232))
+    End Sub
+
+    <Fact>
+    Public Sub PortFoundLaterIsOpenedAndAnswers()
         Dim f = Program.Main()
         Run(Sub()
-                ' as at a start with no port: the dialog has not been confirmed yet
+                ' as at a start with no port: the port has its default name, the dialog no port
+                ' and no intervals, and it has not been confirmed yet
+                If f.UserPort1.SelectedPort.IsOpen Then f.mnuCommands_OpenOrClosePort1.PerformClick()
+                f.UserPort1.SelectedPort.PortName = "COM1"
+                f.MyPortSettingsDialog.oldPortName = ""
+                f.MyPortSettingsDialog.txtRxTimeOut.Text = ""
                 f.MyPortSettingsDialog.ParameterChanged = False
                 f.tmrLookForPortChanges.Start()
             End Sub)
         Assert.True(WaitFor(Function() f.rtbStatus.Text = "COM port(s) found." AndAlso Not f.tmrLookForPortChanges.Enabled))
+        Assert.Equal(CStr(MelsaNia.My.MySettings.Default.RxTimeOut), Run(Function() f.MyPortSettingsDialog.txtRxTimeOut.Text))
+        Run(Sub()
+                f.mnuCommands_OpenOrClosePort1.PerformClick()
+                f.UserPort1.ReadyToTransmit = True
+                f.ReadFlowToolStripMenuItem.PerformClick()
+            End Sub)
+        Assert.True(Run(Function() f.UserPort1.SelectedPort.IsOpen AndAlso f.UserPort1.SelectedPort.PortName = PortName))
+        ' "25.0..." on RS-232, "!11,25.0..." on RS-485
+        Assert.True(WaitFor(Function() Val(f.lblRs.Text.Split(","c).Last()) > 24 AndAlso Val(f.lblRs.Text.Split(","c).Last()) < 26))
     End Sub
 
     <Fact>
