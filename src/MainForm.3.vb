@@ -474,6 +474,7 @@ Partial Public Class MainForm
             UserPort1.SelectedPort.PortName = CStr(MyPortSettingsDialog.cmbPort.SelectedItem)
             MyPortSettingsDialog.SavePortParameters()
             MyPortSettingsDialog.SaveControlParameters()
+            grbTRmonitor.Visible = MyPortSettingsDialog.chkMonitor.Checked
 
             SetPortParameters(UserPort1.SavedPortName, UserPort1.SavedBitRate, UserPort1.SavedHandshake, UserPort1.SavedInterface, UserPort1.SavedTxRxMonitor)
 
