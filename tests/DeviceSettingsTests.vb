@@ -8,6 +8,12 @@ Public Class DeviceSettingsTests
 
     Private Shared ReadOnly Dialog As Func(Of MeterSettingsDialog) = Function() MelsaNia.My.MyProject.Forms.MeterSettingsDialog
 
+    ' The panels draw their text as in the program, whose Main selects GDI text rendering
+    ' (My.Application's UseCompatibleTextRendering).
+    Public Sub New()
+        Application.SetCompatibleTextRenderingDefault(False)
+    End Sub
+
     ''' <summary>
     ''' Opens Device Settings with the menu item, shows the panel of node (a new instance, so its
     ''' Load reads the meter), waits for the replies, runs body and closes the dialog with Cancel.

@@ -71,7 +71,7 @@ Public Class MainWindowTests
                 f.tmrLookForPortChanges.Start()
             End Sub)
         Assert.True(WaitFor(Function() f.rtbStatus.Text = "COM port(s) found." AndAlso Not f.tmrLookForPortChanges.Enabled))
-        Assert.Equal(CStr(MelsaNia.My.MySettings.Default.RxTimeOut), Run(Function() f.MyPortSettingsDialog.txtRxTimeOut.Text))
+        Assert.Equal(Run(Function() CStr(f.savedRxTimeOut)), Run(Function() f.MyPortSettingsDialog.txtRxTimeOut.Text))
         Run(Sub()
                 f.mnuCommands_OpenOrClosePort1.PerformClick()
                 f.UserPort1.ReadyToTransmit = True

@@ -11,8 +11,6 @@ Friend Module Program
     Private Sub EnsureStarted()
         If host IsNot Nothing Then Return
         Dim t As New Thread(Sub()
-                                ' as the program's Main does with My.Application's UseCompatibleTextRendering
-                                Application.SetCompatibleTextRenderingDefault(False)
                                 host = New Control()
                                 host.CreateControl()
                                 hostReady.Set()
