@@ -75,9 +75,10 @@ Public Class PortSettingsDialog
     ''' temperature alarm, diagnostic events (the order MainForm.UpdatePI_Mask reads them in).
     ''' </summary>
     Friend Function GetPIlogMask() As Integer
+        Dim boxes() As CheckBox = PIlogBoxes()
         Dim mask As Integer = 0
-        For i As Integer = 0 To PIlogBoxes.Length - 1
-            If PIlogBoxes(i).Checked Then mask = mask Or (1 << i)
+        For i As Integer = 0 To boxes.Length - 1
+            If boxes(i).Checked Then mask = mask Or (1 << i)
         Next
         Return mask
     End Function
@@ -151,8 +152,9 @@ Public Class PortSettingsDialog
         txtSampleInterval.Text = c(2)
         txtLogSampleInterval.Text = c(3)
         txtRxTimeOut.Text = c(4)
-        For i As Integer = 0 To PIlogBoxes.Length - 1
-            PIlogBoxes(i).Checked = (CInt(c(5)) And (1 << i)) <> 0
+        Dim boxes() As CheckBox = PIlogBoxes()
+        For i As Integer = 0 To boxes.Length - 1
+            boxes(i).Checked = (CInt(c(5)) And (1 << i)) <> 0
         Next
         txtTxTimeInterval.Text = c(6)
         CheckBox1.Checked = CBool(c(7))

@@ -80,7 +80,7 @@ Friend Module Program
                    End Function)
     End Function
 
-    ''' <summary>True when c, drawn as on screen, shows text: a dark pixel well inside its border.</summary>
+    ''' <summary>True when c, drawn as on screen, shows text: a dark pixel inside its border.</summary>
     Friend Function ShowsText(c As Control) As Boolean
         Return Run(Function()
                        Using b As New System.Drawing.Bitmap(c.Width, c.Height)
