@@ -320,6 +320,7 @@ Partial Public Class ComPorts
         If argCount = totalArgs Then
             answer = True
         End If
+        Return answer
     End Function
 #End Region
 
@@ -589,6 +590,7 @@ Partial Public Class ComPorts
         If argCount = totalArgs Then
             answer = True
         End If
+        Return answer
     End Function
 #End Region
 
@@ -702,6 +704,7 @@ Partial Public Class ComPorts
             Return answer
         End If
         If argCount = totalArgs Then answer = True
+        Return answer
     End Function
 #End Region
 

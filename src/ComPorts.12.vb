@@ -94,6 +94,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -180,6 +181,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -265,6 +267,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -360,6 +363,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -438,6 +442,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -517,6 +522,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -777,6 +783,7 @@ Partial Public Class ComPorts
         If intReceiveCharCount = intNumReplyData Then
             MsgOK = True
         End If
+        Return MsgOK
 
     End Function
 
@@ -1079,6 +1086,7 @@ Partial Public Class ComPorts
         If intRecCharCount = intNumReplyData Then
             MsgOKreply1 = True
         End If
+        Return MsgOKreply1
 
     End Function
 

@@ -284,6 +284,7 @@ Partial Public Class ComPorts
         If vFieldCount = vRequiredFields Then
             vMsgStatus = True
         End If
+        Return vMsgStatus
 
     End Function
 
@@ -528,6 +529,7 @@ Partial Public Class ComPorts
         If vFieldCount = vRequiredFields Then
             vMsgStatus = True
         End If
+        Return vMsgStatus
 
     End Function
 
@@ -621,6 +623,10 @@ Partial Public Class ComPorts
             Case Else
         End Select
 
+        If vFieldCount = 1 Then
+            vMsgStatus = True
+        End If
+        Return vMsgStatus
     End Function
 
 
@@ -770,6 +776,7 @@ Partial Public Class ComPorts
         If vFieldCount = vRequiredFields Then
             vMsgStatus = True
         End If
+        Return vMsgStatus
 
     End Function
 
@@ -858,6 +865,7 @@ Partial Public Class ComPorts
         If vFieldCount = vRequiredFields Then
             vMsgStatus = True
         End If
+        Return vMsgStatus
 
     End Function
 
@@ -948,6 +956,7 @@ Partial Public Class ComPorts
         If vFieldCount = vRequiredFields Then
             vMsgStatus = True
         End If
+        Return vMsgStatus
 
     End Function
 

@@ -305,6 +305,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                 End If
         End Select 'Case myCommandInfo.Arguments(0)
         If Cnt = ExpectCnt Then NoErr = True
+        Return NoErr
     End Function
 
     ''' <summary>
@@ -486,6 +487,7 @@ Partial Public Class ComPorts 'Declare Partial Class
 
         End Select ' Case myCommandInfo.Arguments(0)
         If Cnt = ExpectCnt Then NoErr = True
+        Return NoErr
     End Function
 
     ''' <summary>

@@ -271,6 +271,7 @@ Partial Public Class ComPorts
         If idx = intLen Then
             returnVal = True
         End If
+        Return returnVal
 
     End Function
 
@@ -523,6 +524,7 @@ Partial Public Class ComPorts
             returnVal = True 'All expected data have been reccived
 
         End If
+        Return returnVal
 
     End Function
 
@@ -593,6 +595,7 @@ Partial Public Class ComPorts
         If (fieldCount = idx) Then
             returnVal = True
         End If
+        Return returnVal
 
     End Function
 #End Region
@@ -714,6 +717,7 @@ Partial Public Class ComPorts
         If (fieldCount = idx) Then
             returnVal = True
         End If
+        Return returnVal
 
     End Function
 

@@ -498,6 +498,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     If x = Highcount Then
       RetVal = True
     End If
+    Return RetVal
   End Function
 
   ''' <summary>
@@ -531,6 +532,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     If x = Highcount Then
       RetVal = True
     End If
+    Return RetVal
   End Function
 #End Region 'Process Message Section
 
