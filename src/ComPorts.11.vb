@@ -665,6 +665,8 @@ Partial Public Class ComPorts
                                 End If
                             End If
 
+                            argCount += 1
+
                             ' The fourth field is everything after the third comma, so extra
                             ' commas stay in it. It is shown on the panel but not stored in
                             ' allGiDevices.

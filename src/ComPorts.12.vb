@@ -831,7 +831,7 @@ Partial Public Class ComPorts
 
 
                 ' Expected Reply Format for Kfactor Setting K < KI[1000]ms,1.0<CR><LF> >
-                intNumReplyData = 3
+                intNumReplyData = 1
 
                 'Get the first character of Reply will be the command (K) and the second character is the 
                 ' Kfactor Mode (I.e. D,I, or U
@@ -914,7 +914,7 @@ Partial Public Class ComPorts
                     End Select
 
                     ' The count goes up once per "s" reply, whatever the mode or argument count.
-                    ' It is compared at the end with intNumReplyData, which is 3 here.
+                    ' It is compared at the end with intNumReplyData, which is 1 here.
                     intRecCharCount = intRecCharCount + 1 'this is for the K legacy/mode command - example K:1
                 Else
                     Console.WriteLine("Command is not: K")
@@ -939,6 +939,7 @@ Partial Public Class ComPorts
                         If Reply = "KD" Then
 
                             allGiDevices(MainForm.CurDevInd).KfactorMode = "D"
+                            intRecCharCount += 1
 
                             ' Since this second command can not return the current values like Dt and Press
                             ' Settings are similar to STD_KFD since the Reply is only 2 ASCII characters
@@ -1058,6 +1059,7 @@ Partial Public Class ComPorts
                                         allGiDevices(MainForm.CurDevInd).KfactorMode = "U"
 
                                         allGiDevices(MainForm.CurDevInd).KFUserDefindVal = strReply2
+                                        intRecCharCount += 1
 
                                     Else
                                         ' Else of if Len(strReply2) > 0, 

@@ -90,6 +90,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                     Return NoErr
                 End If
             Case "m"
+                ExpectCnt = 1
                 ' With one argument this is a query, and the returned mask is shown on the SEM
                 ' panel. Otherwise the reply is only parsed and checked.
                 If myCommandInfo.NumOfArg = 1 Then
@@ -472,6 +473,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                                     Next
                                 End If
                             End If
+                            Cnt = Cnt + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return NoErr
