@@ -874,10 +874,9 @@ Partial Public Class ComPorts
                                     sLine1 = Mid(Reply, intIndexofDelimiter + 1)
                                     intIndexofDelimiter = InStr(sLine1, "]")
                                     Kfacmin = Mid(sLine1, 1, intIndexofDelimiter - 1)
-                                    ' Taken from Reply, not from sLine1, so it holds everything
-                                    ' after "KI[". For "KI[1000]ms,1.0" it is "1000]ms,1.0", and
-                                    ' that whole text goes into KFInternalIndexValue.
-                                    Kfacmax = Mid$(Reply, 4)
+                                    ' The K factor is the text after the comma that follows the
+                                    ' unit, "1.0" for "KI[1000]ms,1.0".
+                                    Kfacmax = Mid$(sLine1, InStr(sLine1, ",") + 1)
                                     allGiDevices(MainForm.CurDevInd).KfactorMode = strReply2
                                     allGiDevices(MainForm.CurDevInd).KFInternalIndex = Kfacmin
                                     allGiDevices(MainForm.CurDevInd).KFInternalIndexName = Mid(sLine1, intIndexofDelimiter + 1)
