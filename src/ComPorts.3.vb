@@ -215,24 +215,24 @@ Partial Public Class ComPorts
                         End If
                     Case "37"
                         If Len(Reply) > 0 Then
-                            ' "M" is the default, and it also stays "M" when FindDirectoriesPanel
-                            ' is closed. Only 1, 60 and 3600 seconds are recognised; for example,
-                            ' 3600 selects "Hour" and stores "H". Any other value keeps "Minute".
+                            ' "M" is the default. Only 1, 60 and 3600 seconds are recognised; for
+                            ' example, 3600 selects "Hour" and stores "H". Any other value keeps
+                            ' "Minute". The panel is set only when FindDirectoriesPanel is open.
                             allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "M"
-                            If myform6Null = False Then
+                            Label1 = "Minute"
+                            timeValue = Val(Reply)
+                            If timeValue = 1 Then
+                                Label1 = "Second"
+                                allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "S"
+                            ElseIf timeValue = 60 Then
                                 Label1 = "Minute"
-                                timeValue = Val(Reply)
-                                If timeValue = 1 Then
-                                    Label1 = "Second"
-                                    allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "S"
-                                ElseIf timeValue = 60 Then
-                                    Label1 = "Minute"
-                                    allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "M"
-                                ElseIf timeValue = 3600 Then
-                                    Label1 = "Hour"
-                                    allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "H"
-                                End If
+                                allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "M"
+                            ElseIf timeValue = 3600 Then
+                                Label1 = "Hour"
+                                allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "H"
+                            End If
 
+                            If myform6Null = False Then
                                 FindDirectoriesPanel.GetInstance.cmbTimeBase.SelectedItem = Label1
                             End If
                         Else

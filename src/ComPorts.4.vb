@@ -502,12 +502,12 @@ Partial Public Class ComPorts
                             ' The index check below applies in every mode, not only during a
                             ' forced all-PI read.
                             If Not MainForm.SyncAllActive And Not MainForm.RunAllPIupdateActive Then
-                                allGiDevices(MainForm.CurDevInd).VolFlowUnits = Microsoft.VisualBasic.Mid(Reply, 2)
-                                MainForm.ToolStripStatusLabel13.Text = "EU:" & Microsoft.VisualBasic.Mid(Reply, 2)    'new for EU
+                                allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
+                                MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                             End If
                             If MainForm.CurDevIndexTmp = MainForm.AllPI_EU_Index Then
-                                allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = Microsoft.VisualBasic.Mid(Reply, 2)
-                                MainForm.ToolStripStatusLabel13.Text = "EU:" & Microsoft.VisualBasic.Mid(Reply, 2)
+                                allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = ELMENIAReply
+                                MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply
                             End If
                         End If
                     End If

@@ -27,6 +27,24 @@ Public Class SerialTests
     End Sub
 
     <Fact>
+    Public Sub UnitAndTimeBaseRepliesAreStoredAsTheMeterSendsThem()
+        Dim f = OpenPort(rs485:=True)
+        Run(Sub()
+                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS845Address = "11"}
+                f.strCurrentAddress = "11"
+                f.CurDevInd = 0
+                ' a unit with a further argument is answered "U:L/min"; the time base is read
+                ' while the Measuring Units panel is closed
+                ComPorts.SendComandToTxQueue("u,L/min,1")
+                ComPorts.SendComandToTxQueue("mw,37,3600")
+                ComPorts.SendComandToTxQueue("mr,37")
+                ComPorts.SendComandToTxQueue("mw,37,60")
+            End Sub)
+        Assert.True(WaitIdle(f))
+        Assert.Equal("L/min EU:L/min H", Run(Function() ComPorts.allGiDevices(0).VolFlowUnits & " " & f.ToolStripStatusLabel13.Text & " " & ComPorts.allGiDevices(0).UDUnitTimeBase))
+    End Sub
+
+    <Fact>
     Public Sub ReadFlowOnRs232ShowsTheReply()
         Dim f = OpenPort(rs485:=False)
         Run(Sub() f.ReadFlowToolStripMenuItem.PerformClick())
