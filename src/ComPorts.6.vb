@@ -40,7 +40,7 @@ Partial Public Class ComPorts
                 ' high limit, delay and latch code. Example: "TAS:E,10,50,5,3" stores mode E,
                 ' limits 10 and 50, delay 5, and sets both latch flags.
                 If myCommandInfo.NumOfArg = 1 Then  '2.0.0.1
-                    requiredCount = 3
+                    requiredCount = 4
                     Pos = InStr(Reply, Delimiter)
                     If (Pos > 0) Then
                         Value = Left(Reply, Pos - 1)
@@ -211,6 +211,7 @@ Partial Public Class ComPorts
                             If Len(TempStr) > 0 Then
                                 If (Val(TempStr) >= 0 And Val(TempStr) < 4) Then
                                     allGiDevices(MainForm.CurDevInd).TempAlarmLatchCode = TempStr
+                                    tmpCntr = tmpCntr + 1
                                 Else
                                     System.Console.WriteLine("Command TA,B has invalid argument")
                                     Return RetVal
@@ -227,6 +228,7 @@ Partial Public Class ComPorts
                         System.Console.WriteLine("Delimiter ':' is missing for TA,B")
                         Return RetVal
                     End If
+                    If (tmpCntr = requiredCount) Then RetVal = True
                 End If  '2.0.0.1
             Case "a"
                 If myCommandInfo.NumOfArg = 2 Then  '2.0.0.1
@@ -242,6 +244,7 @@ Partial Public Class ComPorts
                             If Len(TempStr) > 0 Then
                                 If (Val(TempStr) >= 0) Then
                                     allGiDevices(MainForm.CurDevInd).TempAlarmDelay = TempStr
+                                    tmpCntr = tmpCntr + 1
                                 End If
                             Else
                                 System.Console.WriteLine("Argument#1 is missing for TA,A")
@@ -255,6 +258,7 @@ Partial Public Class ComPorts
                         System.Console.WriteLine("Delimiter ':' is missing for TA,A")
                         Return RetVal
                     End If
+                    If (tmpCntr = requiredCount) Then RetVal = True
                 End If  '2.0.0.1
             Case "E", "D"
                 ' During an all-devices update the reply belongs to the device at
@@ -293,6 +297,7 @@ Partial Public Class ComPorts
                                         MainForm.ToolStripStatusLabel19.Text = "TA:" & allGiDevices(MainForm.CurDevInd).TempAlarmMode
                                     End If
                                 End If
+                                tmpCntr = tmpCntr + 1
                                 ' Row 0 of the grid mirrors the reply separately from the branch
                                 ' above, so during an update both can be written.
                                 If (MainForm.RunPIupdateActive = True) Then
@@ -318,6 +323,7 @@ Partial Public Class ComPorts
                         System.Console.WriteLine("Delimiter ':' is missing")
                         Return RetVal
                     End If
+                    If (tmpCntr = requiredCount) Then RetVal = True
                 End If  '2.0.0.1
             Case "h", "l"
                 If myCommandInfo.NumOfArg = 2 Then  '2.0.0.1
@@ -331,10 +337,12 @@ Partial Public Class ComPorts
                         If (Value = "TAH") Then
                             If Len(TempStr) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).HighTempAlarmLimit = TempStr
+                                tmpCntr = tmpCntr + 1
                             End If
                         ElseIf (Value = "TAL") Then
                             If Len(TempStr) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).LowTempAlarmLimit = TempStr
+                                tmpCntr = tmpCntr + 1
                             End If
                         Else
                             System.Console.WriteLine("Command is not: TA,H or TA,L")
@@ -344,6 +352,7 @@ Partial Public Class ComPorts
                         System.Console.WriteLine("Delimiter ':' forTA,H or TA,L is missing")
                         Return RetVal
                     End If
+                    If (tmpCntr = requiredCount) Then RetVal = True
                 Else
                     System.Console.WriteLine("Wrong number of arguments")
                     Return RetVal
@@ -361,6 +370,7 @@ Partial Public Class ComPorts
                             If (Len(TempStr) > 0) Then
                                 If ((TempStr = "N") Or (TempStr = "L") Or TempStr = "H") Then
                                     allPiDevices(MainForm.CurDevInd).TempAlarmReading = TempStr
+                                    tmpCntr = tmpCntr + 1
                                     If (bTAL = False) Then
                                         ' When the alarm is disabled the label shows "D" greyed
                                         ' out, whatever the reading. Otherwise L or H is
@@ -396,6 +406,7 @@ Partial Public Class ComPorts
                         System.Console.WriteLine("Delimiter ':' is missing")
                         Return RetVal
                     End If
+                    If (tmpCntr = requiredCount) Then RetVal = True
                 Else
                     System.Console.WriteLine("TA,R command must have one argument")
                     Return RetVal
