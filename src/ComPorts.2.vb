@@ -309,6 +309,7 @@ Partial Public Class ComPorts
                         If (Len(tmpStr) > 0) Then
                             FSStr = tmpStr
                             allGiDevices(MainForm.CurDevInd).TOutputType = FSStr
+                            cmdCnt = cmdCnt + 1
 
                             If (MainForm.RunAllPIupdateActive = False) Then
                                 If MainForm.SyncAllActive = False Then

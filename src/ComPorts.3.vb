@@ -450,6 +450,7 @@ Partial Public Class ComPorts
             If N2_RollBack = "N" Then
                 N_Argument = Microsoft.VisualBasic.Mid$(Reply, CommaIndex + 1)
                 If Len(N_Argument) > 0 Then
+                    LValue = LValue + 1
                     If HW_RS485Find.SearchAddress_Active Then
                         ' The first = assigns and the rest compare. During an address search, only
                         ' D or E counts as a found device.
