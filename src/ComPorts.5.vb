@@ -27,7 +27,7 @@ Partial Public Class ComPorts
         Dim CommandComplete As Boolean = False
         Delimiter = ":"
         Dim panelClosed As Boolean = False
-        ' This is captured once at entry. Most panel updates below are skipped when no panel
+        ' This is captured once at entry. The panel updates below are skipped when no panel
         ' instance exists.
         panelClosed = FlowAlarmPanel.panelInstance Is Nothing
         ' Arguments(0) is the sub-command of the request that produced this reply, so the reply is
@@ -363,8 +363,8 @@ Partial Public Class ComPorts
 
                             If Microsoft.VisualBasic.Len(Str) > 0 Then 'alarm mode
 
-                                FlowAlarmPanel.GetInstance.lblAlarmStatus.Text = Str
                                 If panelClosed = False Then
+                                    FlowAlarmPanel.GetInstance.lblAlarmStatus.Text = Str
                                     If Str = "D" Then
                                         FlowAlarmPanel.GetInstance.lblAlarmStatus.Text = "D"
                                         FlowAlarmPanel.GetInstance.lblAlarmStatus.BackColor = Color.WhiteSmoke
