@@ -49,15 +49,20 @@ Partial Public Class ComPorts
                         posL = InStr(D_sURL, delimiter)
                         If posL > 0 Then
                             Temp = Microsoft.VisualBasic.Left(D_sURL, posL - 1)
-                            ' The text is stored before it is converted, so a value that makes
-                            ' CInt throw is still kept in the record.
+                            ' The text is stored before it is converted, so a value that is not
+                            ' hexadecimal is still kept in the record.
                             allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Temp
 
                             errorMessage = Temp
                             Temp = "&H" & errorMessage
                             ' CInt on "&H" plus the field reads it as hexadecimal. For example,
                             ' "3FF" gives 1023 (bits 0 to 9 set) and "0A" gives 10 (bits 1 and 3).
-                            ' Any character that is not a hex digit makes CInt throw.
+                            ' A field with a character that is not a hex digit is logged and the
+                            ' reply is not parsed further.
+                            If Not IsNumeric(Temp) Then
+                                Console.WriteLine("Argument#1 is not hexadecimal for 'D' command")
+                                Return parseError
+                            End If
                             ELMENIAReply = CInt(Temp)
 
                             If Not openForm_Flag Then
