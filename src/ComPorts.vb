@@ -223,6 +223,8 @@ Partial Public Class ComPorts
                 'Close the port if it's open.
                 If portToClose.IsOpen Then
                     portToClose.Close()
+                    RemoveHandler portToClose.DataReceived, SerialDataReceivedEventHandler1
+                    RemoveHandler portToClose.ErrorReceived, SerialErrorReceivedEventHandler1
                     If portToClose Is SelectedPort Then MonoRxPoll.Stop()
                     RaiseEvent UserInterfaceData("DisplayCurrentSettings", "", Color.Black)
                 End If
