@@ -49,15 +49,20 @@ Partial Public Class ComPorts
                         posL = InStr(D_sURL, delimiter)
                         If posL > 0 Then
                             Temp = Microsoft.VisualBasic.Left(D_sURL, posL - 1)
-                            ' The text is stored before it is converted, so a value that makes
-                            ' CInt throw is still kept in the record.
+                            ' The text is stored before it is converted, so a value that is not
+                            ' hexadecimal is still kept in the record.
                             allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Temp
 
                             errorMessage = Temp
                             Temp = "&H" & errorMessage
                             ' CInt on "&H" plus the field reads it as hexadecimal. For example,
                             ' "3FF" gives 1023 (bits 0 to 9 set) and "0A" gives 10 (bits 1 and 3).
-                            ' Any character that is not a hex digit makes CInt throw.
+                            ' A field with a character that is not a hex digit is logged and the
+                            ' reply is not parsed further.
+                            If Not IsNumeric(Temp) Then
+                                Console.WriteLine("Argument#1 is not hexadecimal for 'D' command")
+                                Return parseError
+                            End If
                             ELMENIAReply = CInt(Temp)
 
                             If Not openForm_Flag Then
@@ -502,12 +507,12 @@ Partial Public Class ComPorts
                             ' The index check below applies in every mode, not only during a
                             ' forced all-PI read.
                             If Not MainForm.SyncAllActive And Not MainForm.RunAllPIupdateActive Then
-                                allGiDevices(MainForm.CurDevInd).VolFlowUnits = Microsoft.VisualBasic.Mid(Reply, 2)
-                                MainForm.ToolStripStatusLabel13.Text = "EU:" & Microsoft.VisualBasic.Mid(Reply, 2)    'new for EU
+                                allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
+                                MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                             End If
                             If MainForm.CurDevIndexTmp = MainForm.AllPI_EU_Index Then
-                                allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = Microsoft.VisualBasic.Mid(Reply, 2)
-                                MainForm.ToolStripStatusLabel13.Text = "EU:" & Microsoft.VisualBasic.Mid(Reply, 2)
+                                allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = ELMENIAReply
+                                MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply
                             End If
                         End If
                     End If
