@@ -21,7 +21,7 @@ Partial Public Class ComPorts
             Select Case .Arguments(0)
                 Case "s"
                     If .NumOfArg = 1 Then
-                        N = 5
+                        N = 3
                         ' The reply to the query form looks like "PAS:R,10,20". This stores mode
                         ' "E", low limit "10" and high limit "20".
                         x = InStr(Reply, Delimiter)
@@ -63,6 +63,7 @@ Partial Public Class ComPorts
                                         If Len(Rest) > 0 Then
                                             allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Rest
                                             If Not isPresAlmNull Then PresAlarmPanel.GetInstance.txtAlarmHPL.Text = Rest
+                                            Count = Count + 1
                                         Else
                                             Console.WriteLine("Argument#3 is missing")
                                             Return Status
@@ -95,6 +96,7 @@ Partial Public Class ComPorts
                             Rest = Mid(Reply, 3)
                             If Len(Rest) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).PresAlarmMode = Rest
+                                Count = Count + 1
                                 ' The main window indicator changes only while the PI update runs
                                 ' and no sync is active. Any value other than "D" is shown green
                                 ' as "E".
@@ -117,12 +119,14 @@ Partial Public Class ComPorts
                             Console.WriteLine("Command is not: PA,E or PA,D")
                             Return Status
                         End If
+                        If Count = N Then Status = True
                     End If
                 Case "h", "l"
                     If .NumOfArg = 2 Then
                         N = 1
                         ' The first three characters, "PAH" or "PAL", pick which limit is stored.
                         Device = Left(Reply, 3)
+                        x = InStr(Reply, Delimiter)
                         Rest = Mid(Reply, x + 1)
                         If Device = "PAH" Then
                             allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Rest
@@ -132,6 +136,8 @@ Partial Public Class ComPorts
                             Console.WriteLine("Command is not: PA,H or PA,L")
                             Return Status
                         End If
+                        Count = Count + 1
+                        If Count = N Then Status = True
                     Else
                         Console.WriteLine("Wrong number of arguments")
                         Return Status
@@ -144,6 +150,7 @@ Partial Public Class ComPorts
                             ' storing anything or logging.
                             If Reply = "N" Or Reply = "L" Or Reply = "H" Or Reply = "D" Then
                                 allPiDevices(MainForm.CurDevInd).PressAlarmReading = Reply
+                                Count = Count + 1
                                 If Not isPresAlmNull Then
                                     ' In disabled mode the label shows "D" whatever the reading
                                     ' is. When enabled, any reading other than "N" is highlighted
@@ -167,6 +174,7 @@ Partial Public Class ComPorts
                             Console.WriteLine("Delimiter ':' is missing")
                             Return Status
                         End If
+                        If Count = N Then Status = True
                     End If
             End Select
         End With

@@ -34,6 +34,18 @@ Public Class SerialTests
     End Sub
 
     <Fact>
+    Public Sub PressureAlarmLimitSetStoresTheValueOfTheReply()
+        Dim f = OpenPort(rs485:=False)
+        Run(Sub()
+                f.CurDevInd = 0
+                ComPorts.SendComandToTxQueue("pa,h,80")
+                ComPorts.SendComandToTxQueue("pa,l,5")
+            End Sub)
+        Assert.True(WaitIdle(f))
+        Assert.Equal("80.0 5.0", Run(Function() ComPorts.allGiDevices(0).HighPresAlarmLimit & " " & ComPorts.allGiDevices(0).LowPresAlarmLimit))
+    End Sub
+
+    <Fact>
     Public Sub AddressNobodyAnswersCountsACommunicationError()
         Dim f = OpenPort(rs485:=True)
         Run(Sub()
