@@ -39,7 +39,9 @@ Partial Public Class ComPorts
     Friend Function Process_MT_Message(ByVal Reply As String) As Boolean
         Dim i As Integer
         Dim Indexer As Integer
-        Dim TotalArgs As Integer
+        ' -1 until a branch accepts the request, so a wrong argument count or an unknown
+        ' sub-command returns False.
+        Dim TotalArgs As Integer = -1
         Dim TmpHold As String
         Dim CommandOk As Boolean = False
         ' The "r", "l" and "f" branches split on this initial ":" value. Only the "s" branch
@@ -130,6 +132,7 @@ Partial Public Class ComPorts
                                         allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(TmpHold)
                                     End If
                                     If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
+                                    Indexer = Indexer + 1
                                     TmpHold = Mid(Reply, (i + 1))
                                     ' The third field is all text after the second comma. Val
                                     ' takes the leading number, so "300" gives 300, and text with
