@@ -91,6 +91,7 @@ Partial Public Class ComPorts
                                         ' which always parses with '.'.
                                         Total2Panel.GetInstance.txtAlarmHFL.Text = allGiDevices(MainForm.CurDevInd).StartTotal2atFlow
                                     End If
+                                    ActualFieldCounter += 1
                                     ' The third field is everything after the second comma, so any
                                     ' further commas stay inside it. Val then stops at the first
                                     ' comma.
@@ -452,8 +453,8 @@ Partial Public Class ComPorts
                                             allGiDevices(MainForm.CurDevInd).POActiveTime = DataField
                                             If PanelIsNull = False Then
                                                 PulseOutput.GetInstance.txtAlarmLFL.Text = DataField
-                                                ActualFieldCounter += 1
                                             End If
+                                            ActualFieldCounter += 1
 
                                         Else
                                             Console.WriteLine("Fourth argument is missing")
@@ -497,8 +498,8 @@ Partial Public Class ComPorts
                                     ' The queue value is only shown on the panel and is not stored
                                     ' in the device record.
                                     PulseOutput.GetInstance.lblPoutQueue.Text = DataStr
-                                    ActualFieldCounter += 1
                                 End If
+                                ActualFieldCounter += 1
                             Else
                                 Console.WriteLine("Data Field is missing")
                                 Return RetVal
