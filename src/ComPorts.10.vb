@@ -235,7 +235,7 @@ Partial Public Class ComPorts
                                 End If
                                 If Not PWM_DSP_Panel_Closed Then
                                     If Val(Reply_Type) <= 99 And Val(Reply_Type) >= 1 Then
-                                        PWM_DSP_Panel.GetInstance.numNRF_SN.Value = CDec(Val(Reply_Type))
+                                        PWM_DSP_Panel.GetInstance.numNRF_TL.Value = CDec(Val(Reply_Type))
                                     Else
                                         Console.WriteLine("Value of NRF_Time Limit out of range.")
                                         Return Process_NR_Message
@@ -264,7 +264,7 @@ Partial Public Class ComPorts
                                     End If
                                     If Not PWM_DSP_Panel_Closed Then
                                         If Val(Reply_Type) <= 32 And Val(Reply_Type) > 0 Then
-                                            PWM_DSP_Panel.GetInstance.numNRF_TL.Value = CDec(Val(Reply_Type))
+                                            PWM_DSP_Panel.GetInstance.numNRF_SN.Value = CDec(Val(Reply_Type))
                                         Else
                                             Console.WriteLine("Value of NRF_Number of Samples out of range.")
                                             Return Process_NR_Message

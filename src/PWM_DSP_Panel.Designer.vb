@@ -43,22 +43,22 @@ Partial Class PWM_DSP_Panel
         '
         'numNRF_SN
         '
-        Me.numNRF_SN.Location = New System.Drawing.Point(20, 30)
-        Me.numNRF_SN.Maximum = New Decimal(New Integer() {99, 0, 0, 0})
+        Me.numNRF_SN.Location = New System.Drawing.Point(20, 65)
+        Me.numNRF_SN.Maximum = New Decimal(New Integer() {32, 0, 0, 0})
         Me.numNRF_SN.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.numNRF_SN.Name = "numNRF_SN"
         Me.numNRF_SN.Size = New System.Drawing.Size(60, 20)
-        Me.numNRF_SN.TabIndex = 0
+        Me.numNRF_SN.TabIndex = 1
         Me.numNRF_SN.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'numNRF_TL
         '
-        Me.numNRF_TL.Location = New System.Drawing.Point(20, 65)
-        Me.numNRF_TL.Maximum = New Decimal(New Integer() {32, 0, 0, 0})
+        Me.numNRF_TL.Location = New System.Drawing.Point(20, 30)
+        Me.numNRF_TL.Maximum = New Decimal(New Integer() {99, 0, 0, 0})
         Me.numNRF_TL.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.numNRF_TL.Name = "numNRF_TL"
         Me.numNRF_TL.Size = New System.Drawing.Size(60, 20)
-        Me.numNRF_TL.TabIndex = 1
+        Me.numNRF_TL.TabIndex = 0
         Me.numNRF_TL.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'PWM_DSP_Panel
