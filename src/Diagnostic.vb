@@ -138,12 +138,12 @@ Public Class Diagnostic
             Timer1.Start()
         Else
             Dim i As Integer
-            For i = 0 To 10
+            For i = 0 To 11
                 If ReadInd(i) Then
                     Select Case (i)
                         Case 0                             'read flow
                             SendComandToTxQueue("f")
-                        Case 1 To 10
+                        Case 1 To 11
                             ' Concatenation binds looser than subtraction, so slot i queues
                             ' "read," followed by i - 1; slot 3, for example, queues "read,2".
                             SendComandToTxQueue("read," & i - 1)
@@ -183,7 +183,7 @@ Public Class Diagnostic
         If (Not IsNumeric(Chr(KeyAscii))) And (Not (KeyAscii = 8)) Then
             If KeyAscii = 13 Then
                 ' This key filter admits no '.' or '-', so the text holds whole counts.
-                If (CInt(txtDAC1.Text) >= 0) And (CInt(txtDAC1.Text) < 4095) Then
+                If IsNumeric(txtDAC1.Text) AndAlso (Val(txtDAC1.Text) >= 0) And (Val(txtDAC1.Text) <= 4095) Then
                     SendComandToTxQueue("write,0," & txtDAC1.Text)
                 Else
                     MessageBox.Show("Flow Analog Output DAC[A] Value is out of the range [0-4095] counts: " & txtDAC1.Text & vbCrLf &
@@ -391,7 +391,7 @@ Public Class Diagnostic
         Dim KeyAscii As Integer = Asc(e.KeyChar)
         If (Not IsNumeric(Chr(KeyAscii))) And (Not (KeyAscii = 8)) Then
             If KeyAscii = 13 Then
-                If (CInt(txtDAC2Reg.Text) >= 0) And (CInt(txtDAC2Reg.Text) < 4095) Then
+                If IsNumeric(txtDAC2Reg.Text) AndAlso (Val(txtDAC2Reg.Text) >= 0) And (Val(txtDAC2Reg.Text) <= 4095) Then
                     SendComandToTxQueue("write,1," & txtDAC2Reg.Text)
                 Else
                     MessageBox.Show("Temperature Analog Output DAC[B] Value is out of the range [0-4095] counts: " & txtDAC2Reg.Text & vbCrLf &

@@ -193,6 +193,37 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub DiagnosticPollsTheTwelfthReadAndTakesDacCountsUpTo4095()
+        Dim f = Meter()
+        Dim dlg = Open(f.DiagnosticToolStripMenuItem, Function() MyProject.Forms.Diagnostic, warn:=False)
+        Dim sent As New Concurrent.ConcurrentQueue(Of String)
+        Dim record As ComPorts.UserInterfaceDataEventHandler = Sub(action, text, color) If action = "DisplayTransmitedDataInTr" Then sent.Enqueue(text)
+        AddHandler ComPorts.UserInterfaceData, record
+        Try
+            Run(Sub()
+                    Click(dlg.chkMask(11))
+                    dlg.CheckBox3.Checked = True
+                End Sub)
+            Assert.True(WaitFor(Function() sent.Contains("read,10")), "row 12 polled")
+            For Each box In {dlg.txtDAC1, dlg.txtDAC2Reg}
+                Run(Sub() box.Text = "")
+                Post(Sub() Key(box, ChrW(13)))
+                Message("out of the range [0-4095]")
+                Run(Sub() box.Text = "4095")
+                Post(Sub() Key(box, ChrW(13)))
+            Next
+            Assert.True(WaitFor(Function() sent.Contains("write,0,4095") AndAlso sent.Contains("write,1,4095")))
+        Finally
+            RemoveHandler ComPorts.UserInterfaceData, record
+            Run(Sub()
+                    dlg.Button2.PerformClick()
+                    dlg.Button1.PerformClick()
+                End Sub)
+        End Try
+        Assert.True(WaitIdle(f))
+    End Sub
+
+    <Fact>
     Public Sub EditMeterParametersSavesEachRowToItsOwnAddress()
         Dim f = Meter()
         Dim dlg = Open(f.EditConfigurationToolStripMenuItem, Function() MyProject.Forms.EditConfig)
