@@ -88,7 +88,7 @@ Public Class FindDirectoriesPanel
             ' The interval is sent only when it differs from the device value. Val of an empty box
             ' is 0, which fails the range check.
             If Val(txtUDKfactor.Text) <> Val(allGiDevices(MainForm.CurDevInd).PulseMeasurInterval) Then
-                If CheckLimits(CInt(Val(txtUDKfactor.Text))) Then
+                If CheckLimits(Val(txtUDKfactor.Text)) Then
                     tmpChStr = txtUDKfactor.Text
                     PWMparts = PWMparts + 1
 
@@ -122,18 +122,18 @@ Public Class FindDirectoriesPanel
                 PWMparts = PWMparts + 1
             End If
             ' The bar is shown only when at least one command was queued. Its Maximum is the
-            ' number of commands.
+            ' number of commands plus one, as Value starts at the Minimum of 1.
             If PWMparts > 0 Then
                 MainForm.ProgressBar1.Visible = True
                 MainForm.ProgressBar1.Minimum = 1
-                MainForm.ProgressBar1.Maximum = PWMparts
+                MainForm.ProgressBar1.Maximum = PWMparts + 1
                 MainForm.ProgressBar1.Value = 1
                 MainForm.ProgressBar1.Step = 1
             End If
 
         End Sub
 
-        Private Function CheckLimits(ByVal LowCutOff As Integer) As Boolean
+        Private Function CheckLimits(ByVal LowCutOff As Double) As Boolean
             CheckLimits = True
             ' Both bounds are inclusive, in milliseconds, so 500 and 60000 are accepted.
             If LowCutOff < 500 Or LowCutOff > 60000 Then

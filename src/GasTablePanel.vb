@@ -65,7 +65,7 @@ Partial Public Class GasTablePanel
     Private Sub txtLowFlowCutOff_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLowFlowCutOff.KeyPress
         Dim KeyAscii As Integer = Asc(e.KeyChar)
         ' The '.' key (46) is allowed here, and more than one dot can be typed. Val stops at the
-        ' second dot, so "1.2.3" reads as 1.2.
+        ' second dot, so "1.2.3" reads as 1.2; Execute refuses such text as not a number.
         If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 46 Then KeyAscii = 0
         If KeyAscii = 0 Then e.Handled = True
     End Sub
@@ -118,7 +118,7 @@ Partial Public Class GasTablePanel
         'LowFlowCutOff
         If Val(txtLowFlowCutOff.Text) <> Val(ComPorts.allGiDevices(MainForm.CurDevInd).LowFlowCutOff) Then
             ' The range is inclusive at both ends.
-            If Val(txtLowFlowCutOff.Text) >= 0.0 And Val(txtLowFlowCutOff.Text) <= 10.0 Then
+            If IsNumeric(txtLowFlowCutOff.Text) AndAlso Val(txtLowFlowCutOff.Text) >= 0.0 And Val(txtLowFlowCutOff.Text) <= 10.0 Then
                 ComPorts.SendComandToTxQueue("co," + txtLowFlowCutOff.Text)
                 currentCtrNum = currentCtrNum + 1
             Else
@@ -130,7 +130,7 @@ Partial Public Class GasTablePanel
 
         'F.D. At STD 
         If Val(txtFluidSTDdensity.Text) <> Val(ComPorts.allGiDevices(MainForm.CurDevInd).FD_at_STD) Then
-            If Val(txtFluidSTDdensity.Text) >= 0.0 And Val(txtFluidSTDdensity.Text) <= 1000.0 Then
+            If IsNumeric(txtFluidSTDdensity.Text) AndAlso Val(txtFluidSTDdensity.Text) >= 0.0 And Val(txtFluidSTDdensity.Text) <= 1000.0 Then
                 ComPorts.SendComandToTxQueue("fd," + txtFluidSTDdensity.Text)
                 currentCtrNum = currentCtrNum + 1
             Else
@@ -151,9 +151,10 @@ Partial Public Class GasTablePanel
         ' If nothing changed, the progress bar is left as it was.
         If currentCtrNum > 0 Then
             MainForm.ProgressBar1.Visible = True
-            ' A single queued write gives Minimum = Maximum = Value = 1.
+            ' One more than the count, as Value starts at the Minimum of 1: the bar is full once
+            ' every queued write has gone out.
             MainForm.ProgressBar1.Minimum = 1
-            MainForm.ProgressBar1.Maximum = currentCtrNum
+            MainForm.ProgressBar1.Maximum = currentCtrNum + 1
             MainForm.ProgressBar1.Value = 1
             MainForm.ProgressBar1.Step = 1
 

@@ -239,6 +239,19 @@ Public Class DeviceSettingsTests
     End Sub
 
     <Fact>
+    Public Sub CalibrationPanelRefusesACutOffOrDensityWithTwoDecimalPoints()
+        WithPanel(Of GasTablePanel)("Calibration Parameters",
+            Sub(p, f)
+                Run(Sub()
+                        p.txtLowFlowCutOff.Text = "1.2.3" : p.txtFluidSTDdensity.Text = "0.99.8"
+                    End Sub)
+                Dim text = Confirm(f, p.ExececuteMethodButton, "", "OK", "OK")
+                Assert.Contains("[0-10.0]: 1.2.3", text)
+                Assert.Contains("[0-1000.0]: 0.99.8", text)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OptOutputPanelSendsAUsersPick()
         WithPanel(Of OptOutPanel)("Opt. Output Assignment",
             Sub(p, f)
