@@ -443,10 +443,13 @@ Partial Public Class MainForm
                 CurDevIndexTmp = CurDevInd
 
                 AllDev = 0
-                CurDevInd = AllPIDevIndexes(AllDev)
-                strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                ' With no device answering the table stays empty and nothing is polled.
+                If TotalPIDev > 0 Then
+                    CurDevInd = AllPIDevIndexes(AllDev)
+                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
 
-                tmrAllPIRead.Start()
+                    tmrAllPIRead.Start()
+                End If
             End If
         End If
 
@@ -484,7 +487,8 @@ Partial Public Class MainForm
         For j = 0 To TotalPIDev - 1
 
             DevNum = AllPIDevIndexes(j)
-            ' A negative entry gets no row, and its row controls keep their old text.
+            ' A negative entry gets no row and no alarm log line, and its row controls keep their
+            ' old text.
             If DevNum >= 0 Then
 
                 DataRow = PITable.NewRow
@@ -507,6 +511,7 @@ Partial Public Class MainForm
                 TotalUnitNonst = GetTotalUnitsAllPI(DevNum)
                 DataRow.Item("Totalizer #1") = ComPorts.allPiDevices(DevNum).Total1Reading & " " & TotalUnitNonst
                 Totalizer(j).Text = ComPorts.allPiDevices(DevNum).Total1Reading & " " & TotalUnitNonst
+                DataRow.Item("Totalizer #2") = ComPorts.allPiDevices(DevNum).Total2Reading & " " & TotalUnitNonst
                 Totalizer2(j).Text = ComPorts.allPiDevices(DevNum).Total2Reading & " " & TotalUnitNonst
 
                 DataRow.Item("F Alarm") = ComPorts.allPiDevices(DevNum).FlowAlarmReading
@@ -540,7 +545,7 @@ Partial Public Class MainForm
                 PITable.Rows.Add(DataRow)
             End If
 
-            If AlarmLogFileOpened Then
+            If AlarmLogFileOpened AndAlso DevNum >= 0 Then
                 ' Alarm changes are logged only when the alarm log is open and AllPIallRead is
                 ' set.
                 If AllPIallRead Then

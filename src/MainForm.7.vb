@@ -176,8 +176,8 @@ Partial Public Class MainForm
             Tot1OnOff(k10).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             Tot1OnOff(k10).Margin = New Padding(0, 0, 0, 0)
 
-            ' Only mode "D" shows red "D". Any other value shows green "E".
-            If allGiDevices(j).Total1Mode = "D" Then
+            ' Only mode "D" shows red "D". Any other value, or no device, shows green "E".
+            If j >= 0 AndAlso allGiDevices(j).Total1Mode = "D" Then
                 Tot1OnOff(k10).BackColor = System.Drawing.Color.Red
                 Tot1OnOff(k10).Text = "D"
             Else
@@ -223,7 +223,7 @@ Partial Public Class MainForm
             Tot2OnOff(k12).Size = New Size(20, 20)
             Tot2OnOff(k12).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             Tot2OnOff(k12).Margin = New Padding(0, 0, 0, 0)
-            If allGiDevices(j).Total2Mode = "D" Then
+            If j >= 0 AndAlso allGiDevices(j).Total2Mode = "D" Then
                 Tot2OnOff(k12).BackColor = System.Drawing.Color.Red
                 Tot2OnOff(k12).Text = "D"
             Else
@@ -261,7 +261,7 @@ Partial Public Class MainForm
             AlmOnOff(k13).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             AlmOnOff(k13).Margin = New Padding(0, 0, 0, 0)
 
-            If allGiDevices(j).FlowAlarmMode = "D" Then
+            If j >= 0 AndAlso allGiDevices(j).FlowAlarmMode = "D" Then
                 AlmOnOff(k13).BackColor = System.Drawing.Color.Red
                 AlmOnOff(k13).Text = "D"
             Else
@@ -288,9 +288,6 @@ Partial Public Class MainForm
             cboEngUnit(k14).Size = New Size(65, 10)
             cboEngUnit(k14).DropDownStyle = ComboBoxStyle.DropDownList
 
-            ' The handler is attached before SelectedItem is assigned below, so setting the
-            ' initial unit already raises cboEngUnit_All_SelectedIndexChanged during layout.
-            AddHandler cboEngUnit(k14).SelectedIndexChanged, AddressOf cboEngUnit_All_SelectedIndexChanged
             cboEngUnit(k14).Margin = New Padding(2, 0, 0, 0)
             cboEngUnit(k14).TabIndex = k14 * 4 + 54
 
@@ -316,6 +313,9 @@ Partial Public Class MainForm
                     End If
                 End If
             End If
+            ' The handler is attached after the initial unit is selected, so only a user's pick
+            ' raises cboEngUnit_All_SelectedIndexChanged.
+            AddHandler cboEngUnit(k14).SelectedIndexChanged, AddressOf cboEngUnit_All_SelectedIndexChanged
 
             TableLayoutPanel1.Controls.Add(cboEngUnit(k14), 6, k14)
 
@@ -351,7 +351,7 @@ Partial Public Class MainForm
                 TAlmOnOff(k9).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                 TAlmOnOff(k9).Margin = New Padding(0, 0, 0, 0)
 
-                If allGiDevices(j).TempAlarmMode = "D" Then
+                If j >= 0 AndAlso allGiDevices(j).TempAlarmMode = "D" Then
                     TAlmOnOff(k9).BackColor = System.Drawing.Color.Red
                     TAlmOnOff(k9).Text = "D"
                 Else

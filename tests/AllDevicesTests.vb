@@ -53,6 +53,8 @@ Public Class AllDevicesTests
         Dim f = StartAll()
         Dim first = Run(Function() Enumerable.Range(0, 3).Select(Function(j) f.Totalizer(j).Text).ToArray())
         Assert.True(WaitFor(Function() Enumerable.Range(0, 3).All(Function(j) f.Totalizer(j).Text <> first(j) AndAlso f.FlowRate(j).Text.EndsWith(" L/min")), 20000))
+        ' the table the poll returns holds both totals of every row
+        Assert.True(WaitFor(Function() f.PITable.Rows.Count = 3 AndAlso Enumerable.Range(0, 3).All(Function(j) CStr(f.PITable.Rows(j)("Totalizer #2")).EndsWith(" L"))))
         StopAll(f)
     End Sub
 
@@ -99,6 +101,34 @@ Public Class AllDevicesTests
         Run(Sub() f.RunToolStripMenuItem.PerformClick())
         Assert.True(WaitIdle(f))
         Assert.Equal({"E", "E", "E"}, OnMeters(f, "mt,s", Function(d) d.Total1Mode))
+    End Sub
+
+    <Fact>
+    Public Sub RunPIUpdateAllWithNoMeterAnsweringShowsAnEmptyTable()
+        Dim f = OpenPort(rs485:=True)
+        Assert.True(WaitIdle(f))
+        PortSettings(f, Sub(dlg) dlg.chkErrorRep.Checked = True)
+        Try
+            Run(Sub()
+                    For i = 0 To 63
+                        ComPorts.allGiDevices(i).PresentOnBus = i = 0
+                    Next
+                    ComPorts.allGiDevices(0).RS845Address = "15"
+                    f.CurDevInd = 0
+                    f.RunPIUpdateAllToolStripMenuItem.PerformClick()
+                End Sub)
+            ' no meter at 15: "continue All Devices Synchronization?" Yes
+            Answer("Communication Error", "Yes", 30000)
+            Assert.True(WaitFor(Function() f.AllDevSynchronized AndAlso Not f.SyncAllActive))
+            Assert.Equal({0, 0}, Run(Function() {f.TotalPIDev, f.CurDevInd}))
+        Finally
+            Run(Sub()
+                    If f.RunAllPIupdateActive Then f.RunPIUpdateAllToolStripMenuItem.PerformClick()
+                    ComPorts.allGiDevices(0).RS845Address = "11"
+                End Sub)
+            Assert.True(WaitIdle(f))
+            PortSettings(f, Sub(dlg) dlg.chkErrorRep.Checked = False)
+        End Try
     End Sub
 
     <Fact>
