@@ -31,9 +31,9 @@ Partial Public Class MainForm
         TableLayoutPanel1.SuspendLayout()
         TableLayoutPanel1.Controls.Clear()
 
-        ' allGiDevices(CurDevInd) is indexed here and below without the CurDevInd >= 0 guard used
-        ' for the text fields.
-        If allGiDevices(CurDevInd).TPoption = "Y" Then
+        ' allGiDevices(CurDevInd) is indexed here and below behind the same CurDevInd >= 0 guard
+        ' as the text fields; with no device the row has no temperature columns.
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).TPoption = "Y" Then
             TableLayoutPanel1.ColumnCount = 9    'change #Col 
             TableLayoutPanel1.Size = New System.Drawing.Size(857, 25)
             TableLayoutPanel1.MaximumSize = New System.Drawing.Size(880, 325)
@@ -46,7 +46,7 @@ Partial Public Class MainForm
         TableLayoutPanel1.CellBorderStyle = TableLayoutPanelCellBorderStyle.OutsetDouble
         Refresh()
 
-        If allGiDevices(CurDevInd).TPoption = "Y" Then
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).TPoption = "Y" Then
             Label10.Visible = True
             Label11.Visible = True
             Label11.Location = New Drawing.Point(790, 13)
@@ -97,7 +97,7 @@ Partial Public Class MainForm
         TableLayoutPanel1.ColumnStyles.Add(colStyle)
 
         ' These are the two temperature columns, filled at indexes 7 and 8 below.
-        If allGiDevices(CurDevInd).TPoption = "Y" Then
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).TPoption = "Y" Then
             colStyle = New System.Windows.Forms.ColumnStyle
             colStyle.SizeType = SizeType.Absolute
             colStyle.Width = 50
@@ -169,7 +169,7 @@ Partial Public Class MainForm
         Tot1OnOff(0).Margin = New System.Windows.Forms.Padding(0, 0, 0, 0)
         ' Only "D" shows red "D". Any other mode value, blank included, shows green "E", and a
         ' click on it sends ",D".
-        If allGiDevices(CurDevInd).Total1Mode = "D" Then
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).Total1Mode = "D" Then
             Tot1OnOff(0).BackColor = Drawing.Color.Red
             Tot1OnOff(0).Text = "D"
         Else
@@ -206,7 +206,7 @@ Partial Public Class MainForm
         Tot2OnOff(0).Size = New System.Drawing.Size(20, 20)
         Tot2OnOff(0).TextAlign = Drawing.ContentAlignment.MiddleCenter
         Tot2OnOff(0).Margin = New System.Windows.Forms.Padding(0, 0, 0, 0)
-        If allGiDevices(CurDevInd).Total2Mode = "D" Then
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).Total2Mode = "D" Then
             Tot2OnOff(0).BackColor = Drawing.Color.Red
             Tot2OnOff(0).Text = "D"
         Else
@@ -235,7 +235,7 @@ Partial Public Class MainForm
         AlmOnOff(0).Size = New System.Drawing.Size(20, 20)
         AlmOnOff(0).TextAlign = Drawing.ContentAlignment.MiddleCenter
         AlmOnOff(0).Margin = New System.Windows.Forms.Padding(0, 0, 0, 0)
-        If allGiDevices(CurDevInd).FlowAlarmMode = "D" Then
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).FlowAlarmMode = "D" Then
             AlmOnOff(0).BackColor = Drawing.Color.Red
             AlmOnOff(0).Text = "D"
         Else
@@ -255,10 +255,6 @@ Partial Public Class MainForm
         cboEngUnit(0) = New ComboBox
         cboEngUnit(0).Size = New System.Drawing.Size(65, 10)
         cboEngUnit(0).DropDownStyle = ComboBoxStyle.DropDownList
-        ' The handler is attached before the selection below is set, so setting SelectedItem
-        ' raises SelectedIndexChanged during the build. A "User" match, or a stripped unit that
-        ' differs from VolFlowUnits, can queue a "u," command here.
-        AddHandler cboEngUnit(0).SelectedIndexChanged, AddressOf cboEngUnit_SelectedIndexChanged
         cboEngUnit(0).Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
         ' The combo box was created just above, so this list is always filled here.
         If cboEngUnit(0).Items.Count = 0 Then
@@ -269,7 +265,7 @@ Partial Public Class MainForm
                            "m3/min", "m3/hr", "f3/sec", "f3/min", "f3/hr", "Gl/sec", "Gl/Min", "Gal/hr", "g/sec", "g/min", _
                            "g/hr", "kg/sec", "kg/min", "kg/hr", "Lb/sec", "Lb/min", "Lb/hr", "t/sec", "t/min", "t/hr", _
                            "User"})
-            If Len(allGiDevices(CurDevInd).VolFlowUnits) > 0 Then
+            If CurDevInd >= 0 AndAlso Len(allGiDevices(CurDevInd).VolFlowUnits) > 0 Then
                 strTempWork = allGiDevices(CurDevInd).VolFlowUnits
                 ' All spaces are removed so the stored unit can match a list entry, e.g. "L / min"
                 ' becomes "L/min". If the result is not in the list, no item is selected and the
@@ -287,10 +283,13 @@ Partial Public Class MainForm
                 cboEngUnit(0).SelectedItem = "%"
             End If
         End If
+        ' The handler is attached after the selection above is set, so only a user's pick queues
+        ' a "u," command; a blank, spaced or "User" unit stored on the device sends nothing here.
+        AddHandler cboEngUnit(0).SelectedIndexChanged, AddressOf cboEngUnit_SelectedIndexChanged
         TableLayoutPanel1.Controls.Add(cboEngUnit(0), 6, 0)
 
         '=======================Temp
-        If allGiDevices(CurDevInd).TPoption = "Y" Then
+        If CurDevInd >= 0 AndAlso allGiDevices(CurDevInd).TPoption = "Y" Then
             TempReading(0) = New Label
             TempReading(0).Size = New System.Drawing.Size(49, 14)
             TempReading(0).TextAlign = Drawing.ContentAlignment.BottomLeft

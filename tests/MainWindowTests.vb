@@ -147,6 +147,34 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub RunPIUpdateCurrentSendsNoUnitTheUserDidNotPick()
+        Dim f = OpenPort(rs485:=True)
+        Run(Sub()
+                ComPorts.allGiDevices(0).PresentOnBus = True
+                f.strCurrentAddress = "11"
+                f.CurDevInd = 0
+                ComPorts.SendComandToTxQueue("u,User,2.5,M,N")
+            End Sub)
+        Assert.True(WaitIdle(f))
+        Dim sent As New Concurrent.ConcurrentQueue(Of String)
+        Dim record As ComPorts.UserInterfaceDataEventHandler = Sub(action, text, color) If action = "DisplayTransmitedDataInTr" Then sent.Enqueue(text)
+        AddHandler ComPorts.UserInterfaceData, record
+        Try
+            Run(Sub() f.RunPIUpdateCurrentToolStripMenuItem.PerformClick())
+            ' the poll's first "mt,r" follows the sync's one and the table build
+            Assert.True(WaitFor(Function() f.TableLayoutInitialized AndAlso f.cboEngUnit(0).Text = "User" AndAlso sent.Where(Function(t) t = "!11,mt,r").Count() > 1, 30000))
+        Finally
+            RemoveHandler ComPorts.UserInterfaceData, record
+            Run(Sub()
+                    f.RunPIUpdateCurrentToolStripMenuItem.PerformClick()
+                    ComPorts.SendComandToTxQueue("u,L/min")
+                End Sub)
+            Assert.True(WaitIdle(f))
+        End Try
+        Assert.DoesNotContain(sent, Function(t) t.Contains(",u,"))
+    End Sub
+
+    <Fact>
     Public Sub TerminalSendsWhatTheUserTypes()
         Dim f = OpenPort(rs485:=False)
         Run(Sub() f.mnu_Commands_OpenTerminal.PerformClick())
