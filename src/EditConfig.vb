@@ -397,9 +397,11 @@ Public Class EditConfig
 
 
     ''' <summary>
-    ''' Cancel writes nothing and only hides the form.
+    ''' Cancel writes nothing more: it stops a save under way (rows already sent stay written) and
+    ''' hides the form.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Timer1.Stop()
         MainForm.tmrTxQueue.Interval = 250
         ReadyToReadEE = False
         Me.DialogResult = DialogResult.Cancel

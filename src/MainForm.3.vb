@@ -538,7 +538,8 @@ Partial Public Class MainForm
         Loop
 
         datel = Len(Data)
-        For J = 1 To datel
+        ' From the end back, so a removal shifts only characters already looked at.
+        For J = datel To 1 Step -1
             DaChar = CChar(Mid$(Data, J, 1))
             DateAsc = Asc(DaChar)
             'Instructs the Statement to look at a list of Characters needing to be Filtered Out
