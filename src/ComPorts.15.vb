@@ -328,9 +328,9 @@ Partial Public Class ComPorts
         End If
 
         If Diagnostic.FormCompLoaded Then
-            If cmdArg < 10 Then
+            If cmdArg < 11 Then
                 ' Slot 0 of lblDescr holds the flow reply, so READ argument n goes into slot n +
-                ' 1. The check keeps the slot at 10 or below.
+                ' 1. The check keeps the slot at 11 or below, the last read row.
                 Diagnostic.lblDescr(cmdArg + 1).Text = Reply
             End If
         End If

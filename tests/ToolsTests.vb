@@ -204,7 +204,7 @@ Public Class ToolsTests
                     Click(dlg.chkMask(11))
                     dlg.CheckBox3.Checked = True
                 End Sub)
-            Assert.True(WaitFor(Function() sent.Contains("read,10")), "row 12 polled")
+            Assert.True(WaitFor(Function() sent.Contains("read,10") AndAlso dlg.lblDescr(11).Text = "PRS=0 counts"), "row 12 polled and shown")
             For Each box In {dlg.txtDAC1, dlg.txtDAC2Reg}
                 Run(Sub() box.Text = "")
                 Post(Sub() Key(box, ChrW(13)))
