@@ -83,16 +83,14 @@ Public Class AllDevicesTests
     <Fact>
     Public Sub GlobalCommandChangesEveryMeterOnce()
         Dim f = StartAll()
-        Dim sent As New Concurrent.ConcurrentQueue(Of String)
-        Dim record As ComPorts.UserInterfaceDataEventHandler = Sub(action, text, color) If action = "DisplayTransmitedDataInTr" Then sent.Enqueue(text)
-        AddHandler ComPorts.UserInterfaceData, record
+        Dim sent As New SentLines()
         Try
             ' Global > Main Totalizer > Disable, while the table runs.
             Run(Sub() f.StopToolStripMenuItem.PerformClick())
             Assert.True(WaitFor(Function() Enumerable.Range(0, 3).All(Function(j) f.Tot1OnOff(j).Text = "D")))
             StopAll(f)
         Finally
-            RemoveHandler ComPorts.UserInterfaceData, record
+            sent.Dispose()
         End Try
         ' Sent once, to address 00 (no meter answers it).
         Assert.Equal({"!00,mt,D"}, sent.Where(Function(t) t.EndsWith("mt,D")).ToArray())

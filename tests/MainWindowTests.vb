@@ -156,15 +156,13 @@ Public Class MainWindowTests
                 ComPorts.SendComandToTxQueue("u,User,2.5,M,N")
             End Sub)
         Assert.True(WaitIdle(f))
-        Dim sent As New Concurrent.ConcurrentQueue(Of String)
-        Dim record As ComPorts.UserInterfaceDataEventHandler = Sub(action, text, color) If action = "DisplayTransmitedDataInTr" Then sent.Enqueue(text)
-        AddHandler ComPorts.UserInterfaceData, record
+        Dim sent As New SentLines()
         Try
             Run(Sub() f.RunPIUpdateCurrentToolStripMenuItem.PerformClick())
             ' the poll's first "mt,r" follows the sync's one and the table build
             Assert.True(WaitFor(Function() f.TableLayoutInitialized AndAlso f.cboEngUnit(0).Text = "User" AndAlso sent.Where(Function(t) t = "!11,mt,r").Count() > 1, 30000))
         Finally
-            RemoveHandler ComPorts.UserInterfaceData, record
+            sent.Dispose()
             Run(Sub()
                     f.RunPIUpdateCurrentToolStripMenuItem.PerformClick()
                     ComPorts.SendComandToTxQueue("u,L/min")

@@ -154,3 +154,19 @@ Friend Module Line
         Return WaitFor(Function() MelsaNia.ComPorts.TxQueueTailIndex = 0 AndAlso f.UserPort1.ReadyToTransmit, ms)
     End Function
 End Module
+
+''' <summary>Each line the program writes to the meter, from its creation until Dispose.</summary>
+Friend Class SentLines
+    Inherits Concurrent.ConcurrentQueue(Of String)
+    Implements IDisposable
+
+    Private ReadOnly record As MelsaNia.ComPorts.UserInterfaceDataEventHandler = Sub(action, text, color) If action = "DisplayTransmitedDataInTr" Then Enqueue(text)
+
+    Friend Sub New()
+        AddHandler MelsaNia.ComPorts.UserInterfaceData, record
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveHandler MelsaNia.ComPorts.UserInterfaceData, record
+    End Sub
+End Class

@@ -196,9 +196,7 @@ Public Class ToolsTests
     Public Sub DiagnosticPollsTheTwelfthReadAndTakesDacCountsUpTo4095()
         Dim f = Meter()
         Dim dlg = Open(f.DiagnosticToolStripMenuItem, Function() MyProject.Forms.Diagnostic, warn:=False)
-        Dim sent As New Concurrent.ConcurrentQueue(Of String)
-        Dim record As ComPorts.UserInterfaceDataEventHandler = Sub(action, text, color) If action = "DisplayTransmitedDataInTr" Then sent.Enqueue(text)
-        AddHandler ComPorts.UserInterfaceData, record
+        Dim sent As New SentLines()
         Try
             Run(Sub()
                     Click(dlg.chkMask(11))
@@ -214,7 +212,7 @@ Public Class ToolsTests
             Next
             Assert.True(WaitFor(Function() sent.Contains("write,0,4095") AndAlso sent.Contains("write,1,4095")))
         Finally
-            RemoveHandler ComPorts.UserInterfaceData, record
+            sent.Dispose()
             Run(Sub()
                     dlg.Button2.PerformClick()
                     dlg.Button1.PerformClick()
