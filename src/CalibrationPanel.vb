@@ -1,5 +1,5 @@
 ''' <summary>
-''' Calibration settings (cs and c replies, ComPorts.11.vb).
+''' Calibration settings (cs and c replies, ComPorts.Replies.FT_CS_GD.vb).
 ''' </summary>
 Public Class CalibrationPanel
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Stepped set points (ps replies, ComPorts.15.vb): row k is step k + 1.
+''' Stepped set points (ps replies, ComPorts.Replies.PS_READ_F_CO_G.vb): row k is step k + 1.
 ''' </summary>
 Public Class DataLog_Panel
 

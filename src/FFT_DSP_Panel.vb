@@ -1,5 +1,5 @@
 ''' <summary>
-''' FFT DSP settings (ft replies, ComPorts.11.vb).
+''' FFT DSP settings (ft replies, ComPorts.Replies.FT_CS_GD.vb).
 ''' </summary>
 Public Class FFT_DSP_Panel
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Empty panel; the S reply handler only tests panelInstance (ComPorts.2.vb).
+''' Empty panel; the S reply handler only tests panelInstance (ComPorts.Replies.Dispatch_MI_S.vb).
 ''' </summary>
 Public Class FF_Panel
 

@@ -1,6 +1,6 @@
 Public Class FlowAlarmPanel : Inherits TaskPanelBase
 
-    REM The most recent instance, shared with the reply parsers (ComPorts.5.vb)
+    REM The most recent instance, shared with the reply parsers (ComPorts.Replies.FA.vb)
     Public Shared panelInstance As FlowAlarmPanel
 
     REM The first call creates the panel; later calls return the same instance.
@@ -15,7 +15,7 @@ Public Class FlowAlarmPanel : Inherits TaskPanelBase
         InitializeComponent()
     End Sub
 
-    ' Reset reads the meter again; the fa,s and fa,r replies fill the controls (ComPorts.5.vb).
+    ' Reset reads the meter again; the fa,s and fa,r replies fill the controls (ComPorts.Replies.FA.vb).
     Private Sub FlowAlarmPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, ResetValuesButton.Click
         MethodNameLabel.Text = ""
         MethodNameLabel.Visible = False

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Gas data (gd replies, ComPorts.11.vb).
+''' Gas data (gd replies, ComPorts.Replies.FT_CS_GD.vb).
 ''' </summary>
 Public Class GD_Panel
 

@@ -1,12 +1,12 @@
 Public Class HW_RS485Find
 
-    ' Flags shared with the "u" and "n" reply parsers (ComPorts.3.vb, ComPorts.4.vb).
+    ' Flags shared with the "u" and "n" reply parsers (ComPorts.Replies.MR_N.vb, ComPorts.Replies.D_FC_U.vb).
     Friend SearchAddress_Active As Boolean = False
     Friend AddressFound As Boolean = False
     Friend NewAddressCheck_Request As Boolean = False
     Friend AddressChanged_Success As Boolean = False
     ' Address of the one meter on the bus: the current device's when the dialog is opened
-    ' (MainForm.9.vb), then the one found or changed to.
+    ' (MainForm.ToolsMenu.vb), then the one found or changed to.
     Friend AddressHold As String = ""
     ' Addresses a search still has to try.
     Private ToTry As New Queue(Of String)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' LCD settings (l replies, ComPorts.14.vb; mask at EEPROM address 28).
+''' LCD settings (l replies, ComPorts.Replies.SL_L_PI.vb; mask at EEPROM address 28).
 ''' </summary>
 Public Class LCD_Panel
 

@@ -1,7 +1,7 @@
 Public Class LTCalibration
 
-    ' Set while the table is read from EE addresses 83..62 (ComPorts.3.vb); EELoaded lets
-    ' "read,1" replies show the sensor frequency (ComPorts.15.vb).
+    ' Set while the table is read from EE addresses 83..62 (ComPorts.Replies.MR_N.vb); EELoaded lets
+    ' "read,1" replies show the sensor frequency (ComPorts.Replies.PS_READ_F_CO_G.vb).
     Friend EELoadActive As Boolean = False
     Friend EELoaded As Boolean = False
 

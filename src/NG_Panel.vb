@@ -1,5 +1,5 @@
 ''' <summary>
-''' Natural gas settings (ng replies, ComPorts.13.vb).
+''' Natural gas settings (ng replies, ComPorts.Replies.OG_NG_C_DE_DM_DL.vb).
 ''' </summary>
 Public Class NG_Panel
 

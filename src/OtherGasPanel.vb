@@ -1,5 +1,5 @@
 ''' <summary>
-''' Other gas settings (og replies, ComPorts.13.vb).
+''' Other gas settings (og replies, ComPorts.Replies.OG_NG_C_DE_DM_DL.vb).
 ''' </summary>
 Public Class OtherGasPanel
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' PWM DSP noise rejection filter (nr replies, ComPorts.10.vb).
+''' PWM DSP noise rejection filter (nr replies, ComPorts.Replies.O_NR.vb).
 ''' </summary>
 Public Class PWM_DSP_Panel
 

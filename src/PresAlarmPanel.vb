@@ -1,5 +1,5 @@
 ''' <summary>
-''' Pressure alarm settings (pa replies, ComPorts.7.vb).
+''' Pressure alarm settings (pa replies, ComPorts.Replies.PA.vb).
 ''' </summary>
 Public Class PresAlarmPanel
 

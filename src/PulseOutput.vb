@@ -1,5 +1,5 @@
 ''' <summary>
-''' Pulse output settings (p replies, ComPorts.9.vb).
+''' Pulse output settings (p replies, ComPorts.Replies.PT_P.vb).
 ''' </summary>
 Public Class PulseOutput
 

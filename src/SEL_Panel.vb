@@ -1,5 +1,5 @@
 ''' <summary>
-''' Event log (sl,s / sl,r / sl,l replies, ComPorts.14.vb).
+''' Event log (sl,s / sl,r / sl,l replies, ComPorts.Replies.SL_L_PI.vb).
 ''' </summary>
 Public Class SEL_Panel
 

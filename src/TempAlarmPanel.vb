@@ -1,6 +1,6 @@
 Public Class TempAlarmPanel : Inherits TaskPanelBase
 
-    REM The most recent instance, shared with the reply parsers (ComPorts.6.vb)
+    REM The most recent instance, shared with the reply parsers (ComPorts.Replies.TA.vb)
     Public Shared panelInstance As TempAlarmPanel
 
     REM The first call creates the panel; later calls return the same instance.
@@ -15,7 +15,7 @@ Public Class TempAlarmPanel : Inherits TaskPanelBase
         InitializeComponent()
     End Sub
 
-    ' Reset reads the meter again; the ta,s and ta,r replies fill the controls (ComPorts.6.vb).
+    ' Reset reads the meter again; the ta,s and ta,r replies fill the controls (ComPorts.Replies.TA.vb).
     Private Sub TempAlarmPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, ResetValuesButton.Click
         MethodNameLabel.Text = ""
         MethodNameLabel.Visible = False

@@ -1,6 +1,6 @@
 Public Class Total1Panel : Inherits TaskPanelBase
 
-    REM The most recent instance, shared with the reply parsers (ComPorts.4.vb, ComPorts.8.vb)
+    REM The most recent instance, shared with the reply parsers (ComPorts.Replies.D_FC_U.vb, ComPorts.Replies.MT.vb)
     Public Shared panelInstance As Total1Panel
 
     REM The first call creates the panel; later calls return the same instance.
@@ -16,7 +16,7 @@ Public Class Total1Panel : Inherits TaskPanelBase
     End Sub
 
     ' Reset reads the meter again: the unit (for the volume labels), then the mt,s and mt,r replies
-    ' fill the controls (ComPorts.8.vb).
+    ' fill the controls (ComPorts.Replies.MT.vb).
     Private Sub Total1Panel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, ResetValuesButton.Click
         MethodNameLabel.Text = ""
         MethodNameLabel.Visible = False

@@ -1,6 +1,6 @@
 Public Class Total2Panel : Inherits TaskPanelBase
 
-    REM The most recent instance, shared with the reply parsers (ComPorts.8.vb, ComPorts.9.vb)
+    REM The most recent instance, shared with the reply parsers (ComPorts.Replies.MT.vb, ComPorts.Replies.PT_P.vb)
     Public Shared panelInstance As Total2Panel
 
     REM The first call creates the panel; later calls return the same instance.
@@ -16,7 +16,7 @@ Public Class Total2Panel : Inherits TaskPanelBase
     End Sub
 
     ' Reset reads the meter again: the unit (for the volume labels), then the pt,s and pt,r replies
-    ' fill the controls (ComPorts.9.vb).
+    ' fill the controls (ComPorts.Replies.PT_P.vb).
     Private Sub Total2Panel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, ResetValuesButton.Click
         MethodNameLabel.Text = ""
         MethodNameLabel.Visible = False
