@@ -37,7 +37,7 @@ Public Class AER_Panel
     ''' Order matters here. The table must be built before UpdateParameters queues the reads, and
     ''' SetUpCompleted becomes True only after those reads are queued.
     ''' </summary>
-    Private Sub FindDirectories_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub AER_Panel_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
 
         ' Sets the group box title for this panel.

@@ -25,7 +25,7 @@ Public Class FUC_Panel : Inherits TaskPanelBase
 
     REM ********************** IMPORTANT MESSAGE **************************
     REM This lets the FORM representing this user control to be completely assembled before proceeding
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FUC_Panel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         REM Initialize User Defined User Controls
         Me.SuspendLayout()
         GroupBox2.Name = "General Settings"

@@ -285,7 +285,7 @@ Public Class FindDirectoriesPanel
         End If
     End Sub
 
-    Private Sub numInternalIndex_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numNRFtimeInterval.ValueChanged
+    Private Sub numNRFtimeInterval_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numNRFtimeInterval.ValueChanged
 
     End Sub
 End Class

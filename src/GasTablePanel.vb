@@ -29,7 +29,7 @@ Partial Public Class GasTablePanel
     ''' Reads are queued only after layout resumes. SetUpCompleted becomes True only after they are
     ''' queued.
     ''' </summary>
-    Private Sub FindDirectories_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub GasTablePanel_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         GroupBox2.Text = "Calibration Parameters"
         ExececuteMethodButton.Visible() = True

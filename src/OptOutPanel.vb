@@ -22,7 +22,7 @@ Partial Public Class OptOutPanel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OptOutPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         MyBase.GroupBox2.Text = "ELMENIA Optically isolated Outputs Assignment"
         ExececuteMethodButton.Visible = False
