@@ -77,7 +77,7 @@ Public Class FindDirectoriesPanel
             Dim message As String
             Dim title As String
             Dim style As MessageBoxButtons
-            Dim PWMparts As Integer = 0
+            Dim CmndCnt As Integer = 0
             Dim tmpStr As String
 
             message = "Are you sure that you would like to Activate N2 Roll Back Feature?" & vbCrLf & _
@@ -90,7 +90,7 @@ Public Class FindDirectoriesPanel
             If Val(txtUDKfactor.Text) <> Val(allGiDevices(MainForm.CurDevInd).PulseMeasurInterval) Then
                 If CheckLimits(Val(txtUDKfactor.Text)) Then
                     tmpChStr = txtUDKfactor.Text
-                    PWMparts = PWMparts + 1
+                    CmndCnt = CmndCnt + 1
 
                     SendComandToTxQueue("i," & tmpChStr)
                 End If
@@ -107,26 +107,26 @@ Public Class FindDirectoriesPanel
 
             If allGiDevices(MainForm.CurDevInd).FlowMeasureMode <> tmpStr Then
                 SendComandToTxQueue("mm," & tmpStr)
-                PWMparts = PWMparts + 1
+                CmndCnt = CmndCnt + 1
             End If
 
             ' The time interval is limited to 0-99 s and the sample count to 1-32 by the controls.
             ' Each is sent only when it changes.
             If numNRFtimeInterval.Value <> CInt(Val(allGiDevices(MainForm.CurDevInd).PWM_NRF_TimeLimit)) Then
                 SendComandToTxQueue("NR,T," & numNRFtimeInterval.Value)
-                PWMparts = PWMparts + 1
+                CmndCnt = CmndCnt + 1
             End If
 
             If numNRFnumOfSamples.Value <> CInt(Val(allGiDevices(MainForm.CurDevInd).PWM_NRF_NumSampl)) Then
                 SendComandToTxQueue("NR,N," & numNRFnumOfSamples.Value)
-                PWMparts = PWMparts + 1
+                CmndCnt = CmndCnt + 1
             End If
             ' The bar is shown only when at least one command was queued. Its Maximum is the
             ' number of commands plus one, as Value starts at the Minimum of 1.
-            If PWMparts > 0 Then
+            If CmndCnt > 0 Then
                 MainForm.ProgressBar1.Visible = True
                 MainForm.ProgressBar1.Minimum = 1
-                MainForm.ProgressBar1.Maximum = PWMparts + 1
+                MainForm.ProgressBar1.Maximum = CmndCnt + 1
                 MainForm.ProgressBar1.Value = 1
                 MainForm.ProgressBar1.Step = 1
             End If

@@ -93,13 +93,13 @@ Partial Public Class GasTablePanel
             New_LinF = "D"
         End If
         ' The count starts at 0. Each queued write adds one, and it sizes the progress bar.
-        Dim currentCtrNum As Integer
+        Dim CmndCnt As Integer
 
         ' A field is written only when it differs from the device's stored value. A field that is
         ' out of range shows a message, but the other fields are still queued.
         If ComPorts.allGiDevices(MainForm.CurDevInd).PWM_FlowLinearizer <> New_LinF Then
             ComPorts.SendComandToTxQueue("fl," & New_LinF)
-            currentCtrNum = currentCtrNum + 1
+            CmndCnt = CmndCnt + 1
         End If
 
         'Meter Calibration Factor
@@ -108,7 +108,7 @@ Partial Public Class GasTablePanel
             ' queues nothing. Empty text gives 0 and fails the [10-5000] range.
             If CInt(Val(txtKalfactor.Text)) >= 10 And CInt(Val(txtKalfactor.Text)) <= 5000 Then
                 ComPorts.SendComandToTxQueue("mw,61," + txtKalfactor.Text)
-                currentCtrNum = currentCtrNum + 1
+                CmndCnt = CmndCnt + 1
             Else
                 System.Windows.Forms.MessageBox.Show("Meter Calibration Factor Value is out of the range [10-5000]: " + txtKalfactor.Text + vbCrLf + "Please correct settings and try again!")
             End If
@@ -120,7 +120,7 @@ Partial Public Class GasTablePanel
             ' The range is inclusive at both ends.
             If IsNumeric(txtLowFlowCutOff.Text) AndAlso Val(txtLowFlowCutOff.Text) >= 0.0 And Val(txtLowFlowCutOff.Text) <= 10.0 Then
                 ComPorts.SendComandToTxQueue("co," + txtLowFlowCutOff.Text)
-                currentCtrNum = currentCtrNum + 1
+                CmndCnt = CmndCnt + 1
             Else
                 System.Windows.Forms.MessageBox.Show("Meter Low Flow Cut Off Value is out of the range [0-10.0]: " + txtLowFlowCutOff.Text + vbCrLf + "Please correct settings and try again!")
             End If
@@ -132,7 +132,7 @@ Partial Public Class GasTablePanel
         If Val(txtFluidSTDdensity.Text) <> Val(ComPorts.allGiDevices(MainForm.CurDevInd).FD_at_STD) Then
             If IsNumeric(txtFluidSTDdensity.Text) AndAlso Val(txtFluidSTDdensity.Text) >= 0.0 And Val(txtFluidSTDdensity.Text) <= 1000.0 Then
                 ComPorts.SendComandToTxQueue("fd," + txtFluidSTDdensity.Text)
-                currentCtrNum = currentCtrNum + 1
+                CmndCnt = CmndCnt + 1
             Else
                 System.Windows.Forms.MessageBox.Show("Fluid STD Density Value is out of the range [0-1000.0]: " + txtFluidSTDdensity.Text + vbCrLf + "Please correct settings and try again!")
             End If
@@ -144,17 +144,17 @@ Partial Public Class GasTablePanel
         If (txtOperatingFluidName.Text <> ComPorts.allGiDevices(MainForm.CurDevInd).FlowingFluid) Then
             ' The Designer sets MaxLength to 19, which bounds the name sent here.
             ComPorts.SendComandToTxQueue("mw,95," + txtOperatingFluidName.Text)
-            currentCtrNum = currentCtrNum + 1
+            CmndCnt = CmndCnt + 1
         End If
 
 
         ' If nothing changed, the progress bar is left as it was.
-        If currentCtrNum > 0 Then
+        If CmndCnt > 0 Then
             MainForm.ProgressBar1.Visible = True
             ' One more than the count, as Value starts at the Minimum of 1: the bar is full once
             ' every queued write has gone out.
             MainForm.ProgressBar1.Minimum = 1
-            MainForm.ProgressBar1.Maximum = currentCtrNum + 1
+            MainForm.ProgressBar1.Maximum = CmndCnt + 1
             MainForm.ProgressBar1.Value = 1
             MainForm.ProgressBar1.Step = 1
 
