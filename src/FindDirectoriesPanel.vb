@@ -78,7 +78,7 @@ Public Class FindDirectoriesPanel
             Dim title As String
             Dim style As MessageBoxButtons
             Dim CmndCnt As Integer = 0
-            Dim tmpStr As String
+            Dim NewMode As String
 
             message = "Are you sure that you would like to Activate N2 Roll Back Feature?" & vbCrLf & _
                                         "Make sure the K-Factor parameter for Process Gas set to correct value!"
@@ -98,15 +98,15 @@ Public Class FindDirectoriesPanel
 
             ' "C" selects pulse count and "W" selects pulse width. The mode is sent only when it
             ' differs from the device's mode.
-            tmpStr = "C"
+            NewMode = "C"
             If RadioButton1.Checked Then
-                tmpStr = "C"
+                NewMode = "C"
             Else
-                tmpStr = "W"
+                NewMode = "W"
             End If
 
-            If allGiDevices(MainForm.CurDevInd).FlowMeasureMode <> tmpStr Then
-                SendComandToTxQueue("mm," & tmpStr)
+            If allGiDevices(MainForm.CurDevInd).FlowMeasureMode <> NewMode Then
+                SendComandToTxQueue("mm," & NewMode)
                 CmndCnt = CmndCnt + 1
             End If
 
@@ -133,11 +133,11 @@ Public Class FindDirectoriesPanel
 
         End Sub
 
-        Private Function CheckLimits(ByVal LowCutOff As Double) As Boolean
+        Private Function CheckLimits(ByVal Interval As Double) As Boolean
             CheckLimits = True
             ' Both bounds are inclusive, in milliseconds, so 500 and 60000 are accepted.
-            If LowCutOff < 500 Or LowCutOff > 60000 Then
-                MessageBox.Show("Pulse Measure Interval Value is out of the range [500-60000]: " & LowCutOff.ToString & vbCrLf & _
+            If Interval < 500 Or Interval > 60000 Then
+                MessageBox.Show("Pulse Measure Interval Value is out of the range [500-60000]: " & Interval.ToString & vbCrLf & _
                                     "Please correct settings and try again!")
                 CheckLimits = False
             End If
