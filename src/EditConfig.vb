@@ -520,14 +520,14 @@ Public Class EditConfig
         Dim dateV As Date
         Dim dateDV As Date
         Dim d As String
-        Dim yrsV As Double = 6
+        Dim monthsV As Double = 6
         sdf = "dd/MMM/yyyy"
         dateV = Date.Now
         d = Format(dateV, sdf)
         ' Adding months keeps the day of the month unless the target month is shorter, in which
         ' case the last day is used. For example, day 31 plus 6 months into a 30-day month gives
         ' day 30.
-        dateDV = DateAdd(DateInterval.Month, yrsV, dateV)
+        dateDV = DateAdd(DateInterval.Month, monthsV, dateV)
         Dim dueDate As String = Format(dateDV, sdf)
         txtBoxes(9).Text = d
         txtBoxes(10).Text = dueDate
@@ -541,11 +541,11 @@ Public Class EditConfig
         Dim dateV As Date
         Dim dateDV As Date
         Dim d As String
-        Dim yrsV As Double = 12
+        Dim monthsV As Double = 12
         sdf = "dd/MMM/yyyy"
         dateV = Date.Now
         d = Format(dateV, sdf)
-        dateDV = DateAdd(DateInterval.Month, yrsV, dateV)
+        dateDV = DateAdd(DateInterval.Month, monthsV, dateV)
         Dim dueDate As String = Format(dateDV, sdf)
         txtBoxes(9).Text = d
         txtBoxes(10).Text = dueDate
@@ -559,11 +559,11 @@ Public Class EditConfig
         Dim dateV As Date
         Dim dateDV As Date
         Dim d As String
-        Dim yrsV As Double = 24
+        Dim monthsV As Double = 24
         sdf = "dd/MMM/yyyy"
         dateV = Date.Now
         d = Format(dateV, sdf)
-        dateDV = DateAdd(DateInterval.Month, yrsV, dateV)
+        dateDV = DateAdd(DateInterval.Month, monthsV, dateV)
         Dim dueDate As String = Format(dateDV, sdf)
         txtBoxes(9).Text = d
         txtBoxes(10).Text = dueDate
@@ -578,11 +578,11 @@ Public Class EditConfig
         Dim dateV As Date
         Dim dateDV As Date
         Dim d As String
-        Dim yrsV As Double = 6
+        Dim monthsV As Double = 6
         sdf = "dd/MMM/yyyy"
         dateV = Date.Now
         d = Format(dateV, sdf)
-        dateDV = DateAdd(DateInterval.Month, yrsV, dateV)
+        dateDV = DateAdd(DateInterval.Month, monthsV, dateV)
         Dim dueDate As String = Format(dateDV, sdf)
         txtBoxes(9).Text = d
         txtBoxes(10).Text = "           "
