@@ -79,7 +79,7 @@ Public Class SetSpanForm
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim myCalFactor = Val(lblCalFactor.Text), i As Integer, PFS_Cardinality As Double
+        Dim myCalFactor = Val(lblCalFactor.Text), i As Integer, CountStep As Double
 
         Dim upplim, lowlim As Double
         If SetSpanUsingPulsWidth = True Then
@@ -94,11 +94,11 @@ Public Class SetSpanForm
             Timer1.Enabled = False
             ' Worked example: a factor of 1500 gives a step of 150, so the counts run 1500, 1350,
             ' ..., 150, 0. CInt rounds the step, so 1234 steps by 123 and would end at 4.
-            PFS_Cardinality = myCalFactor / 10
-            Dim intTmp = CInt(myCalFactor)
+            CountStep = myCalFactor / 10
+            Dim PointCount = CInt(myCalFactor)
             For i = 0 To 10
-                GasTableCnt(i) = intTmp
-                intTmp = intTmp - CInt(PFS_Cardinality)
+                GasTableCnt(i) = PointCount
+                PointCount = PointCount - CInt(CountStep)
             Next
 
             ' Index 10 is forced to 0 because the rounded step can leave a remainder there.
