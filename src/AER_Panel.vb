@@ -397,12 +397,10 @@ Public Class AER_Panel
     ''' without waiting for any reply from the instrument.
     ''' </summary>
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
-        Dim MaskString As String
         For i As Integer = 0 To 15 Step 1
             chkMask(i).Checked = False
         Next
-        MaskString = "0x0000"
-        ComPorts.SendComandToTxQueue("dm," + MaskString)
+        ComPorts.SendComandToTxQueue("dm,0x0000")
 
     End Sub
 

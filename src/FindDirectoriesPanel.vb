@@ -73,7 +73,6 @@ Public Class FindDirectoriesPanel
     End Sub
 
         Private Sub ExececuteMethodButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExececuteMethodButton.Click
-            Dim tmpChStr As String
             Dim message As String
             Dim title As String
             Dim style As MessageBoxButtons
@@ -89,10 +88,9 @@ Public Class FindDirectoriesPanel
             ' is 0, which fails the range check.
             If Val(txtUDKfactor.Text) <> Val(allGiDevices(MainForm.CurDevInd).PulseMeasurInterval) Then
                 If CheckLimits(Val(txtUDKfactor.Text)) Then
-                    tmpChStr = txtUDKfactor.Text
                     CmndCnt = CmndCnt + 1
 
-                    SendComandToTxQueue("i," & tmpChStr)
+                    SendComandToTxQueue("i," & txtUDKfactor.Text)
                 End If
             End If
 

@@ -103,10 +103,9 @@ Public Class SetSpanForm
 
             ' Index 10 is forced to 0 because the rounded step can leave a remainder there.
             GasTableCnt(10) = 0
-            Dim myPercentage_float As Double = 1.0, tmp As String
+            Dim myPercentage_float As Double = 1.0
             For i = 0 To 10
-                tmp = Format(myPercentage_float, "#0.0##")
-                GasTablePfs(i) = tmp
+                GasTablePfs(i) = Format(myPercentage_float, "#0.0##")
                 myPercentage_float = myPercentage_float - 0.1
             Next
             ' Subtracting 0.1 ten times need not land exactly on zero, so the last entry is set
