@@ -63,8 +63,7 @@ Public Class EE_Access
         If CheckBox1.Checked Then
             ' DefaultButton2 makes Cancel the default, so pressing Enter does not unlock writing.
             Check_For_Write_Ok = MsgBox(Message, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, Title)
-            ' A result of 1 is OK.
-            If Check_For_Write_Ok = 1 Then
+            If Check_For_Write_Ok = MsgBoxResult.Ok Then
                 GroupBox2.Enabled = 1
             Else
                 ' Unchecking here raises this event again with Checked False, which takes the Else
