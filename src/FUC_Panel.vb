@@ -33,7 +33,6 @@ Public Class FUC_Panel : Inherits TaskPanelBase
         Me.ResumeLayout()
         ' Repaints the assembled panel before the device reads are queued.
         Me.Update()
-        REM Add code below this line
         Call UpdateParameters()
         ' Set only after the initial reads have been queued.
         SetUpCompleted = True
@@ -49,7 +48,6 @@ Public Class FUC_Panel : Inherits TaskPanelBase
     End Sub
 
     Private Sub ResetValuesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetValuesButton.Click
-        REM Any settings we need to retrieve from the instruments should go here.
         REM 'Clean all parameters by getting them from INSTRUMENT
         Call UpdateParameters()
 

@@ -135,6 +135,5 @@ Public Class SetSpanForm
             End If
 
         End If
-        'Push Gas PFS to table
     End Sub
 End Class
