@@ -369,8 +369,8 @@ Partial Public Class ComPorts
         ' Cast the asynchronous delegate contained in the AsyncResult back to
         ' the WriteToComPortDelegate that was created by the thread in the 
         ' main form. This allows the thread to access the delegate method.
-        Dim TerminatorString As String = "!"
-        Dim DevAddress As String = CType(ar.AsyncState, String)
+        Dim AddressMark As String = "!"
+        Dim TimeStampText As String = CType(ar.AsyncState, String)
         ' A delegate's BeginInvoke returns a Runtime.Remoting AsyncResult, which is what makes
         ' this cast valid.
         Dim delegateComplete As WriteToComPortDelegate = _
@@ -383,25 +383,25 @@ Partial Public Class ComPorts
             Dim ExtractedText As String
             TxCommand &= WritenText
 
-            Dim FindCharNum2 As Integer
-            Dim FindCharNum3 As Integer
+            Dim CrPos As Integer
+            Dim AddressMarkPos As Integer
             Dim sPrefix As String
             ' TxCommand is cleared once the first carriage return has been handled, so each
             ' completed write is examined only once. Any text after that first CR is dropped.
             Do
-                FindCharNum2 = InStr(TxCommand, ControlChars.Cr)
-                If FindCharNum2 <> 0 Then
+                CrPos = InStr(TxCommand, ControlChars.Cr)
+                If CrPos <> 0 Then
 
-                    FindCharNum3 = InStr(TxCommand, TerminatorString)
+                    AddressMarkPos = InStr(TxCommand, AddressMark)
 
                     ' Only text that starts with "!" has its address checked. "!00,..." (no
                     ' reply) leaves ReadyToTransmit True. Any other address, or a command sent
                     ' without the "!" prefix (RS232 mode), clears ReadyToTransmit. Either way the
                     ' queue head is removed.
-                    If FindCharNum3 = 1 Then
+                    If AddressMarkPos = 1 Then
                         ' Takes the two address characters after "!". For "!05,mt" followed by CR
                         ' this gives "05".
-                        sPrefix = Mid$(TxCommand, FindCharNum3 + 1, 2)
+                        sPrefix = Mid$(TxCommand, AddressMarkPos + 1, 2)
                         If sPrefix <> "00" Then
                             ReadyToTransmit = False
                             If ComPorts.TxQueueTailIndex > 0 Then
@@ -420,12 +420,12 @@ Partial Public Class ComPorts
                             RecupTxQueue()
                         End If
                     End If
-                    ExtractedText = Left(TxCommand, FindCharNum2 - 1)
-                    TxCommand = Mid(TxCommand, FindCharNum2 + 1)
+                    ExtractedText = Left(TxCommand, CrPos - 1)
+                    TxCommand = Mid(TxCommand, CrPos + 1)
                     RaiseEvent UserInterfaceData("DisplayTransmitedDataInTr", ExtractedText, Color.Red)
                     TxCommand = ""
                 End If
-            Loop Until FindCharNum2 = 0
+            Loop Until CrPos = 0
 
             RaiseEvent UserInterfaceData("UpdateStatusLabel", "", Color.Black)
         End If
@@ -625,19 +625,19 @@ Partial Public Class ComPorts
                 End If
 
                 Dim AsyncCommand As IAsyncResult
-                Dim CommandName As String
-                Dim StateName As String = ComPorts.TxQueue(0)
+                Dim TimeStampText As String
+                Dim CommandText As String = ComPorts.TxQueue(0)
 
                 'DevAddress (string "!AA,") is added to the beginning of the command
-                StateName = DevAddress & StateName & ControlChars.Cr
+                CommandText = DevAddress & CommandText & ControlChars.Cr
                 TimeStamp = DateTime.Now
                 ' The timestamp text is passed as the async state. WriteCompleted reads it back
                 ' from ar.AsyncState.
-                CommandName = TimeStamp.ToString
+                TimeStampText = TimeStamp.ToString
                 ' The write runs on a thread-pool thread, and WriteCompleted runs there too, not
                 ' on the UI thread. The queue head is removed only in WriteCompleted, so it stays
                 ' in place while the write is pending.
-                AsyncCommand = WriteToComPortDelegate1.BeginInvoke(StateName, AddressOf WriteCompleted, CommandName)
+                AsyncCommand = WriteToComPortDelegate1.BeginInvoke(CommandText, AddressOf WriteCompleted, TimeStampText)
 
                 MainForm.ToolStripStatus_TQ.BackColor = Color.Yellow
                 MainForm.ProgressBar1.PerformStep()
