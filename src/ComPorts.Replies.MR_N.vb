@@ -18,14 +18,14 @@ Partial Public Class ComPorts
         Dim MemAddress As Integer
         Dim BitIndex As Integer
         Dim PFS_Index As Integer
-        Dim Label1 As String
+        Dim TextValue As String
         Dim reply_MR As String
 
         Dim txtboxisNothing As Boolean = False
-        Dim lblisNothing As Boolean = False
+        Dim lcdPanelClosed As Boolean = False
         Dim myform6Null As Boolean = False
-        Dim myform7Null As Boolean = False
-        Dim myform8Null As Boolean = False
+        Dim fucPanelClosed As Boolean = False
+        Dim gasTablePanelClosed As Boolean = False
 
         Dim timeValue As Double
 
@@ -113,14 +113,14 @@ Partial Public Class ComPorts
                 End If
 
                 ' Each flag records whether that panel's singleton is open. Note that
-                ' txtboxisNothing belongs to CopyFilePanel, lblisNothing to LCD_Panel, myform6Null
-                ' to FindDirectoriesPanel, myform7Null to FUC_Panel and myform8Null to
+                ' txtboxisNothing belongs to CopyFilePanel, lcdPanelClosed to LCD_Panel, myform6Null
+                ' to FindDirectoriesPanel, fucPanelClosed to FUC_Panel and gasTablePanelClosed to
                 ' GasTablePanel. A panel is only written to when it exists.
                 txtboxisNothing = CopyFilePanel.panelInstance Is Nothing
-                lblisNothing = LCD_Panel.panelInstance Is Nothing
+                lcdPanelClosed = LCD_Panel.panelInstance Is Nothing
                 myform6Null = FindDirectoriesPanel.panelInstance Is Nothing
-                myform7Null = FUC_Panel.panelInstance Is Nothing
-                myform8Null = GasTablePanel.panelInstance Is Nothing
+                fucPanelClosed = FUC_Panel.panelInstance Is Nothing
+                gasTablePanelClosed = GasTablePanel.panelInstance Is Nothing
                 ' The address is matched as text, so "01" would not match "1". Unmatched addresses
                 ' are ignored.
                 Select Case myCommandInfo.Arguments(0)
@@ -172,7 +172,7 @@ Partial Public Class ComPorts
 
                     Case "100"
                         If Len(Reply) > 0 Then
-                            If myform7Null = False Then
+                            If fucPanelClosed = False Then
                                 ' The tag name is stored only while FUC_Panel is open; the other
                                 ' addresses store their value regardless.
                                 allGiDevices(MainForm.CurDevInd).UserDefTagName = Reply
@@ -219,21 +219,21 @@ Partial Public Class ComPorts
                             ' example, 3600 selects "Hour" and stores "H". Any other value keeps
                             ' "Minute". The panel is set only when FindDirectoriesPanel is open.
                             allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "M"
-                            Label1 = "Minute"
+                            TextValue = "Minute"
                             timeValue = Val(Reply)
                             If timeValue = 1 Then
-                                Label1 = "Second"
+                                TextValue = "Second"
                                 allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "S"
                             ElseIf timeValue = 60 Then
-                                Label1 = "Minute"
+                                TextValue = "Minute"
                                 allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "M"
                             ElseIf timeValue = 3600 Then
-                                Label1 = "Hour"
+                                TextValue = "Hour"
                                 allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "H"
                             End If
 
                             If myform6Null = False Then
-                                FindDirectoriesPanel.GetInstance.cmbTimeBase.SelectedItem = Label1
+                                FindDirectoriesPanel.GetInstance.cmbTimeBase.SelectedItem = TextValue
                             End If
                         Else
                             Console.WriteLine("Data not valid: " & Reply)
@@ -265,7 +265,7 @@ Partial Public Class ComPorts
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).FD_at_STD = Reply
                             If txtboxisNothing = False Then CopyFilePanel.GetInstance.lblDeviceFunction.Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
-                            If myform8Null = False Then
+                            If gasTablePanelClosed = False Then
                             End If
                             EE_ProcessSuccessful = True
                         Else
@@ -279,17 +279,17 @@ Partial Public Class ComPorts
                             ' Anything other than N or Y is stored as "N".
                             MemAddress = InStr(Reply, ":")
                             If MemAddress > 0 Then
-                                Label1 = Microsoft.VisualBasic.Mid$(Reply, MemAddress + 1)
+                                TextValue = Microsoft.VisualBasic.Mid$(Reply, MemAddress + 1)
                                 Do
-                                    MemAddress = InStr(Label1, " ")
+                                    MemAddress = InStr(TextValue, " ")
                                     ' A nonzero position counts as True, so the loop stops once no
                                     ' space is left.
                                     If MemAddress Then
-                                        Label1 = Microsoft.VisualBasic.Left$(Label1, MemAddress - 1) + Microsoft.VisualBasic.Mid$(Label1, MemAddress + 1)
+                                        TextValue = Microsoft.VisualBasic.Left$(TextValue, MemAddress - 1) + Microsoft.VisualBasic.Mid$(TextValue, MemAddress + 1)
                                     End If
                                 Loop Until MemAddress = 0
-                                If Label1 = "N" Or Label1 = "Y" Then
-                                    allPiDevices(MainForm.CurDevInd).BackDoorEnabled = Label1
+                                If TextValue = "N" Or TextValue = "Y" Then
+                                    allPiDevices(MainForm.CurDevInd).BackDoorEnabled = TextValue
                                 Else
                                     allPiDevices(MainForm.CurDevInd).BackDoorEnabled = "N"
                                 End If
@@ -305,7 +305,7 @@ Partial Public Class ComPorts
                             allGiDevices(MainForm.CurDevInd).CalibrationFluidName = Reply
                             If txtboxisNothing = False Then
                             End If
-                            If myform8Null = False Then
+                            If gasTablePanelClosed = False Then
                             End If
                             EE_ProcessSuccessful = True
                         Else
@@ -319,7 +319,7 @@ Partial Public Class ComPorts
                             ' stored as well.
                             If Val(Reply) >= 0 And Val(Reply) < 3 Then
                                 allGiDevices(MainForm.CurDevInd).FlowReadingAveraging = Reply
-                                If myform7Null = False Then
+                                If fucPanelClosed = False Then
                                 End If
                             End If
                         Else
@@ -330,10 +330,10 @@ Partial Public Class ComPorts
                     Case "95"
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).FlowingFluid = Reply
-                            If myform8Null = False Then
+                            If gasTablePanelClosed = False Then
                                 GasTablePanel.GetInstance.txtOperatingFluidName.Text = allGiDevices(MainForm.CurDevInd).FlowingFluid
                             End If
-                            If myform7Null = False Then
+                            If fucPanelClosed = False Then
                             End If
                             If EditConfig.ReadyToReadEE Then
                                 EditConfig.txtBoxes(7).Text = Reply
@@ -352,7 +352,7 @@ Partial Public Class ComPorts
                     Case "61"
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).CalibrationFactor = Reply
-                            If myform8Null = False Then
+                            If gasTablePanelClosed = False Then
                                 GasTablePanel.GetInstance.txtKalfactor.Text = allGiDevices(MainForm.CurDevInd).CalibrationFactor
                             End If
                         Else
@@ -380,7 +380,7 @@ Partial Public Class ComPorts
                             If EditConfig.ReadyToReadEE Then
                                 EditConfig.txtBoxes(12).Text = Reply
                             End If
-                            If myform8Null = False Then
+                            If gasTablePanelClosed = False Then
                             End If
                         Else
                             Console.WriteLine("Data not valid: " & Reply)
@@ -390,7 +390,7 @@ Partial Public Class ComPorts
                     Case "28"
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_Mask = Reply
-                            If lblisNothing = False Then
+                            If lcdPanelClosed = False Then
                                 ' CInt throws on a reply that is not a whole number. Only bits 0
                                 ' to 12 are shown and higher bits are ignored. For example, mask 5
                                 ' checks boxes 0 and 2 and clears the rest.
@@ -425,8 +425,8 @@ Partial Public Class ComPorts
 
         ' Handles an "N:<argument>" reply. A reply with no colon, a prefix other than N, or an
         ' empty argument is logged and returns False.
-        Dim N2_RollBack As String
-        Dim CommaIndex As Integer
+        Dim ReplyCommand As String
+        Dim ColonIndex As Integer
         Dim myDelimiter As String
         Dim myFormNull As Boolean
         Dim Test_N2_ReplyisE_orD As Boolean
@@ -440,15 +440,15 @@ Partial Public Class ComPorts
 
         myFormNull = FindDirectoriesPanel.panelInstance Is Nothing
 
-        CommaIndex = InStr(Reply, myDelimiter)
-        If CommaIndex > 0 Then
+        ColonIndex = InStr(Reply, myDelimiter)
+        If ColonIndex > 0 Then
 
             ' Only the text before the first colon is checked, so any further colons stay in the
             ' argument.
-            N2_RollBack = Microsoft.VisualBasic.Left$(Reply, CommaIndex - 1)
+            ReplyCommand = Microsoft.VisualBasic.Left$(Reply, ColonIndex - 1)
 
-            If N2_RollBack = "N" Then
-                N_Argument = Microsoft.VisualBasic.Mid$(Reply, CommaIndex + 1)
+            If ReplyCommand = "N" Then
+                N_Argument = Microsoft.VisualBasic.Mid$(Reply, ColonIndex + 1)
                 If Len(N_Argument) > 0 Then
                     LValue = LValue + 1
                     If HW_RS485Find.SearchAddress_Active Then
