@@ -26,46 +26,46 @@ Partial Public Class ComPorts
         'return - <current_event_register>,<board_temp>,<current_temp>,<line_freq>
         Dim pos As Integer, posL As Integer, pos_c As Integer, Temp As String
         Dim Result As Integer = 0, ELMENIAReply As Integer, intELMENIAReply_L As Integer
-        Dim parseError As Boolean = False
+        Dim parsedOK As Boolean = False
         Dim delimiter As String = ":"
-        Dim findClassAndSN_Flag As Boolean = False
-        Dim openForm_Flag As Boolean = False
-        Dim errorMessage As String
+        Dim fucPanelClosed As Boolean = False
+        Dim aerPanelClosed As Boolean = False
+        Dim fieldText As String
         Const allGoodFlag = 1
-        Dim D_sURL As String
+        Dim D_sFields As String
 
         ' True when no AER_Panel is open; the register labels are drawn only when this is False.
-        openForm_Flag = (AER_Panel.panelInstance Is Nothing)
-        findClassAndSN_Flag = (FUC_Panel.panelInstance Is Nothing)  'find device SN
+        aerPanelClosed = (AER_Panel.panelInstance Is Nothing)
+        fucPanelClosed = (FUC_Panel.panelInstance Is Nothing)  'find device SN
         'find ":" position
         pos = InStr(Reply, delimiter)
         If pos > 0 Then
             Temp = Microsoft.VisualBasic.Left(Reply, pos - 1)
             If Temp = "D" Then
-                D_sURL = Microsoft.VisualBasic.Mid(Reply, pos + 1)    ' Get second segment
-                If Len(D_sURL) > 0 Then  'second part exists
+                D_sFields = Microsoft.VisualBasic.Mid(Reply, pos + 1)    ' Get second segment
+                If Len(D_sFields) > 0 Then  'second part exists
                     If myCommandInfo.NumOfArg = 0 Then
                         delimiter = ","
-                        posL = InStr(D_sURL, delimiter)
+                        posL = InStr(D_sFields, delimiter)
                         If posL > 0 Then
-                            Temp = Microsoft.VisualBasic.Left(D_sURL, posL - 1)
+                            Temp = Microsoft.VisualBasic.Left(D_sFields, posL - 1)
                             ' The text is stored before it is converted, so a value that is not
                             ' hexadecimal is still kept in the record.
                             allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Temp
 
-                            errorMessage = Temp
-                            Temp = "&H" & errorMessage
+                            fieldText = Temp
+                            Temp = "&H" & fieldText
                             ' CInt on "&H" plus the field reads it as hexadecimal. For example,
                             ' "3FF" gives 1023 (bits 0 to 9 set) and "0A" gives 10 (bits 1 and 3).
                             ' A field with a character that is not a hex digit is logged and the
                             ' reply is not parsed further.
                             If Not IsNumeric(Temp) Then
                                 Console.WriteLine("Argument#1 is not hexadecimal for 'D' command")
-                                Return parseError
+                                Return parsedOK
                             End If
                             ELMENIAReply = CInt(Temp)
 
-                            If Not openForm_Flag Then
+                            If Not aerPanelClosed Then
                                 'Display Register states as 10 labels
                                 Dim flipBitLoop As Byte
                                 Dim bitVal As Integer
@@ -87,23 +87,23 @@ Partial Public Class ComPorts
 
                             ' The register and the labels are already updated by now, so a reply
                             ' that lacks later fields still leaves them changed.
-                            D_sURL = Microsoft.VisualBasic.Mid(D_sURL, posL + 1)
-                            posL = InStr(D_sURL, delimiter)
+                            D_sFields = Microsoft.VisualBasic.Mid(D_sFields, posL + 1)
+                            posL = InStr(D_sFields, delimiter)
                             If posL > 0 Then
-                                Temp = Microsoft.VisualBasic.Left(D_sURL, posL - 1)
-                                errorMessage = Temp
-                                pos_c = InStr(errorMessage, ":")
+                                Temp = Microsoft.VisualBasic.Left(D_sFields, posL - 1)
+                                fieldText = Temp
+                                pos_c = InStr(fieldText, ":")
                                 If pos_c > 0 Then
-                                    errorMessage = Microsoft.VisualBasic.Mid(errorMessage, pos_c + 1)
+                                    fieldText = Microsoft.VisualBasic.Mid(fieldText, pos_c + 1)
                                 Else
                                     Console.WriteLine("Second Delimiter for 'D' command ':' is missing")
                                 End If
                                 ' Everything after the second comma is kept whole, commas
                                 ' included: "3FF,147.47,99.4,0.0" stores "99.4,0.0".
-                                D_sURL = Microsoft.VisualBasic.Mid(D_sURL, posL + 1)
-                                If Len(D_sURL) > 0 Then
-                                    allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = D_sURL
-                                    If Not findClassAndSN_Flag Then
+                                D_sFields = Microsoft.VisualBasic.Mid(D_sFields, posL + 1)
+                                If Len(D_sFields) > 0 Then
+                                    allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = D_sFields
+                                    If Not fucPanelClosed Then
                                     End If
                                 Else
                                     Console.WriteLine("Argument#4 is missing for 'D' command")
@@ -123,12 +123,12 @@ Partial Public Class ComPorts
                         Select Case myCommandInfo.Arguments(0)
                             Case "E", "e"
                                 allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = "E"
-                                If Not findClassAndSN_Flag Then
+                                If Not fucPanelClosed Then
                                 End If
 
                             Case "D", "d"
                                 allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = "D"
-                                If Not findClassAndSN_Flag Then
+                                If Not fucPanelClosed Then
                                 End If
                         End Select
 
@@ -136,21 +136,21 @@ Partial Public Class ComPorts
                     End If
                 Else
                     Console.WriteLine("Argument#1 is missing for 'D' command")
-                    Return parseError
+                    Return parsedOK
                 End If
             Else
                 Console.WriteLine("Command is not: D")
-                Return parseError
+                Return parsedOK
             End If
         Else
             Console.WriteLine("Delimiter for 'D' command ':' is missing")
-            Return parseError
+            Return parsedOK
         End If
         If Result = allGoodFlag Then
-            parseError = True
+            parsedOK = True
         End If
 
-        Return parseError
+        Return parsedOK
     End Function
 
 
@@ -163,13 +163,13 @@ Partial Public Class ComPorts
         'FC s STD (FC STD, FC ACF, FC OP3, FC ACF)
         Dim Temp As String, pos As Integer
         Dim Result As Integer = 0
-        Dim parseError As Boolean = False
+        Dim parsedOK As Boolean = False
         Dim delimiter As String = " "
-        Dim openForm_Flag As Boolean = False
+        Dim fucPanelClosed As Boolean = False
         Dim FC_sAPP As String
         Const allGoodFlag = 1
 
-        openForm_Flag = (FUC_Panel.panelInstance Is Nothing)
+        fucPanelClosed = (FUC_Panel.panelInstance Is Nothing)
         '*******
         'find " " position
         pos = InStr(Reply, delimiter)
@@ -252,7 +252,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).TPoption = "Y"
                             End If
                         End If
-                        If Not openForm_Flag Then
+                        If Not fucPanelClosed Then
                         End If
                     Else    'for application other than "s"
 
@@ -267,11 +267,11 @@ Partial Public Class ComPorts
                     End If
                 Else
                     Console.WriteLine("Reply Argument is missing for 'FC' command")
-                    Return parseError
+                    Return parsedOK
                 End If
             Else
                 Console.WriteLine("Command is not: FC")
-                Return parseError
+                Return parsedOK
             End If
 
         Else    '" " can be absent in STD meter
@@ -293,7 +293,7 @@ Partial Public Class ComPorts
                         MainForm.ToolStripStatusLabel17.Text = "FC:STD"
                         MainForm.TempSensorCalibrationToolStripMenuItem.Enabled = False
 
-                        If Not openForm_Flag Then
+                        If Not fucPanelClosed Then
                         End If
                     Else
                         allGiDevices(MainForm.CurDevInd).TPoption = "N"    'new addition - adjust T/P flag only
@@ -305,16 +305,16 @@ Partial Public Class ComPorts
                 End If
             Else
                 Console.WriteLine("Wrong responce on 'FC' command")
-                Return parseError
+                Return parsedOK
             End If
 
         End If
 
         If Result = allGoodFlag Then
-            parseError = True
+            parsedOK = True
         End If
 
-        Return parseError
+        Return parsedOK
     End Function
 
     ''' <summary>
@@ -328,7 +328,7 @@ Partial Public Class ComPorts
         ' (1 = Sec, 60 = Min, 3600 = Hr, 86400 = Day)
         Dim pos As Integer, pos_c As Integer, Temp As String
         Dim Result As Integer = 0, ELMENIAReply As String
-        Dim parseError As Boolean = False
+        Dim parsedOK As Boolean = False
         Dim delimiter As String = ":"
         Dim closeFormI_Flag As Boolean = False
         Dim closeTotal1Flag As Boolean = False
@@ -518,24 +518,24 @@ Partial Public Class ComPorts
                     End If
                 Else
                     Console.WriteLine("Argument#3 is missing")
-                    Return parseError
+                    Return parsedOK
                 End If
             Else
                 Console.WriteLine("Command is not: U")
-                Return parseError
+                Return parsedOK
             End If
         Else
             Console.WriteLine("Delimiter ':' is missing")
-            Return parseError
+            Return parsedOK
         End If
 
         ' Result is raised only on the zero-or-one-argument path, so only that path returns True.
         ' The multi-field path and every early Return give False.
         If Result = allGoodFlag Then
-            parseError = True
+            parsedOK = True
         End If
 
-        Return parseError
+        Return parsedOK
     End Function
 
 #End Region   'Command Parsing
