@@ -400,17 +400,17 @@ Partial Public Class ComPorts
         Dim dlmChar As String
         Dim tmpControl As Control
         Dim SPunits As String
-        Dim CopyPanelLoaded As Boolean
+        Dim FFPanelLoaded As Boolean
         Dim tmpIndex As Integer
 
         processed = False
         dlmChar = ":"
-        CopyPanelLoaded = False
+        FFPanelLoaded = False
 
         If FF_Panel.panelInstance Is Nothing Then
-            CopyPanelLoaded = False
+            FFPanelLoaded = False
         Else
-            CopyPanelLoaded = True
+            FFPanelLoaded = True
         End If
 
         'Reply format: S
