@@ -9,7 +9,7 @@ Partial Public Class ComPorts
     ''' was sent, not by the reply text. MainForm.CurDevInd must be a valid index into both arrays.
     ''' </summary>
     Friend Function Process_PA_Message(ByVal Reply As String) As Boolean
-        Dim Device As String, Count As Integer, x As Integer, N As Integer, Rest As String
+        Dim Field As String, Count As Integer, x As Integer, N As Integer, Rest As String
         Dim Status As Boolean = False, Delimiter As String = ":", isPresAlmNull As Boolean = False
 
         ' Checked once up front. Panel controls are touched only when a panel instance exists,
@@ -26,24 +26,24 @@ Partial Public Class ComPorts
                         ' "E", low limit "10" and high limit "20".
                         x = InStr(Reply, Delimiter)
                         If x > 0 Then
-                            Device = Left(Reply, x - 1)
-                            If Device = "PAS" Then
+                            Field = Left(Reply, x - 1)
+                            If Field = "PAS" Then
                                 Rest = Mid(Reply, x + 1)
                                 ' After the "PAS" header the fields are separated by commas, not
                                 ' colons.
                                 Delimiter = ","
                                 x = InStr(Rest, Delimiter)
                                 If x > 0 Then
-                                    Device = Left(Rest, x - 1)
+                                    Field = Left(Rest, x - 1)
                                     ' Only "R" means enabled. Every other first field is stored as
                                     ' mode "D".
-                                    If Device = "R" Then
+                                    If Field = "R" Then
                                         allGiDevices(MainForm.CurDevInd).PresAlarmMode = "E"
                                     Else
                                         allGiDevices(MainForm.CurDevInd).PresAlarmMode = "D"
                                     End If
                                     If Not isPresAlmNull Then
-                                        If Device = "R" Then
+                                        If Field = "R" Then
                                             PresAlarmPanel.GetInstance.RadioButton1.Checked = True
                                         Else
                                             PresAlarmPanel.GetInstance.RadioButton1.Checked = False
@@ -53,9 +53,9 @@ Partial Public Class ComPorts
                                     Count = Count + 1
                                     x = InStr(Rest, Delimiter)
                                     If x > 0 Then
-                                        Device = Left(Rest, x - 1)
-                                        allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Device
-                                        If Not isPresAlmNull Then PresAlarmPanel.GetInstance.txtAlarmLPL.Text = Device
+                                        Field = Left(Rest, x - 1)
+                                        allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Field
+                                        If Not isPresAlmNull Then PresAlarmPanel.GetInstance.txtAlarmLPL.Text = Field
                                         Rest = Mid(Rest, x + 1)
                                         Count = Count + 1
                                         ' The high limit is whatever follows the second comma, so
@@ -91,8 +91,8 @@ Partial Public Class ComPorts
                         N = 1
                         ' The reply is the mode letter after "PA", e.g. "PAE" gives Rest "E". It
                         ' is stored as received.
-                        Device = Left(Reply, 2)
-                        If Device = "PA" Then
+                        Field = Left(Reply, 2)
+                        If Field = "PA" Then
                             Rest = Mid(Reply, 3)
                             If Len(Rest) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).PresAlarmMode = Rest
@@ -125,12 +125,12 @@ Partial Public Class ComPorts
                     If .NumOfArg = 2 Then
                         N = 1
                         ' The first three characters, "PAH" or "PAL", pick which limit is stored.
-                        Device = Left(Reply, 3)
+                        Field = Left(Reply, 3)
                         x = InStr(Reply, Delimiter)
                         Rest = Mid(Reply, x + 1)
-                        If Device = "PAH" Then
+                        If Field = "PAH" Then
                             allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Rest
-                        ElseIf Device = "PAL" Then
+                        ElseIf Field = "PAL" Then
                             allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Rest
                         Else
                             Console.WriteLine("Command is not: PA,H or PA,L")

@@ -19,15 +19,15 @@ Partial Public Class ComPorts
 
         Delimiter = ":"
 
-        Dim bTAL As Boolean
+        Dim panelClosed As Boolean
         Dim tmpCntr As Integer
 
         tmpCntr = 0
-        bTAL = False
+        panelClosed = False
         ' Worked out once at entry. Panel controls are only touched when a TempAlarmPanel instance
         ' already exists, so a reply that arrives while the panel is closed updates the device
         ' records only.
-        bTAL = (TempAlarmPanel.panelInstance Is Nothing)
+        panelClosed = (TempAlarmPanel.panelInstance Is Nothing)
 
         Dim curArg As String
         ' Arguments(0) must exist. The match is case-sensitive, so "S" or "e" reaches no branch
@@ -66,7 +66,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
 
-                                If (bTAL = False) Then
+                                If (panelClosed = False) Then
                                     ' Any mode other than "E" unchecks the radio button.
                                     Select Case Value
                                         Case "E"
@@ -87,7 +87,7 @@ Partial Public Class ComPorts
                                     If Len(TempStr) > 0 Then
                                         Value = Left(TempStr, Pos - 1)
                                         allGiDevices(MainForm.CurDevInd).LowTempAlarmLimit = Value
-                                        If (bTAL = False) Then TempAlarmPanel.GetInstance().txtAlarmLTL.Text = Value
+                                        If (panelClosed = False) Then TempAlarmPanel.GetInstance().txtAlarmLTL.Text = Value
                                         TempStr = Mid(TempStr, Pos + 1)
                                         tmpCntr = tmpCntr + 1
                                         Pos = InStr(TempStr, Delimiter)
@@ -95,7 +95,7 @@ Partial Public Class ComPorts
                                             Value = Left(TempStr, Pos - 1)
                                             If Len(TempStr) > 0 Then
                                                 allGiDevices(MainForm.CurDevInd).HighTempAlarmLimit = Value
-                                                If (bTAL = False) Then TempAlarmPanel.GetInstance().txtAlarmHTL.Text = Value
+                                                If (panelClosed = False) Then TempAlarmPanel.GetInstance().txtAlarmHTL.Text = Value
                                                 TempStr = Mid(TempStr, Pos + 1)
                                                 tmpCntr = tmpCntr + 1
                                                 Pos = InStr(TempStr, Delimiter)
@@ -107,7 +107,7 @@ Partial Public Class ComPorts
                                                         ' the control to 5 while the record keeps "5s". A
                                                         ' NumericUpDown throws if the value lies outside its
                                                         ' Minimum to Maximum range.
-                                                        If (bTAL = False) Then TempAlarmPanel.GetInstance().NumericUpDown1.Value = Val(Value)
+                                                        If (panelClosed = False) Then TempAlarmPanel.GetInstance().NumericUpDown1.Value = Val(Value)
                                                         tmpCntr = tmpCntr + 1
                                                         TempStr = Mid(TempStr, Pos + 1)
                                                         If Len(TempStr) > 0 Then
@@ -155,7 +155,7 @@ Partial Public Class ComPorts
                                                                     allGiDevices(MainForm.CurDevInd).TempAlarmLatchCode = Value
                                                                 End If
                                                             End If
-                                                            If (bTAL = False) Then
+                                                            If (panelClosed = False) Then
                                                                 TempAlarmPanel.GetInstance().CheckBox2.Checked = allGiDevices(MainForm.CurDevInd).TempAlarmLatch
                                                                 TempAlarmPanel.GetInstance().CheckBox1.Checked = allGiDevices(MainForm.CurDevInd).TempAlarmLatchHigh
                                                             End If
@@ -371,7 +371,7 @@ Partial Public Class ComPorts
                                 If ((TempStr = "N") Or (TempStr = "L") Or TempStr = "H") Then
                                     allPiDevices(MainForm.CurDevInd).TempAlarmReading = TempStr
                                     tmpCntr = tmpCntr + 1
-                                    If (bTAL = False) Then
+                                    If (panelClosed = False) Then
                                         ' When the alarm is disabled the label shows "D" greyed
                                         ' out, whatever the reading. Otherwise L or H is
                                         ' highlighted yellow and N is shown on the plain
