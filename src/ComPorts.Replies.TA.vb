@@ -29,12 +29,10 @@ Partial Public Class ComPorts
         ' records only.
         panelClosed = (TempAlarmPanel.panelInstance Is Nothing)
 
-        Dim curArg As String
         ' Arguments(0) must exist. The match is case-sensitive, so "S" or "e" reaches no branch
         ' and the function returns False. For s, b, a, E and D an argument count that does not fit
         ' the branch is skipped without a log message.
-        curArg = myCommandInfo.Arguments(0)
-        Select Case curArg
+        Select Case myCommandInfo.Arguments(0)
             Case "s"
                 ' The reply is "TAS:" followed by five comma-separated fields: mode, low limit,
                 ' high limit, delay and latch code. Example: "TAS:E,10,50,5,3" stores mode E,

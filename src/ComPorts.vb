@@ -284,8 +284,7 @@ Partial Public Class ComPorts
     ''' ReadyToTransmit.
     ''' </summary>
     Private Sub ErrorReceived(ByVal sender As Object, ByVal e As SerialErrorReceivedEventArgs)
-        Dim EventType As SerialError = e.EventType
-        Select Case EventType
+        Select Case e.EventType
             Case SerialError.Frame
                 Console.WriteLine("Framing error.")
             Case SerialError.Overrun
