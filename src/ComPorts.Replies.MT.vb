@@ -47,11 +47,11 @@ Partial Public Class ComPorts
         ' The "r", "l" and "f" branches split on this initial ":" value. Only the "s" branch
         ' reassigns DELIMITER, and it does so only within its own branch.
         Dim DELIMITER As String = ":"
-        Dim FirstStartup As Boolean = False
-        Dim SecondStartup As Boolean = False
+        Dim Total1PanelClosed As Boolean = False
+        Dim Total2PanelClosed As Boolean = False
         '
-        FirstStartup = (Total1Panel.panelInstance Is Nothing)
-        SecondStartup = (Total2Panel.panelInstance Is Nothing)
+        Total1PanelClosed = (Total1Panel.panelInstance Is Nothing)
+        Total2PanelClosed = (Total2Panel.panelInstance Is Nothing)
         ' Dispatch is on the sub-command of the request last sent, held in myCommandInfo, not on
         ' the reply text. Each branch then checks that the reply prefix matches that request.
         Select Case ComPorts.myCommandInfo.Arguments(0)
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                                     allGiDevices(MainForm.CurDevInd).Total1Mode = TmpHold
                                     If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then MainForm.ToolStripStatusLabel15.Text = "MT:" + TmpHold
                                 End If
-                                If FirstStartup = False Then
+                                If Total1PanelClosed = False Then
                                     If TmpHold = "E" Then
                                         Total1Panel.GetInstance().RadioButton1.Checked = True
                                     Else
@@ -131,7 +131,7 @@ Partial Public Class ComPorts
                                     Else
                                         allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(TmpHold)
                                     End If
-                                    If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
+                                    If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
                                     Indexer = Indexer + 1
                                     TmpHold = Mid(Reply, (i + 1))
                                     ' The third field is all text after the second comma. Val
@@ -144,7 +144,7 @@ Partial Public Class ComPorts
                                         ' example, "L/min" would give "L".
                                         DELIMITER = "/"
                                         allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(TmpHold)
-                                        If FirstStartup = False Then
+                                        If Total1PanelClosed = False Then
                                             Total1Panel.GetInstance().txtAlarmLFL.Text = TmpHold
                                             DELIMITER = "/"
                                             Reply = allGiDevices(MainForm.CurDevInd).VolFlowUnits
@@ -223,7 +223,7 @@ Partial Public Class ComPorts
                                     allGiDevices(MainForm.CurDevInd).Total1Mode = Reply
                                     MainForm.ToolStripStatusLabel15.Text = "MT:" + allGiDevices(MainForm.CurDevInd).Total1Mode
                                 End If
-                                If FirstStartup = False Then
+                                If Total1PanelClosed = False Then
                                     ' The radio button follows the mode stored for CurDevInd,
                                     ' which can differ from AllPI_TM1_Index in the all-devices
                                     ' view.
@@ -284,7 +284,7 @@ Partial Public Class ComPorts
                                 Reply = Mid(Reply, (i + 1))
                                 If VB.Len(Reply) > 0 Then
                                     allPiDevices(MainForm.CurDevInd).Total1Reading = Reply
-                                    If FirstStartup = False Then Total1Panel.GetInstance.lblToalReading.Text = Reply
+                                    If Total1PanelClosed = False Then Total1Panel.GetInstance.lblToalReading.Text = Reply
                                     ' During process updates, the next poll is started here.
                                     ' Otherwise, unless the all-devices view is running, the
                                     ' process-data display is hidden and the form shrinks to 780
@@ -384,7 +384,7 @@ Partial Public Class ComPorts
                             If VB.Len(Reply) > 0 Then
                                 Indexer = Indexer + 1
                                 allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(Reply)
-                                If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmLFL.Text = CStr(allGiDevices(MainForm.CurDevInd).Total1VolLimit)
+                                If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmLFL.Text = CStr(allGiDevices(MainForm.CurDevInd).Total1VolLimit)
                             Else
                                 Console.WriteLine("MT,L Reply is ampty")
                             End If
@@ -413,7 +413,7 @@ Partial Public Class ComPorts
                             If VB.Len(Reply) > 0 Then
                                 Indexer = Indexer + 1
                                 allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(Reply)
-                                If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
+                                If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
                             Else
                                 Console.WriteLine("Data Field #1 is missing")
                                 Return CommandOk
@@ -439,7 +439,7 @@ Partial Public Class ComPorts
                     If Reply = "MTZ" Then
                         ' The reading is kept as text, so the reset stores the string "0.0".
                         allPiDevices(MainForm.CurDevInd).Total1Reading = "0.0"
-                        If FirstStartup = False Then Total1Panel.GetInstance.lblToalReading.Text = "0.0"
+                        If Total1PanelClosed = False Then Total1Panel.GetInstance.lblToalReading.Text = "0.0"
                     Else
                         Console.WriteLine("Reply is not MTZ")
                         Return CommandOk
