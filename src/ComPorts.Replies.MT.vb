@@ -38,7 +38,7 @@ Partial Public Class ComPorts
 
     Friend Function Process_MT_Message(ByVal Reply As String) As Boolean
         Dim i As Integer
-        Dim Indexer As Integer
+        Dim ArgCount As Integer
         ' -1 until a branch accepts the request, so a wrong argument count or an unknown
         ' sub-command returns False.
         Dim TotalArgs As Integer = -1
@@ -122,7 +122,7 @@ Partial Public Class ComPorts
                                     MainForm.tmrSincAll.Start()
                                 End If
                                 Reply = Mid(Reply, (i + 1))
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                                 i = InStr(Reply, DELIMITER)
                                 If i > 0 Then
                                     TmpHold = Left$(Reply, (i - 1))
@@ -132,13 +132,13 @@ Partial Public Class ComPorts
                                         allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(TmpHold)
                                     End If
                                     If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
-                                    Indexer = Indexer + 1
+                                    ArgCount = ArgCount + 1
                                     TmpHold = Mid(Reply, (i + 1))
                                     ' The third field is all text after the second comma. Val
                                     ' takes the leading number, so "300" gives 300, and text with
                                     ' no leading number gives 0.
                                     If VB.Len(TmpHold) > 0 Then
-                                        Indexer = Indexer + 1
+                                        ArgCount = ArgCount + 1
                                         ' "/" splits the stored flow-units string. Only the part
                                         ' before it labels both totalizer unit fields. For
                                         ' example, "L/min" would give "L".
@@ -205,7 +205,7 @@ Partial Public Class ComPorts
                                 ' AllPI_TM1_Request is set. The device is addressed by
                                 ' AllPI_TM1_Index and the indicator row by AllPI_TM1_RawIndex.
                                 ' Clearing the flag applies a reply once. Without the flag,
-                                ' nothing is stored, but Indexer still counts the field.
+                                ' nothing is stored, but ArgCount still counts the field.
                                 If MainForm.RunAllPIupdateActive = True Then
                                     If MainForm.AllPI_TM1_Request = True Then
                                         allGiDevices(MainForm.AllPI_TM1_Index).Total1Mode = Reply
@@ -248,7 +248,7 @@ Partial Public Class ComPorts
                                         End If
                                     End If
                                 End If
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                             Else
                                 Console.WriteLine("Argument#1 is missing")
                                 Return CommandOk
@@ -350,7 +350,7 @@ Partial Public Class ComPorts
                                             MainForm.tmrAllPIRead.Start()
                                         End If
                                     End If
-                                    Indexer = Indexer + 1
+                                    ArgCount = ArgCount + 1
                                 Else
                                     Console.WriteLine("MT,R reply is empty")
                                     Return CommandOk
@@ -382,7 +382,7 @@ Partial Public Class ComPorts
                         If TmpHold = "MTL" Then
                             Reply = Mid(Reply, (i + 1))
                             If VB.Len(Reply) > 0 Then
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                                 allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(Reply)
                                 If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmLFL.Text = CStr(allGiDevices(MainForm.CurDevInd).Total1VolLimit)
                             Else
@@ -411,7 +411,7 @@ Partial Public Class ComPorts
                         If TmpHold = "MTF" Then
                             Reply = Mid(Reply, (i + 1))
                             If VB.Len(Reply) > 0 Then
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                                 allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(Reply)
                                 If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
                             Else
@@ -449,9 +449,9 @@ Partial Public Class ComPorts
                 End If
 
         End Select
-        ' Indexer counts the reply fields each branch accepted. The result is True only when that
+        ' ArgCount counts the reply fields each branch accepted. The result is True only when that
         ' count equals the TotalArgs set by the branch that ran.
-        If Indexer = TotalArgs Then CommandOk = True
+        If ArgCount = TotalArgs Then CommandOk = True
         Return CommandOk
     End Function
 
