@@ -18,18 +18,18 @@ Partial Public Class ComPorts
         Dim DataField, Delim As String
         Dim DataStr, DataStr1 As String
 
-        Dim PanelIsNull_B As Boolean
-        Dim PanelIsNull_A As Boolean
+        Dim Total1PanelIsNull As Boolean
+        Dim Total2PanelIsNull As Boolean
 
         Delim = ":"  'Init
 
-        PanelIsNull_B = False
-        PanelIsNull_A = False
+        Total1PanelIsNull = False
+        Total2PanelIsNull = False
 
         ' Panel existence is sampled once before parsing, so every later panel update in this call
         ' uses the same snapshot.
-        PanelIsNull_B = (Total1Panel.panelInstance Is Nothing)
-        PanelIsNull_A = (Total2Panel.panelInstance Is Nothing)
+        Total1PanelIsNull = (Total1Panel.panelInstance Is Nothing)
+        Total2PanelIsNull = (Total2Panel.panelInstance Is Nothing)
 
 
         Select Case myCommandInfo.Arguments(0)
@@ -62,7 +62,7 @@ Partial Public Class ComPorts
                                 End If
                                 ' Any mode other than "E" clears the radio button, so an
                                 ' unexpected value reads as disabled.
-                                If PanelIsNull_A = False Then
+                                If Total2PanelIsNull = False Then
                                     Select Case DataField
                                         Case "E"
                                             Total2Panel.GetInstance.RadioButton1.Checked = True
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                                         If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
                                         End If
                                     End If
-                                    If PanelIsNull_A = False Then
+                                    If Total2PanelIsNull = False Then
                                         ' The Double is turned into text implicitly, using the
                                         ' current culture's number format. This differs from Val,
                                         ' which always parses with '.'.
@@ -104,7 +104,7 @@ Partial Public Class ComPorts
                                         Delim = "/"                  'IN this field next delimiter is '/'
 
                                         allGiDevices(MainForm.CurDevInd).Total2VolLimit = Val(DataField)
-                                        If PanelIsNull_A = False Then
+                                        If Total2PanelIsNull = False Then
                                             ' The panel shows the raw reply text, while the record
                                             ' holds the Val result. The two can differ when the
                                             ' field has trailing characters.
@@ -193,7 +193,7 @@ Partial Public Class ComPorts
 
                                 ' The panel follows the stored mode of CurDevInd, not the reply
                                 ' text itself.
-                                If PanelIsNull_A = False Then
+                                If Total2PanelIsNull = False Then
                                     Select Case allGiDevices(MainForm.CurDevInd).Total2Mode
                                         Case "E"
                                             Total2Panel.GetInstance.RadioButton1.Checked = True
@@ -254,7 +254,7 @@ Partial Public Class ComPorts
                                 ' record, not converted to a number.
                                 allPiDevices(MainForm.CurDevInd).Total2Reading = DataStr  'Set Meas reading  
 
-                                If PanelIsNull_A = False Then
+                                If Total2PanelIsNull = False Then
                                     Total2Panel.GetInstance.lblToalReading.Text = DataStr
                                 End If
 
@@ -290,7 +290,7 @@ Partial Public Class ComPorts
                                 ' Val turns empty or non-numeric text into 0, so a malformed echo
                                 ' stores a zero limit.
                                 allGiDevices(MainForm.CurDevInd).Total2VolLimit = Val(DataStr)
-                                If PanelIsNull_A = False Then
+                                If Total2PanelIsNull = False Then
                                     Total2Panel.GetInstance.txtAlarmLFL.Text = allGiDevices(MainForm.CurDevInd).Total2VolLimit
                                 End If
                             Else
@@ -318,7 +318,7 @@ Partial Public Class ComPorts
                                 ' This is stored through Val, like the start-flow field of the
                                 ' PT,S reply.
                                 allGiDevices(MainForm.CurDevInd).StartTotal2atFlow = Val(DataStr)
-                                If PanelIsNull_A = False Then
+                                If Total2PanelIsNull = False Then
                                     Total2Panel.GetInstance.txtAlarmHFL.Text = allGiDevices(MainForm.CurDevInd).StartTotal2atFlow
                                 End If
 
@@ -349,7 +349,7 @@ Partial Public Class ComPorts
                         ' readings use.
                         allPiDevices(MainForm.CurDevInd).Total2Reading = "0.0"
 
-                        If PanelIsNull_A = False Then
+                        If Total2PanelIsNull = False Then
                             Total2Panel.GetInstance.lblToalReading.Text = "0.0"
                         End If
                     Else
