@@ -16,7 +16,7 @@ Partial Public Class ComPorts
         Dim ExpectedFieldCounter, ActualFieldCounter As Integer
         Dim RetVal As Boolean = False
         Dim DataField, Delim As String
-        Dim DataStr, DataStr1 As String
+        Dim DataStr As String
 
         Dim Total1PanelIsNull As Boolean
         Dim Total2PanelIsNull As Boolean
@@ -98,7 +98,6 @@ Partial Public Class ComPorts
                                     DataField = Mid(DataStr, PosC + 1)
                                     If Len(DataField) > 0 Then
                                         ActualFieldCounter += 1
-                                        DataStr1 = DataStr
                                         ' From here on '/' separates the volume unit from the time
                                         ' unit in VolFlowUnits.
                                         Delim = "/"                  'IN this field next delimiter is '/'
@@ -647,8 +646,7 @@ Partial Public Class ComPorts
             ' the unit index. For example, 0.5 × 200 × factor gives 100 × factor. CInt rounds the
             ' index to the nearest integer, with halves going to even. The array must hold an
             ' entry at that index, or an IndexOutOfRangeException is thrown.
-            Dim EngValue As Double = Val(PFS_Value) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)))
-            Return EngValue
+            Return Val(PFS_Value) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)))
         End If
     End Function
 
