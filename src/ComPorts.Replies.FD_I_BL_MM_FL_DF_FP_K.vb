@@ -8,16 +8,16 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideGasTable As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideGasTable = False
         ' True when no CopyFilePanel instance exists. The checks below write to the panel only
         ' when this is False, so GetInstance is called only while an instance already exists.
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         ' True when no GasTablePanel instance exists; its controls are written only when this is
         ' False.
         boolHideGasTable = (GasTablePanel.panelInstance Is Nothing)
@@ -58,7 +58,7 @@ Partial Public Class ComPorts
                             EditConfig.txtBoxes(6).Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
                         End If
 
-                        If Not boolCopyFileActive Then
+                        If Not boolHideCopyFilePanel Then
                             CopyFilePanel.GetInstance().lblDeviceFunction.Text = Reply2
                         End If
                     End If
@@ -104,14 +104,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideFindDirPanel As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideFindDirPanel = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         ' True when no FindDirectoriesPanel instance exists; its controls are written only when
         ' this is False.
         boolHideFindDirPanel = (FindDirectoriesPanel.panelInstance Is Nothing)
@@ -192,14 +192,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideFUCpanel As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideFUCpanel = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         boolHideFUCpanel = (FUC_Panel.panelInstance Is Nothing)
         ' First part of string contains the command
 
@@ -278,14 +278,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideFindDirPanel As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideFindDirPanel = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         boolHideFindDirPanel = (FindDirectoriesPanel.panelInstance Is Nothing)
         ' First part of string contains the command
 
@@ -320,7 +320,7 @@ Partial Public Class ComPorts
                             End If
                         End If
 
-                        If Not boolCopyFileActive Then
+                        If Not boolHideCopyFilePanel Then
                             If Reply2 = "C" Then
                                 ' The label is built from record fields stored by earlier replies,
                                 ' so it shows whatever PulseMeasurInterval or the PWM_NRF fields
@@ -373,14 +373,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideGasTable As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideGasTable = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         boolHideGasTable = (GasTablePanel.panelInstance Is Nothing)
         ' First part of string contains the command
 
@@ -407,7 +407,7 @@ Partial Public Class ComPorts
                             End If
                         End If
 
-                        If Not boolCopyFileActive Then
+                        If Not boolHideCopyFilePanel Then
                             ' The label receives the raw reply text, not the radio-button choice.
                             CopyFilePanel.GetInstance().lblFlowLinearizer.Text = Reply2
                         End If
