@@ -821,7 +821,7 @@ Partial Public Class ComPorts
         Dim boolHideFindDirPanel As Boolean
         Dim intNumReplyData As Integer
         Dim strDelim As String
-        Dim sLine1 As String, sLine2 As String, Kfacmin As String, Kfacmax As String
+        Dim sLine1 As String, sLine2 As String, KfacIndex As String, KfacValue As String
         strDelim = ","
         boolHideFindDirPanel = False
         boolHideFindDirPanel = (FindDirectoriesPanel.panelInstance Is Nothing)
@@ -867,28 +867,28 @@ Partial Public Class ComPorts
 
                                 Case "I"
                                     ' For "KI[1000]ms,1.0", "[" is at 3 and sLine1 is
-                                    ' "1000]ms,1.0". "]" is then at 5, so Kfacmin is "1000" and
+                                    ' "1000]ms,1.0". "]" is then at 5, so KfacIndex is "1000" and
                                     ' the index name is "ms,1.0". Without a "]" the length passed
                                     ' to Mid is -1, and Mid throws.
                                     intIndexofDelimiter = InStr(Reply, "[")
                                     sLine1 = Mid(Reply, intIndexofDelimiter + 1)
                                     intIndexofDelimiter = InStr(sLine1, "]")
-                                    Kfacmin = Mid(sLine1, 1, intIndexofDelimiter - 1)
+                                    KfacIndex = Mid(sLine1, 1, intIndexofDelimiter - 1)
                                     ' The K factor is the text after the comma that follows the
                                     ' unit, "1.0" for "KI[1000]ms,1.0".
-                                    Kfacmax = Mid$(sLine1, InStr(sLine1, ",") + 1)
+                                    KfacValue = Mid$(sLine1, InStr(sLine1, ",") + 1)
                                     allGiDevices(MainForm.CurDevInd).KfactorMode = strReply2
-                                    allGiDevices(MainForm.CurDevInd).KFInternalIndex = Kfacmin
+                                    allGiDevices(MainForm.CurDevInd).KFInternalIndex = KfacIndex
                                     allGiDevices(MainForm.CurDevInd).KFInternalIndexName = Mid(sLine1, intIndexofDelimiter + 1)
-                                    allGiDevices(MainForm.CurDevInd).KFInternalIndexValue = Kfacmax
+                                    allGiDevices(MainForm.CurDevInd).KFInternalIndexValue = KfacValue
 
                                     If Not boolHideFindDirPanel Then
                                         sLine2 = "Internal"
                                         ' The panel gets Val of the bracketed text, 1000 in the
                                         ' example above. A NumericUpDown throws when the value
                                         ' lies outside its Minimum..Maximum.
-                                        FindDirectoriesPanel.GetInstance().numNRFtimeInterval.Value = Val(Kfacmin)
-                                        If CDec(Val(Kfacmin)) > 0 Then
+                                        FindDirectoriesPanel.GetInstance().numNRFtimeInterval.Value = Val(KfacIndex)
+                                        If CDec(Val(KfacIndex)) > 0 Then
 
                                         End If
 
@@ -900,12 +900,12 @@ Partial Public Class ComPorts
                                     allGiDevices(MainForm.CurDevInd).KfactorMode = strReply2
                                     ' Skips the first three characters, so "KU,00000192" yields
                                     ' "00000192".
-                                    Kfacmax = Mid$(Reply, 4)
-                                    allGiDevices(MainForm.CurDevInd).KFUserDefindVal = Kfacmax
+                                    KfacValue = Mid$(Reply, 4)
+                                    allGiDevices(MainForm.CurDevInd).KFUserDefindVal = KfacValue
                                     If Not boolHideFindDirPanel Then
                                         sLine2 = "User Defined"
                                         ' Populate the external window control (textbox) with the User Defined value.
-                                        FindDirectoriesPanel.GetInstance().txtUDKfactor.Text = Kfacmax
+                                        FindDirectoriesPanel.GetInstance().txtUDKfactor.Text = KfacValue
 
                                     End If
 
