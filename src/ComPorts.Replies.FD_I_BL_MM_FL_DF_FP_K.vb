@@ -8,16 +8,16 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideGasTable As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideGasTable = False
         ' True when no CopyFilePanel instance exists. The checks below write to the panel only
         ' when this is False, so GetInstance is called only while an instance already exists.
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         ' True when no GasTablePanel instance exists; its controls are written only when this is
         ' False.
         boolHideGasTable = (GasTablePanel.panelInstance Is Nothing)
@@ -58,7 +58,7 @@ Partial Public Class ComPorts
                             EditConfig.txtBoxes(6).Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
                         End If
 
-                        If Not boolCopyFileActive Then
+                        If Not boolHideCopyFilePanel Then
                             CopyFilePanel.GetInstance().lblDeviceFunction.Text = Reply2
                         End If
                     End If
@@ -104,14 +104,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideFindDirPanel As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideFindDirPanel = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         ' True when no FindDirectoriesPanel instance exists; its controls are written only when
         ' this is False.
         boolHideFindDirPanel = (FindDirectoriesPanel.panelInstance Is Nothing)
@@ -192,14 +192,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideFUCpanel As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideFUCpanel = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         boolHideFUCpanel = (FUC_Panel.panelInstance Is Nothing)
         ' First part of string contains the command
 
@@ -278,14 +278,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideFindDirPanel As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideFindDirPanel = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         boolHideFindDirPanel = (FindDirectoriesPanel.panelInstance Is Nothing)
         ' First part of string contains the command
 
@@ -320,7 +320,7 @@ Partial Public Class ComPorts
                             End If
                         End If
 
-                        If Not boolCopyFileActive Then
+                        If Not boolHideCopyFilePanel Then
                             If Reply2 = "C" Then
                                 ' The label is built from record fields stored by earlier replies,
                                 ' so it shows whatever PulseMeasurInterval or the PWM_NRF fields
@@ -373,14 +373,14 @@ Partial Public Class ComPorts
         Dim Delimeter1 As String
         Dim Reply1 As String, Reply2 As String, i As Integer
         Dim MsgOK As Boolean = False, intReceiveCharCount As Integer
-        Dim boolCopyFileActive As Boolean
+        Dim boolHideCopyFilePanel As Boolean
         Dim boolHideGasTable As Boolean
         Const intNumReplyData As Integer = 1
 
         Delimeter1 = ":"
-        boolCopyFileActive = False
+        boolHideCopyFilePanel = False
         boolHideGasTable = False
-        boolCopyFileActive = (CopyFilePanel.panelInstance Is Nothing)
+        boolHideCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
         boolHideGasTable = (GasTablePanel.panelInstance Is Nothing)
         ' First part of string contains the command
 
@@ -407,7 +407,7 @@ Partial Public Class ComPorts
                             End If
                         End If
 
-                        If Not boolCopyFileActive Then
+                        If Not boolHideCopyFilePanel Then
                             ' The label receives the raw reply text, not the radio-button choice.
                             CopyFilePanel.GetInstance().lblFlowLinearizer.Text = Reply2
                         End If
@@ -821,7 +821,7 @@ Partial Public Class ComPorts
         Dim boolHideFindDirPanel As Boolean
         Dim intNumReplyData As Integer
         Dim strDelim As String
-        Dim sLine1 As String, sLine2 As String, Kfacmin As String, Kfacmax As String
+        Dim sLine1 As String, sLine2 As String, KfacIndex As String, KfacValue As String
         strDelim = ","
         boolHideFindDirPanel = False
         boolHideFindDirPanel = (FindDirectoriesPanel.panelInstance Is Nothing)
@@ -867,28 +867,28 @@ Partial Public Class ComPorts
 
                                 Case "I"
                                     ' For "KI[1000]ms,1.0", "[" is at 3 and sLine1 is
-                                    ' "1000]ms,1.0". "]" is then at 5, so Kfacmin is "1000" and
+                                    ' "1000]ms,1.0". "]" is then at 5, so KfacIndex is "1000" and
                                     ' the index name is "ms,1.0". Without a "]" the length passed
                                     ' to Mid is -1, and Mid throws.
                                     intIndexofDelimiter = InStr(Reply, "[")
                                     sLine1 = Mid(Reply, intIndexofDelimiter + 1)
                                     intIndexofDelimiter = InStr(sLine1, "]")
-                                    Kfacmin = Mid(sLine1, 1, intIndexofDelimiter - 1)
+                                    KfacIndex = Mid(sLine1, 1, intIndexofDelimiter - 1)
                                     ' The K factor is the text after the comma that follows the
                                     ' unit, "1.0" for "KI[1000]ms,1.0".
-                                    Kfacmax = Mid$(sLine1, InStr(sLine1, ",") + 1)
+                                    KfacValue = Mid$(sLine1, InStr(sLine1, ",") + 1)
                                     allGiDevices(MainForm.CurDevInd).KfactorMode = strReply2
-                                    allGiDevices(MainForm.CurDevInd).KFInternalIndex = Kfacmin
+                                    allGiDevices(MainForm.CurDevInd).KFInternalIndex = KfacIndex
                                     allGiDevices(MainForm.CurDevInd).KFInternalIndexName = Mid(sLine1, intIndexofDelimiter + 1)
-                                    allGiDevices(MainForm.CurDevInd).KFInternalIndexValue = Kfacmax
+                                    allGiDevices(MainForm.CurDevInd).KFInternalIndexValue = KfacValue
 
                                     If Not boolHideFindDirPanel Then
                                         sLine2 = "Internal"
                                         ' The panel gets Val of the bracketed text, 1000 in the
                                         ' example above. A NumericUpDown throws when the value
                                         ' lies outside its Minimum..Maximum.
-                                        FindDirectoriesPanel.GetInstance().numNRFtimeInterval.Value = Val(Kfacmin)
-                                        If CDec(Val(Kfacmin)) > 0 Then
+                                        FindDirectoriesPanel.GetInstance().numNRFtimeInterval.Value = Val(KfacIndex)
+                                        If CDec(Val(KfacIndex)) > 0 Then
 
                                         End If
 
@@ -900,12 +900,12 @@ Partial Public Class ComPorts
                                     allGiDevices(MainForm.CurDevInd).KfactorMode = strReply2
                                     ' Skips the first three characters, so "KU,00000192" yields
                                     ' "00000192".
-                                    Kfacmax = Mid$(Reply, 4)
-                                    allGiDevices(MainForm.CurDevInd).KFUserDefindVal = Kfacmax
+                                    KfacValue = Mid$(Reply, 4)
+                                    allGiDevices(MainForm.CurDevInd).KFUserDefindVal = KfacValue
                                     If Not boolHideFindDirPanel Then
                                         sLine2 = "User Defined"
                                         ' Populate the external window control (textbox) with the User Defined value.
-                                        FindDirectoriesPanel.GetInstance().txtUDKfactor.Text = Kfacmax
+                                        FindDirectoriesPanel.GetInstance().txtUDKfactor.Text = KfacValue
 
                                     End If
 

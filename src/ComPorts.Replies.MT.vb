@@ -38,7 +38,7 @@ Partial Public Class ComPorts
 
     Friend Function Process_MT_Message(ByVal Reply As String) As Boolean
         Dim i As Integer
-        Dim Indexer As Integer
+        Dim ArgCount As Integer
         ' -1 until a branch accepts the request, so a wrong argument count or an unknown
         ' sub-command returns False.
         Dim TotalArgs As Integer = -1
@@ -47,11 +47,11 @@ Partial Public Class ComPorts
         ' The "r", "l" and "f" branches split on this initial ":" value. Only the "s" branch
         ' reassigns DELIMITER, and it does so only within its own branch.
         Dim DELIMITER As String = ":"
-        Dim FirstStartup As Boolean = False
-        Dim SecondStartup As Boolean = False
+        Dim Total1PanelClosed As Boolean = False
+        Dim Total2PanelClosed As Boolean = False
         '
-        FirstStartup = (Total1Panel.panelInstance Is Nothing)
-        SecondStartup = (Total2Panel.panelInstance Is Nothing)
+        Total1PanelClosed = (Total1Panel.panelInstance Is Nothing)
+        Total2PanelClosed = (Total2Panel.panelInstance Is Nothing)
         ' Dispatch is on the sub-command of the request last sent, held in myCommandInfo, not on
         ' the reply text. Each branch then checks that the reply prefix matches that request.
         Select Case ComPorts.myCommandInfo.Arguments(0)
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                                     allGiDevices(MainForm.CurDevInd).Total1Mode = TmpHold
                                     If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then MainForm.ToolStripStatusLabel15.Text = "MT:" + TmpHold
                                 End If
-                                If FirstStartup = False Then
+                                If Total1PanelClosed = False Then
                                     If TmpHold = "E" Then
                                         Total1Panel.GetInstance().RadioButton1.Checked = True
                                     Else
@@ -122,7 +122,7 @@ Partial Public Class ComPorts
                                     MainForm.tmrSincAll.Start()
                                 End If
                                 Reply = Mid(Reply, (i + 1))
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                                 i = InStr(Reply, DELIMITER)
                                 If i > 0 Then
                                     TmpHold = Left$(Reply, (i - 1))
@@ -131,20 +131,20 @@ Partial Public Class ComPorts
                                     Else
                                         allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(TmpHold)
                                     End If
-                                    If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
-                                    Indexer = Indexer + 1
+                                    If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
+                                    ArgCount = ArgCount + 1
                                     TmpHold = Mid(Reply, (i + 1))
                                     ' The third field is all text after the second comma. Val
                                     ' takes the leading number, so "300" gives 300, and text with
                                     ' no leading number gives 0.
                                     If VB.Len(TmpHold) > 0 Then
-                                        Indexer = Indexer + 1
+                                        ArgCount = ArgCount + 1
                                         ' "/" splits the stored flow-units string. Only the part
                                         ' before it labels both totalizer unit fields. For
                                         ' example, "L/min" would give "L".
                                         DELIMITER = "/"
                                         allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(TmpHold)
-                                        If FirstStartup = False Then
+                                        If Total1PanelClosed = False Then
                                             Total1Panel.GetInstance().txtAlarmLFL.Text = TmpHold
                                             DELIMITER = "/"
                                             Reply = allGiDevices(MainForm.CurDevInd).VolFlowUnits
@@ -205,7 +205,7 @@ Partial Public Class ComPorts
                                 ' AllPI_TM1_Request is set. The device is addressed by
                                 ' AllPI_TM1_Index and the indicator row by AllPI_TM1_RawIndex.
                                 ' Clearing the flag applies a reply once. Without the flag,
-                                ' nothing is stored, but Indexer still counts the field.
+                                ' nothing is stored, but ArgCount still counts the field.
                                 If MainForm.RunAllPIupdateActive = True Then
                                     If MainForm.AllPI_TM1_Request = True Then
                                         allGiDevices(MainForm.AllPI_TM1_Index).Total1Mode = Reply
@@ -223,7 +223,7 @@ Partial Public Class ComPorts
                                     allGiDevices(MainForm.CurDevInd).Total1Mode = Reply
                                     MainForm.ToolStripStatusLabel15.Text = "MT:" + allGiDevices(MainForm.CurDevInd).Total1Mode
                                 End If
-                                If FirstStartup = False Then
+                                If Total1PanelClosed = False Then
                                     ' The radio button follows the mode stored for CurDevInd,
                                     ' which can differ from AllPI_TM1_Index in the all-devices
                                     ' view.
@@ -248,7 +248,7 @@ Partial Public Class ComPorts
                                         End If
                                     End If
                                 End If
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                             Else
                                 Console.WriteLine("Argument#1 is missing")
                                 Return CommandOk
@@ -284,7 +284,7 @@ Partial Public Class ComPorts
                                 Reply = Mid(Reply, (i + 1))
                                 If VB.Len(Reply) > 0 Then
                                     allPiDevices(MainForm.CurDevInd).Total1Reading = Reply
-                                    If FirstStartup = False Then Total1Panel.GetInstance.lblToalReading.Text = Reply
+                                    If Total1PanelClosed = False Then Total1Panel.GetInstance.lblToalReading.Text = Reply
                                     ' During process updates, the next poll is started here.
                                     ' Otherwise, unless the all-devices view is running, the
                                     ' process-data display is hidden and the form shrinks to 780
@@ -350,7 +350,7 @@ Partial Public Class ComPorts
                                             MainForm.tmrAllPIRead.Start()
                                         End If
                                     End If
-                                    Indexer = Indexer + 1
+                                    ArgCount = ArgCount + 1
                                 Else
                                     Console.WriteLine("MT,R reply is empty")
                                     Return CommandOk
@@ -382,9 +382,9 @@ Partial Public Class ComPorts
                         If TmpHold = "MTL" Then
                             Reply = Mid(Reply, (i + 1))
                             If VB.Len(Reply) > 0 Then
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                                 allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(Reply)
-                                If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmLFL.Text = CStr(allGiDevices(MainForm.CurDevInd).Total1VolLimit)
+                                If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmLFL.Text = CStr(allGiDevices(MainForm.CurDevInd).Total1VolLimit)
                             Else
                                 Console.WriteLine("MT,L Reply is ampty")
                             End If
@@ -411,9 +411,9 @@ Partial Public Class ComPorts
                         If TmpHold = "MTF" Then
                             Reply = Mid(Reply, (i + 1))
                             If VB.Len(Reply) > 0 Then
-                                Indexer = Indexer + 1
+                                ArgCount = ArgCount + 1
                                 allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(Reply)
-                                If FirstStartup = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
+                                If Total1PanelClosed = False Then Total1Panel.GetInstance().txtAlarmHFL.Text = CStr(allGiDevices(MainForm.CurDevInd).StartTotal1atFlow)
                             Else
                                 Console.WriteLine("Data Field #1 is missing")
                                 Return CommandOk
@@ -439,7 +439,7 @@ Partial Public Class ComPorts
                     If Reply = "MTZ" Then
                         ' The reading is kept as text, so the reset stores the string "0.0".
                         allPiDevices(MainForm.CurDevInd).Total1Reading = "0.0"
-                        If FirstStartup = False Then Total1Panel.GetInstance.lblToalReading.Text = "0.0"
+                        If Total1PanelClosed = False Then Total1Panel.GetInstance.lblToalReading.Text = "0.0"
                     Else
                         Console.WriteLine("Reply is not MTZ")
                         Return CommandOk
@@ -449,9 +449,9 @@ Partial Public Class ComPorts
                 End If
 
         End Select
-        ' Indexer counts the reply fields each branch accepted. The result is True only when that
+        ' ArgCount counts the reply fields each branch accepted. The result is True only when that
         ' count equals the TotalArgs set by the branch that ran.
-        If Indexer = TotalArgs Then CommandOk = True
+        If ArgCount = TotalArgs Then CommandOk = True
         Return CommandOk
     End Function
 
