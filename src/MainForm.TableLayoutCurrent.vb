@@ -8,8 +8,6 @@ Imports System.Windows
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-#Region "Subroutines to be tested"
-
     ''' <summary>
     ''' This builds a one-row table for the device at CurDevInd, with 7 columns, or 9 when TPoption
     ''' is "Y". Controls are added to row 0 only, even when RowCount is larger.
@@ -620,8 +618,6 @@ Partial Public Class MainForm
         SyncAllActiveDev()
 
     End Sub
-
-#End Region
 
     Private Sub ZeroAdjustToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
         ZeroAdjustmentControl()
