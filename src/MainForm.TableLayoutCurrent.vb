@@ -381,8 +381,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub cboEngUnit_All_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
         Dim tmpString As String = " "
 
         ctrlTemp = FindFocussedControl(Me)
@@ -390,20 +390,20 @@ Partial Public Class MainForm
             ' The row is derived from the focused control's TabIndex, taking the unit picker as 54
             ' + 4 * row. For example, TabIndex 58 gives row 1. "/" yields a Double and the Integer
             ' assignment rounds to nearest with halves to even, so 60 gives 1.5 and then 2.
-            TemporalWork = (ctrlTemp.TabIndex - 54) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_EU_Index = TemporalInteger
-            strAllPI_EU_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 54) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_EU_Index = DevIndex
+            strAllPI_EU_Address = allGiDevices(DevIndex).RS845Address
 
-            If cboEngUnit(TemporalWork).SelectedIndex < 0 Then Exit Sub
-            If cboEngUnit(TemporalWork).SelectedIndex < 28 Then    'a Volumetric Unit was selected
-                If cboEngUnit(TemporalWork).SelectedItem.ToString <> allGiDevices(TemporalInteger).VolFlowUnits Then     'send the command only if the new value is different
-                    AllPI_EU_Value = cboEngUnit(TemporalWork).SelectedItem.ToString
+            If cboEngUnit(RowIndex).SelectedIndex < 0 Then Exit Sub
+            If cboEngUnit(RowIndex).SelectedIndex < 28 Then    'a Volumetric Unit was selected
+                If cboEngUnit(RowIndex).SelectedItem.ToString <> allGiDevices(DevIndex).VolFlowUnits Then     'send the command only if the new value is different
+                    AllPI_EU_Value = cboEngUnit(RowIndex).SelectedItem.ToString
                     EU_All_PI_Command = ""
                     AllPI_EU_Request = True
                 End If
             Else                        'a User Defined Unit was selected
-                AllPI_EU_Value = cboEngUnit(TemporalWork).SelectedItem.ToString
+                AllPI_EU_Value = cboEngUnit(RowIndex).SelectedItem.ToString
                 EU_All_PI_Command = "UD"
                 AllPI_EU_Request = True
             End If
@@ -457,8 +457,8 @@ Partial Public Class MainForm
 
     Private Sub Tot1_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
 
         ctrlTemp = FindFocussedControl(Me)
@@ -466,13 +466,13 @@ Partial Public Class MainForm
         If ctrlTemp.TabIndex >= 50 Then
             ' The totalizer 1 button is taken as TabIndex 51 + 4 * row, the same stride as the
             ' other row controls, with offset 51.
-            TemporalWork = (ctrlTemp.TabIndex - 51) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_TM1_Index = TemporalInteger
-            AllPI_TM1_RawIndex = TemporalWork
-            strAllPI_TM1_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 51) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_TM1_Index = DevIndex
+            AllPI_TM1_RawIndex = RowIndex
+            strAllPI_TM1_Address = allGiDevices(DevIndex).RS845Address
 
-            If Tot1OnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If Tot1OnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TM1_Value = "E"
             Else
                 AllPI_TM1_Value = "D"
@@ -488,19 +488,19 @@ Partial Public Class MainForm
 
     Private Sub Tot2_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
 
         ctrlTemp = FindFocussedControl(Me)
         If ctrlTemp.TabIndex >= 50 Then
-            TemporalWork = (ctrlTemp.TabIndex - 52) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_TM2_Index = TemporalInteger
-            AllPI_TM2_RawIndex = TemporalWork
-            strAllPI_TM2_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 52) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_TM2_Index = DevIndex
+            AllPI_TM2_RawIndex = RowIndex
+            strAllPI_TM2_Address = allGiDevices(DevIndex).RS845Address
 
-            If Tot2OnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If Tot2OnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TM2_Value = "E"
             Else
                 AllPI_TM2_Value = "D"
@@ -513,18 +513,18 @@ Partial Public Class MainForm
 
     Private Sub Alm_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
         ctrlTemp = FindFocussedControl(Me)
         If ctrlTemp.TabIndex >= 50 Then
-            TemporalWork = (ctrlTemp.TabIndex - 53) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_Alm_Index = TemporalInteger
-            AllPI_Alm_RawIndex = TemporalWork
-            strAllPI_Alm_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 53) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_Alm_Index = DevIndex
+            AllPI_Alm_RawIndex = RowIndex
+            strAllPI_Alm_Address = allGiDevices(DevIndex).RS845Address
 
-            If AlmOnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If AlmOnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_Alm_Value = "E"
             Else
                 AllPI_Alm_Value = "D"
@@ -536,18 +536,18 @@ Partial Public Class MainForm
     End Sub
     Private Sub TAlm_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
         ctrlTemp = FindFocussedControl(Me)
         If ctrlTemp.TabIndex >= 50 Then
-            TemporalWork = (ctrlTemp.TabIndex - 55) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_TAlm_Index = TemporalInteger
-            AllPI_TAlm_RawIndex = TemporalWork
-            strAllPI_TAlm_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 55) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_TAlm_Index = DevIndex
+            AllPI_TAlm_RawIndex = RowIndex
+            strAllPI_TAlm_Address = allGiDevices(DevIndex).RS845Address
 
-            If TAlmOnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If TAlmOnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TAlm_Value = "E"
             Else
                 AllPI_TAlm_Value = "D"
