@@ -19,7 +19,7 @@ Partial Public Class MainForm
         Dim OldMargin As System.Windows.Forms.Padding
         Dim LineIndex As Integer
         Dim UnitString As String = ""
-        Dim strTempWork As String
+        Dim EngUnit As String
 
         GroupBox1.Text = "Meter PI Data"
         GroupBox1.Visible = True
@@ -264,19 +264,19 @@ Partial Public Class MainForm
                            "g/hr", "kg/sec", "kg/min", "kg/hr", "Lb/sec", "Lb/min", "Lb/hr", "t/sec", "t/min", "t/hr", _
                            "User"})
             If CurDevInd >= 0 AndAlso Len(allGiDevices(CurDevInd).VolFlowUnits) > 0 Then
-                strTempWork = allGiDevices(CurDevInd).VolFlowUnits
+                EngUnit = allGiDevices(CurDevInd).VolFlowUnits
                 ' All spaces are removed so the stored unit can match a list entry, e.g. "L / min"
                 ' becomes "L/min". If the result is not in the list, no item is selected and the
                 ' handler exits on SelectedIndex < 0.
                 While True
-                    SpacePosition = InStr(strTempWork, " ")
+                    SpacePosition = InStr(EngUnit, " ")
                     ' A nonzero position counts as True, so a space is removed on every pass until
                     ' InStr returns 0.
-                    If SpacePosition Then strTempWork = Strings.Left(strTempWork, SpacePosition - 1) & Mid(strTempWork, SpacePosition + 1)
+                    If SpacePosition Then EngUnit = Strings.Left(EngUnit, SpacePosition - 1) & Mid(EngUnit, SpacePosition + 1)
                     If SpacePosition = 0 Then Exit While
                 End While
 
-                cboEngUnit(0).SelectedItem = strTempWork
+                cboEngUnit(0).SelectedItem = EngUnit
             Else
                 cboEngUnit(0).SelectedItem = "%"
             End If
