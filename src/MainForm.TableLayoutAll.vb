@@ -17,7 +17,7 @@ Partial Public Class MainForm
         Dim i As Integer
         Dim j As Integer
         Dim EngUnit As String
-        Dim dot As Integer
+        Dim SpacePosition As Integer
         Dim TotalUnits As String
         EngUnit = ""
 
@@ -301,11 +301,11 @@ Partial Public Class MainForm
                         ' Removes every space so the device's unit text can match a list item,
                         ' e.g. "ml / min" becomes "ml/min".
                         Do
-                            dot = InStr(EngUnit, " ")
-                            If dot <> 0 Then
-                                EngUnit = Strings.Left(EngUnit, dot - 1) & Mid(EngUnit, dot + 1)
+                            SpacePosition = InStr(EngUnit, " ")
+                            If SpacePosition <> 0 Then
+                                EngUnit = Strings.Left(EngUnit, SpacePosition - 1) & Mid(EngUnit, SpacePosition + 1)
                             End If
-                        Loop Until dot = 0
+                        Loop Until SpacePosition = 0
                         cboEngUnit(k14).SelectedItem = EngUnit
                     Else
                         ' With no unit reported, the combo falls back to "%".
