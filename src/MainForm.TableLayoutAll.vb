@@ -58,61 +58,61 @@ Partial Public Class MainForm
         ' all), plus 50 and 50 for the temperature columns.
         TableLayoutPanel1.ColumnStyles.Clear()
 
-        Dim cs5 As New ColumnStyle()
-        cs5.SizeType = SizeType.Absolute
-        cs5.Width = 40
-        TableLayoutPanel1.ColumnStyles.Add(cs5)
+        Dim csDevice As New ColumnStyle()
+        csDevice.SizeType = SizeType.Absolute
+        csDevice.Width = 40
+        TableLayoutPanel1.ColumnStyles.Add(csDevice)
 
-        Dim cs0 As New ColumnStyle()
-        cs0.SizeType = SizeType.Absolute
-        cs0.Width = 140
-        TableLayoutPanel1.ColumnStyles.Add(cs0)
+        Dim csTagName As New ColumnStyle()
+        csTagName.SizeType = SizeType.Absolute
+        csTagName.Width = 140
+        TableLayoutPanel1.ColumnStyles.Add(csTagName)
 
-        Dim cs1 As New ColumnStyle()
-        cs1.SizeType = SizeType.Absolute
-        cs1.Width = 120
-        TableLayoutPanel1.ColumnStyles.Add(cs1)
+        Dim csFlowRate As New ColumnStyle()
+        csFlowRate.SizeType = SizeType.Absolute
+        csFlowRate.Width = 120
+        TableLayoutPanel1.ColumnStyles.Add(csFlowRate)
 
-        Dim cs2 As New ColumnStyle()
-        cs2.SizeType = SizeType.Absolute
-        cs2.Width = 160
-        TableLayoutPanel1.ColumnStyles.Add(cs2)
+        Dim csTotalizer As New ColumnStyle()
+        csTotalizer.SizeType = SizeType.Absolute
+        csTotalizer.Width = 160
+        TableLayoutPanel1.ColumnStyles.Add(csTotalizer)
 
-        Dim cs3 As New ColumnStyle()
-        cs3.SizeType = SizeType.Absolute
-        cs3.Width = 120
-        TableLayoutPanel1.ColumnStyles.Add(cs3)
+        Dim csTotalizer2 As New ColumnStyle()
+        csTotalizer2.SizeType = SizeType.Absolute
+        csTotalizer2.Width = 120
+        TableLayoutPanel1.ColumnStyles.Add(csTotalizer2)
 
-        Dim cs4 As New ColumnStyle()
-        cs4.SizeType = SizeType.Absolute
-        cs4.Width = 50
-        TableLayoutPanel1.ColumnStyles.Add(cs4)
+        Dim csFlowAlarm As New ColumnStyle()
+        csFlowAlarm.SizeType = SizeType.Absolute
+        csFlowAlarm.Width = 50
+        TableLayoutPanel1.ColumnStyles.Add(csFlowAlarm)
 
-        Dim cs8 As New ColumnStyle()
-        cs8.SizeType = SizeType.Absolute
-        cs8.Width = 70
-        TableLayoutPanel1.ColumnStyles.Add(cs8)
+        Dim csEngUnit As New ColumnStyle()
+        csEngUnit.SizeType = SizeType.Absolute
+        csEngUnit.Width = 70
+        TableLayoutPanel1.ColumnStyles.Add(csEngUnit)
 
         If NumOfControllers > 0 Then
-            Dim cs11 As New ColumnStyle()
-            cs11.SizeType = SizeType.Absolute
-            cs11.Width = 50
-            TableLayoutPanel1.ColumnStyles.Add(cs11)
+            Dim csTemp As New ColumnStyle()
+            csTemp.SizeType = SizeType.Absolute
+            csTemp.Width = 50
+            TableLayoutPanel1.ColumnStyles.Add(csTemp)
 
-            Dim cs10 As New ColumnStyle()
-            cs10.SizeType = SizeType.Absolute
-            cs10.Width = 50
-            TableLayoutPanel1.ColumnStyles.Add(cs10)
+            Dim csTempAlarm As New ColumnStyle()
+            csTempAlarm.SizeType = SizeType.Absolute
+            csTempAlarm.Width = 50
+            TableLayoutPanel1.ColumnStyles.Add(csTempAlarm)
         End If
 
         TableLayoutPanel1.RowStyles.Clear()
 
         ' Every row is a fixed 24 pixels high.
         For k = 0 To (TableLayoutPanel1.RowCount - 1)
-            Dim cs6 As New RowStyle()
-            cs6.SizeType = SizeType.Absolute
-            cs6.Height = 24
-            TableLayoutPanel1.RowStyles.Add(cs6)
+            Dim RowSty As New RowStyle()
+            RowSty.SizeType = SizeType.Absolute
+            RowSty.Height = 24
+            TableLayoutPanel1.RowStyles.Add(RowSty)
         Next
 
         For i = 0 To (TableLayoutPanel1.RowCount - 1)
