@@ -127,175 +127,175 @@ Partial Public Class MainForm
             TableLayoutPanel1.Controls.Add(DeviceNum(i), 0, i)
         Next
 
-        For k1 = 0 To (TableLayoutPanel1.RowCount - 1)
-            j = AllPIDevIndexes(k1)
-            TagName(k1) = New Label()
-            TagName(k1).Size = New Size(135, 14)
-            TagName(k1).TextAlign = ContentAlignment.BottomLeft
-            TagName(k1).Margin = New Padding(0, 4, 0, 0)
-            If j >= 0 Then TagName(k1).Text = myDeviceName(j)
-            TableLayoutPanel1.Controls.Add(TagName(k1), 1, k1)
+        For row = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(row)
+            TagName(row) = New Label()
+            TagName(row).Size = New Size(135, 14)
+            TagName(row).TextAlign = ContentAlignment.BottomLeft
+            TagName(row).Margin = New Padding(0, 4, 0, 0)
+            If j >= 0 Then TagName(row).Text = myDeviceName(j)
+            TableLayoutPanel1.Controls.Add(TagName(row), 1, row)
         Next
 
-        For k2 = 0 To (TableLayoutPanel1.RowCount - 1)
-            j = AllPIDevIndexes(k2)
-            FlowRate(k2) = New Label()
-            FlowRate(k2).Size = New Size(115, 14)
-            FlowRate(k2).TextAlign = ContentAlignment.BottomLeft
-            FlowRate(k2).Margin = New Padding(0, 4, 0, 0)
-            If j >= 0 Then FlowRate(k2).Text = (allPiDevices(j).VolFlow & " " & allGiDevices(j).VolFlowUnits)
-            TableLayoutPanel1.Controls.Add(FlowRate(k2), 2, k2)
+        For row = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(row)
+            FlowRate(row) = New Label()
+            FlowRate(row).Size = New Size(115, 14)
+            FlowRate(row).TextAlign = ContentAlignment.BottomLeft
+            FlowRate(row).Margin = New Padding(0, 4, 0, 0)
+            If j >= 0 Then FlowRate(row).Text = (allPiDevices(j).VolFlow & " " & allGiDevices(j).VolFlowUnits)
+            TableLayoutPanel1.Controls.Add(FlowRate(row), 2, row)
         Next
 
-        For k10 = 0 To (TableLayoutPanel1.RowCount - 1)
-            j = AllPIDevIndexes(k10)
+        For row = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(row)
 
-            Totalizer(k10) = New Label()
-            Totalizer(k10).Size = New Size(128, 14)
-            Totalizer(k10).TextAlign = ContentAlignment.BottomLeft
-            Totalizer(k10).Margin = New Padding(0, 4, 0, 0)
-            Totalizer(k10).Anchor = AnchorStyles.Left
-            Totalizer(k10).Location = New Point(0, 2)
+            Totalizer(row) = New Label()
+            Totalizer(row).Size = New Size(128, 14)
+            Totalizer(row).TextAlign = ContentAlignment.BottomLeft
+            Totalizer(row).Margin = New Padding(0, 4, 0, 0)
+            Totalizer(row).Anchor = AnchorStyles.Left
+            Totalizer(row).Location = New Point(0, 2)
 
             If j >= 0 Then
                 TotalUnits = GetTotalUnitsAllPI(j)
 
-                Totalizer(k10).Text = (allPiDevices(j).Total1Reading & " " & TotalUnits)
+                Totalizer(row).Text = (allPiDevices(j).Total1Reading & " " & TotalUnits)
             End If
 
             ' The label and its on/off button share one panel so they fit a single cell. The
             ' button is anchored right at 138, which is the panel width 158 minus the button width
             ' 20.
-            Tot1Panel(k10) = New Panel()
-            Tot1Panel(k10).Size = New Size(158, 20)
+            Tot1Panel(row) = New Panel()
+            Tot1Panel(row).Size = New Size(158, 20)
 
-            Tot1OnOff(k10) = New Button()
-            Tot1OnOff(k10).Size = New Size(20, 20)
+            Tot1OnOff(row) = New Button()
+            Tot1OnOff(row).Size = New Size(20, 20)
 
 
-            Tot1OnOff(k10).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Tot1OnOff(k10).Margin = New Padding(0, 0, 0, 0)
+            Tot1OnOff(row).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            Tot1OnOff(row).Margin = New Padding(0, 0, 0, 0)
 
             ' Only mode "D" shows red "D". Any other value, or no device, shows green "E".
             If j >= 0 AndAlso allGiDevices(j).Total1Mode = "D" Then
-                Tot1OnOff(k10).BackColor = System.Drawing.Color.Red
-                Tot1OnOff(k10).Text = "D"
+                Tot1OnOff(row).BackColor = System.Drawing.Color.Red
+                Tot1OnOff(row).Text = "D"
             Else
-                Tot1OnOff(k10).BackColor = System.Drawing.Color.GreenYellow
-                Tot1OnOff(k10).Text = "E"
+                Tot1OnOff(row).BackColor = System.Drawing.Color.GreenYellow
+                Tot1OnOff(row).Text = "E"
             End If
 
-            Tot1OnOff(k10).Anchor = AnchorStyles.Right
-            Tot1OnOff(k10).Location = New Point(138, 0)
-            ' Per-row controls are numbered k * 4 + 51 and up, so that the setpoint handler can
+            Tot1OnOff(row).Anchor = AnchorStyles.Right
+            Tot1OnOff(row).Location = New Point(138, 0)
+            ' Per-row controls are numbered row * 4 + 51 and up, so that the setpoint handler can
             ' recover the row from TabIndex.
-            Tot1OnOff(k10).TabIndex = k10 * 4 + 51
+            Tot1OnOff(row).TabIndex = row * 4 + 51
 
-            AddHandler Tot1OnOff(k10).Click, New EventHandler(AddressOf Tot1_OnOff_All_Click)
-            Tot1Panel(k10).Controls.Add(Totalizer(k10))
-            Tot1Panel(k10).Controls.Add(Tot1OnOff(k10))
-            toolTip1.SetToolTip(Tot1OnOff(k10), "Main Totalizer On/Off control") 'attaching tool tip
+            AddHandler Tot1OnOff(row).Click, New EventHandler(AddressOf Tot1_OnOff_All_Click)
+            Tot1Panel(row).Controls.Add(Totalizer(row))
+            Tot1Panel(row).Controls.Add(Tot1OnOff(row))
+            toolTip1.SetToolTip(Tot1OnOff(row), "Main Totalizer On/Off control") 'attaching tool tip
 
-            TableLayoutPanel1.Controls.Add(Tot1Panel(k10), 3, k10)
+            TableLayoutPanel1.Controls.Add(Tot1Panel(row), 3, row)
 
         Next
 
-        For k12 = 0 To (TableLayoutPanel1.RowCount - 1)
-            j = AllPIDevIndexes(k12)
+        For row = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(row)
 
-            Totalizer2(k12) = New Label()
-            Totalizer2(k12).Size = New Size(88, 14)
-            Totalizer2(k12).TextAlign = ContentAlignment.BottomLeft
-            Totalizer2(k12).Margin = New Padding(0, 4, 0, 0)
-            Totalizer2(k12).Anchor = AnchorStyles.Left
-            Totalizer2(k12).Location = New Point(0, 2)
+            Totalizer2(row) = New Label()
+            Totalizer2(row).Size = New Size(88, 14)
+            Totalizer2(row).TextAlign = ContentAlignment.BottomLeft
+            Totalizer2(row).Margin = New Padding(0, 4, 0, 0)
+            Totalizer2(row).Anchor = AnchorStyles.Left
+            Totalizer2(row).Location = New Point(0, 2)
             If j >= 0 Then
                 TotalUnits = GetTotalUnitsAllPI(j)
 
-                Totalizer2(k12).Text = (allPiDevices(j).Total2Reading & " " & TotalUnits)
+                Totalizer2(row).Text = (allPiDevices(j).Total2Reading & " " & TotalUnits)
             End If
 
-            Tot2Panel(k12) = New Panel()
+            Tot2Panel(row) = New Panel()
             ' 118 - 20 = 98 puts the button at the panel's right edge.
-            Tot2Panel(k12).Size = New Size(118, 20)
+            Tot2Panel(row).Size = New Size(118, 20)
 
-            Tot2OnOff(k12) = New Button()
-            Tot2OnOff(k12).Size = New Size(20, 20)
-            Tot2OnOff(k12).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Tot2OnOff(k12).Margin = New Padding(0, 0, 0, 0)
+            Tot2OnOff(row) = New Button()
+            Tot2OnOff(row).Size = New Size(20, 20)
+            Tot2OnOff(row).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            Tot2OnOff(row).Margin = New Padding(0, 0, 0, 0)
             If j >= 0 AndAlso allGiDevices(j).Total2Mode = "D" Then
-                Tot2OnOff(k12).BackColor = System.Drawing.Color.Red
-                Tot2OnOff(k12).Text = "D"
+                Tot2OnOff(row).BackColor = System.Drawing.Color.Red
+                Tot2OnOff(row).Text = "D"
             Else
-                Tot2OnOff(k12).BackColor = System.Drawing.Color.GreenYellow
-                Tot2OnOff(k12).Text = "E"
+                Tot2OnOff(row).BackColor = System.Drawing.Color.GreenYellow
+                Tot2OnOff(row).Text = "E"
             End If
 
 
-            Tot2OnOff(k12).Anchor = AnchorStyles.Right
-            Tot2OnOff(k12).Location = New Point(98, 0)
-            Tot2OnOff(k12).TabIndex = k12 * 4 + 52
-            AddHandler Tot2OnOff(k12).Click, New EventHandler(AddressOf Tot2_OnOff_All_Click)
-            Tot2Panel(k12).Controls.Add(Totalizer2(k12))
-            Tot2Panel(k12).Controls.Add(Tot2OnOff(k12))
-            toolTip1.SetToolTip(Tot2OnOff(k12), "Pilot Totalizer#2 On/Off control") 'attaching tool tip
+            Tot2OnOff(row).Anchor = AnchorStyles.Right
+            Tot2OnOff(row).Location = New Point(98, 0)
+            Tot2OnOff(row).TabIndex = row * 4 + 52
+            AddHandler Tot2OnOff(row).Click, New EventHandler(AddressOf Tot2_OnOff_All_Click)
+            Tot2Panel(row).Controls.Add(Totalizer2(row))
+            Tot2Panel(row).Controls.Add(Tot2OnOff(row))
+            toolTip1.SetToolTip(Tot2OnOff(row), "Pilot Totalizer#2 On/Off control") 'attaching tool tip
 
-            TableLayoutPanel1.Controls.Add(Tot2Panel(k12), 4, k12)
+            TableLayoutPanel1.Controls.Add(Tot2Panel(row), 4, row)
 
         Next
 
-        For k13 = 0 To (TableLayoutPanel1.RowCount - 1)
-            j = AllPIDevIndexes(k13)
+        For row = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(row)
 
-            FlowAlarm(k13) = New Label()
-            FlowAlarm(k13).Size = New Size(18, 14)
-            FlowAlarm(k13).TextAlign = ContentAlignment.BottomLeft
-            FlowAlarm(k13).Margin = New Padding(0, 0, 0, 0)
-            If j >= 0 Then FlowAlarm(k13).Text = allPiDevices(j).FlowAlarmReading
+            FlowAlarm(row) = New Label()
+            FlowAlarm(row).Size = New Size(18, 14)
+            FlowAlarm(row).TextAlign = ContentAlignment.BottomLeft
+            FlowAlarm(row).Margin = New Padding(0, 0, 0, 0)
+            If j >= 0 Then FlowAlarm(row).Text = allPiDevices(j).FlowAlarmReading
 
-            AlmPanel(k13) = New Panel()
-            AlmPanel(k13).Size = New Size(49, 20)
+            AlmPanel(row) = New Panel()
+            AlmPanel(row).Size = New Size(49, 20)
 
-            AlmOnOff(k13) = New Button()
-            AlmOnOff(k13).Size = New Size(20, 20)
-            AlmOnOff(k13).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            AlmOnOff(k13).Margin = New Padding(0, 0, 0, 0)
+            AlmOnOff(row) = New Button()
+            AlmOnOff(row).Size = New Size(20, 20)
+            AlmOnOff(row).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+            AlmOnOff(row).Margin = New Padding(0, 0, 0, 0)
 
             If j >= 0 AndAlso allGiDevices(j).FlowAlarmMode = "D" Then
-                AlmOnOff(k13).BackColor = System.Drawing.Color.Red
-                AlmOnOff(k13).Text = "D"
+                AlmOnOff(row).BackColor = System.Drawing.Color.Red
+                AlmOnOff(row).Text = "D"
             Else
-                AlmOnOff(k13).BackColor = System.Drawing.Color.GreenYellow
-                AlmOnOff(k13).Text = "E"
+                AlmOnOff(row).BackColor = System.Drawing.Color.GreenYellow
+                AlmOnOff(row).Text = "E"
             End If
 
-            AlmOnOff(k13).Anchor = AnchorStyles.Right
-            AlmOnOff(k13).Location = New Point(28, 0)
-            AlmOnOff(k13).TabIndex = k13 * 4 + 53
-            AddHandler AlmOnOff(k13).Click, New EventHandler(AddressOf Alm_OnOff_All_Click)
-            AlmPanel(k13).Controls.Add(FlowAlarm(k13))
-            AlmPanel(k13).Controls.Add(AlmOnOff(k13))
-            toolTip1.SetToolTip(AlmOnOff(k13), "Alarm On/Off control")
+            AlmOnOff(row).Anchor = AnchorStyles.Right
+            AlmOnOff(row).Location = New Point(28, 0)
+            AlmOnOff(row).TabIndex = row * 4 + 53
+            AddHandler AlmOnOff(row).Click, New EventHandler(AddressOf Alm_OnOff_All_Click)
+            AlmPanel(row).Controls.Add(FlowAlarm(row))
+            AlmPanel(row).Controls.Add(AlmOnOff(row))
+            toolTip1.SetToolTip(AlmOnOff(row), "Alarm On/Off control")
 
-            TableLayoutPanel1.Controls.Add(AlmPanel(k13), 5, k13)
+            TableLayoutPanel1.Controls.Add(AlmPanel(row), 5, row)
 
         Next
 
-        For k14 = 0 To (TableLayoutPanel1.RowCount - 1)
-            j = AllPIDevIndexes(k14)
+        For row = 0 To (TableLayoutPanel1.RowCount - 1)
+            j = AllPIDevIndexes(row)
 
-            cboEngUnit(k14) = New ComboBox()
-            cboEngUnit(k14).Size = New Size(65, 10)
-            cboEngUnit(k14).DropDownStyle = ComboBoxStyle.DropDownList
+            cboEngUnit(row) = New ComboBox()
+            cboEngUnit(row).Size = New Size(65, 10)
+            cboEngUnit(row).DropDownStyle = ComboBoxStyle.DropDownList
 
-            cboEngUnit(k14).Margin = New Padding(2, 0, 0, 0)
-            cboEngUnit(k14).TabIndex = k14 * 4 + 54
+            cboEngUnit(row).Margin = New Padding(2, 0, 0, 0)
+            cboEngUnit(row).TabIndex = row * 4 + 54
 
             If j >= 0 Then
                 ' A freshly created combo is always empty, so the unit list is filled once per
                 ' row.
-                If cboEngUnit(k14).Items.Count = 0 Then
-                    cboEngUnit(k14).Items.AddRange(New Object() {"%", "ml/sec", "ml/min", "ml/hr", "L/sec", "L/min", "L/hr", "m3/sec", "m3/min", "m3/hr", "f3/sec", "f3/min", "f3/hr", "Gl/sec", "Gl/Min", "Gal/hr", "g/sec", "g/min", "g/hr", "kg/sec", "kg/min", "kg/hr", "Lb/sec", "Lb/min", "Lb/hr", "t/sec", "t/min", "t/hr", "User"})
+                If cboEngUnit(row).Items.Count = 0 Then
+                    cboEngUnit(row).Items.AddRange(New Object() {"%", "ml/sec", "ml/min", "ml/hr", "L/sec", "L/min", "L/hr", "m3/sec", "m3/min", "m3/hr", "f3/sec", "f3/min", "f3/hr", "Gl/sec", "Gl/Min", "Gal/hr", "g/sec", "g/min", "g/hr", "kg/sec", "kg/min", "kg/hr", "Lb/sec", "Lb/min", "Lb/hr", "t/sec", "t/min", "t/hr", "User"})
                     If Len(allGiDevices(j).VolFlowUnits) > 0 Then
                         EngUnit = allGiDevices(j).VolFlowUnits
                         ' Removes every space so the device's unit text can match a list item,
@@ -306,68 +306,68 @@ Partial Public Class MainForm
                                 EngUnit = Strings.Left(EngUnit, SpacePosition - 1) & Mid(EngUnit, SpacePosition + 1)
                             End If
                         Loop Until SpacePosition = 0
-                        cboEngUnit(k14).SelectedItem = EngUnit
+                        cboEngUnit(row).SelectedItem = EngUnit
                     Else
                         ' With no unit reported, the combo falls back to "%".
-                        cboEngUnit(k14).SelectedItem = "%"
+                        cboEngUnit(row).SelectedItem = "%"
                     End If
                 End If
             End If
             ' The handler is attached after the initial unit is selected, so only a user's pick
             ' raises cboEngUnit_All_SelectedIndexChanged.
-            AddHandler cboEngUnit(k14).SelectedIndexChanged, AddressOf cboEngUnit_All_SelectedIndexChanged
+            AddHandler cboEngUnit(row).SelectedIndexChanged, AddressOf cboEngUnit_All_SelectedIndexChanged
 
-            TableLayoutPanel1.Controls.Add(cboEngUnit(k14), 6, k14)
+            TableLayoutPanel1.Controls.Add(cboEngUnit(row), 6, row)
 
         Next
 
         If NumOfControllers > 0 Then
 
-            For k8 = 0 To (TableLayoutPanel1.RowCount - 1)
+            For row = 0 To (TableLayoutPanel1.RowCount - 1)
 
-                TempReading(k8) = New Label()
-                TempReading(k8).Size = New Size(49, 14)
-                TempReading(k8).TextAlign = ContentAlignment.BottomLeft
-                TempReading(k8).Margin = New Padding(0, 4, 0, 0)
-                TempReading(k8).Text = "70.1 F"
-                TableLayoutPanel1.Controls.Add(TempReading(k8), 7, k8)
+                TempReading(row) = New Label()
+                TempReading(row).Size = New Size(49, 14)
+                TempReading(row).TextAlign = ContentAlignment.BottomLeft
+                TempReading(row).Margin = New Padding(0, 4, 0, 0)
+                TempReading(row).Text = "70.1 F"
+                TableLayoutPanel1.Controls.Add(TempReading(row), 7, row)
 
             Next
 
-            For k9 = 0 To (TableLayoutPanel1.RowCount - 1)
-                j = AllPIDevIndexes(k9)
+            For row = 0 To (TableLayoutPanel1.RowCount - 1)
+                j = AllPIDevIndexes(row)
 
-                TempAlarm(k9) = New Label()
-                TempAlarm(k9).Size = New Size(18, 14)
-                TempAlarm(k9).TextAlign = ContentAlignment.BottomLeft
-                TempAlarm(k9).Margin = New Padding(0, 0, 0, 0)
-                If j >= 0 Then TempAlarm(k9).Text = allPiDevices(j).TempAlarmReading
+                TempAlarm(row) = New Label()
+                TempAlarm(row).Size = New Size(18, 14)
+                TempAlarm(row).TextAlign = ContentAlignment.BottomLeft
+                TempAlarm(row).Margin = New Padding(0, 0, 0, 0)
+                If j >= 0 Then TempAlarm(row).Text = allPiDevices(j).TempAlarmReading
 
-                TAlmPanel(k9) = New Panel()
-                TAlmPanel(k9).Size = New Size(49, 20)
+                TAlmPanel(row) = New Panel()
+                TAlmPanel(row).Size = New Size(49, 20)
 
-                TAlmOnOff(k9) = New Button()
-                TAlmOnOff(k9).Size = New Size(20, 20)
-                TAlmOnOff(k9).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-                TAlmOnOff(k9).Margin = New Padding(0, 0, 0, 0)
+                TAlmOnOff(row) = New Button()
+                TAlmOnOff(row).Size = New Size(20, 20)
+                TAlmOnOff(row).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+                TAlmOnOff(row).Margin = New Padding(0, 0, 0, 0)
 
                 If j >= 0 AndAlso allGiDevices(j).TempAlarmMode = "D" Then
-                    TAlmOnOff(k9).BackColor = System.Drawing.Color.Red
-                    TAlmOnOff(k9).Text = "D"
+                    TAlmOnOff(row).BackColor = System.Drawing.Color.Red
+                    TAlmOnOff(row).Text = "D"
                 Else
-                    TAlmOnOff(k9).BackColor = System.Drawing.Color.GreenYellow
-                    TAlmOnOff(k9).Text = "E"
+                    TAlmOnOff(row).BackColor = System.Drawing.Color.GreenYellow
+                    TAlmOnOff(row).Text = "E"
                 End If
 
-                TAlmOnOff(k9).Anchor = AnchorStyles.Right
-                TAlmOnOff(k9).Location = New Point(28, 0)
-                TAlmOnOff(k9).TabIndex = k9 * 4 + 55
-                AddHandler TAlmOnOff(k9).Click, New EventHandler(AddressOf TAlm_OnOff_All_Click)
-                TAlmPanel(k9).Controls.Add(TempAlarm(k9))
-                TAlmPanel(k9).Controls.Add(TAlmOnOff(k9))
-                toolTip1.SetToolTip(TAlmOnOff(k9), "Temperature Alarm On/Off control")
+                TAlmOnOff(row).Anchor = AnchorStyles.Right
+                TAlmOnOff(row).Location = New Point(28, 0)
+                TAlmOnOff(row).TabIndex = row * 4 + 55
+                AddHandler TAlmOnOff(row).Click, New EventHandler(AddressOf TAlm_OnOff_All_Click)
+                TAlmPanel(row).Controls.Add(TempAlarm(row))
+                TAlmPanel(row).Controls.Add(TAlmOnOff(row))
+                toolTip1.SetToolTip(TAlmOnOff(row), "Temperature Alarm On/Off control")
 
-                TableLayoutPanel1.Controls.Add(TAlmPanel(k9), 8, k9)
+                TableLayoutPanel1.Controls.Add(TAlmPanel(row), 8, row)
 
             Next
         End If
@@ -398,7 +398,7 @@ Partial Public Class MainForm
                 ' controls whose TabIndex is 50 or more take part in setpoint entry.
                 With FindFocussedControl(Me)
                     If .TabIndex >= 50 Then
-                        ' Maps a tab index back to its table row using the k * 4 + 50 numbering
+                        ' Maps a tab index back to its table row using the row * 4 + 50 numbering
                         ' from InitializeTableLayout, so 62 gives row 3. "/" divides as floating
                         ' point and the Integer assignment rounds, so the row comes back exactly
                         ' only when TabIndex - 50 is a multiple of 4.
