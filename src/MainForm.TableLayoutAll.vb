@@ -407,7 +407,7 @@ Partial Public Class MainForm
 
 
                         ' An empty setpoint box queues nothing.
-                        If Len(SetPoint(iFromTabIndex).Text.ToString) > 0 Then
+                        If Len(SetPoint(iFromTabIndex).Text) > 0 Then
 
                             AllPI_SP_Index = j
 
@@ -452,7 +452,7 @@ Partial Public Class MainForm
 
                 ' Applies only to row 0 and the device at CurDevInd. The value is sent at once as
                 ' "s,<value>", e.g. "s,12.5", rather than being flagged for later.
-                If Len(SetPoint(0).Text.ToString) > 0 Then
+                If Len(SetPoint(0).Text) > 0 Then
 
                     allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text)
                     ' The address is stored before queuing; the command text itself carries only
