@@ -282,33 +282,33 @@ Partial Public Class MainForm
 
                             If Not (PIlogStream Is Nothing) Then
                                 Dim Mk As Integer
-                                Dim S16 As String
-                                Dim mask16 As Integer
-                                Dim ck16 As Integer
+                                Dim DashLine As String
+                                Dim BitMask As Integer
+                                Dim MaskedBit As Integer
                                 Dim DevNum As Integer
 
-                                Dim Line16 As String
-                                Dim Line17 As String
-                                Dim Line18 As String
+                                Dim NameLine As String
+                                Dim TitleLine As String
+                                Dim UnitLine As String
                                 Dim DevNameLen As Integer
 
 
-                                ' Line16 holds device names, Line17 column titles and Line18
+                                ' NameLine holds device names, TitleLine column titles and UnitLine
                                 ' units. Each device's column group is padded with tabs so it sits
                                 ' over the values written by tmrAllPIRecord_Tick.
                                 Mk = 0
-                                Line16 = "Device ID:   " & vbTab & vbTab
-                                Line17 = "Date and Time" & vbTab & vbTab
-                                Line18 = "             " & vbTab & vbTab
-                                S16 = "---------"
+                                NameLine = "Device ID:   " & vbTab & vbTab
+                                TitleLine = "Date and Time" & vbTab & vbTab
+                                UnitLine = "             " & vbTab & vbTab
+                                DashLine = "---------"
 
 
                                 ' Mk counts the set bits 0 to 2 of savedPIlogMask. Example: mask 5
                                 ' (binary 101) gives Mk 2, logging flow rate and P totalizer.
                                 For i = 0 To 2
-                                    mask16 = 1 << i
-                                    ck16 = mask16 And savedPIlogMask
-                                    If (ck16 > 0) Then
+                                    BitMask = 1 << i
+                                    MaskedBit = BitMask And savedPIlogMask
+                                    If (MaskedBit > 0) Then
                                         Mk = Mk + 1
                                     End If
                                 Next
@@ -318,21 +318,21 @@ Partial Public Class MainForm
 
                                 For k = 0 To TotalPIDev - 1
                                     If k > 0 Then
-                                        Line16 = Line16 & vbTab
+                                        NameLine = NameLine & vbTab
                                     End If
                                     DevNum = AllPIDevIndexes(k)
 
                                     ' The header prints the bus index as stored, while the table
                                     ' shows DevNum + 1.
-                                    Line16 = Line16 & "Device# " & AllPIDevIndexes(k).ToString & " : " & myDeviceName(DevNum)
+                                    NameLine = NameLine & "Device# " & AllPIDevIndexes(k).ToString & " : " & myDeviceName(DevNum)
 
                                     ' With one value per device the name needs no extra tab. Two
                                     ' values need one tab and three need three.
                                     If (Mk = 1) Then
                                     ElseIf (Mk = 2) Then
-                                        Line16 = Line16 & vbTab
+                                        NameLine = NameLine & vbTab
                                     Else
-                                        Line16 = Line16 & vbTab & vbTab & vbTab
+                                        NameLine = NameLine & vbTab & vbTab & vbTab
 
                                     End If
 
@@ -340,9 +340,9 @@ Partial Public Class MainForm
                                     LocTotalUnit = GetTotalUnitsAllPI(AllPIDevIndexes(k))
                                     j = 0
                                     For i = 0 To 2
-                                        mask16 = 1 << i
-                                        ck16 = mask16 And savedPIlogMask
-                                        If (ck16 > 0) Then
+                                        BitMask = 1 << i
+                                        MaskedBit = BitMask And savedPIlogMask
+                                        If (MaskedBit > 0) Then
                                             Select Case i
                                                 Case 0
 
@@ -350,57 +350,57 @@ Partial Public Class MainForm
                                                     ' device after the first. Their count depends on Mk.
                                                     If (k > 0) Then
                                                         If (Mk = 1) Then
-                                                            Line17 = Line17 & vbTab & vbTab
-                                                            Line18 = Line18 & vbTab & vbTab
+                                                            TitleLine = TitleLine & vbTab & vbTab
+                                                            UnitLine = UnitLine & vbTab & vbTab
                                                         ElseIf (Mk = 2) Then
-                                                            Line17 = Line17 & vbTab & vbTab
-                                                            Line18 = Line18 & vbTab & vbTab & vbTab
+                                                            TitleLine = TitleLine & vbTab & vbTab
+                                                            UnitLine = UnitLine & vbTab & vbTab & vbTab
                                                         Else
-                                                            Line17 = Line17 & vbTab
-                                                            Line18 = Line18 & vbTab & vbTab
+                                                            TitleLine = TitleLine & vbTab
+                                                            UnitLine = UnitLine & vbTab & vbTab
 
                                                         End If
 
                                                     End If
 
 
-                                                    Line17 = Line17 & "Flow Rate  "
-                                                    Line18 = Line18 & ComPorts.allGiDevices(AllPIDevIndexes(k)).VolFlowUnits
+                                                    TitleLine = TitleLine & "Flow Rate  "
+                                                    UnitLine = UnitLine & ComPorts.allGiDevices(AllPIDevIndexes(k)).VolFlowUnits
 
                                                 Case 1
                                                     If (k > 0) Then
                                                         If (Mk > 0) Then
                                                             If (Mk = 1) Then
-                                                                Line17 = Line17 & vbTab & vbTab
-                                                                Line18 = Line18 & vbTab & vbTab
+                                                                TitleLine = TitleLine & vbTab & vbTab
+                                                                UnitLine = UnitLine & vbTab & vbTab
                                                             ElseIf (Mk = 2) Then
-                                                                Line17 = Line17 & vbTab
-                                                                Line18 = Line18 & vbTab & vbTab
+                                                                TitleLine = TitleLine & vbTab
+                                                                UnitLine = UnitLine & vbTab & vbTab
                                                             Else
-                                                                Line17 = Line17 & vbTab
-                                                                Line18 = Line18 & vbTab & vbTab
+                                                                TitleLine = TitleLine & vbTab
+                                                                UnitLine = UnitLine & vbTab & vbTab
 
                                                             End If
 
                                                         End If
 
                                                     Else
-                                                        Line17 = Line17 & vbTab
-                                                        Line18 = Line18 & vbTab & vbTab & vbTab
+                                                        TitleLine = TitleLine & vbTab
+                                                        UnitLine = UnitLine & vbTab & vbTab & vbTab
 
                                                     End If
-                                                    Line18 = Line18 & LocTotalUnit
-                                                    Line17 = Line17 & "M Totalizer  "
+                                                    UnitLine = UnitLine & LocTotalUnit
+                                                    TitleLine = TitleLine & "M Totalizer  "
 
 
                                                 Case 2
                                                     If (Mk > 0) Then
-                                                        Line17 = Line17 & vbTab
-                                                        Line18 = Line18 & vbTab & vbTab & vbTab
+                                                        TitleLine = TitleLine & vbTab
+                                                        UnitLine = UnitLine & vbTab & vbTab & vbTab
 
                                                     End If
-                                                    Line17 = Line17 & "P Totalizer  "
-                                                    Line18 = Line18 & LocTotalUnit
+                                                    TitleLine = TitleLine & "P Totalizer  "
+                                                    UnitLine = UnitLine & LocTotalUnit
 
                                             End Select
                                             j = j + 1
@@ -409,21 +409,21 @@ Partial Public Class MainForm
                                     Next
 
                                 Next
-                                ' Tabs count as one character each in Len. Example: a Line16 of 50
+                                ' Tabs count as one character each in Len. Example: a NameLine of 50
                                 ' characters gives 9 + 61 = 70 dashes.
-                                DevNameLen = Len(Line16)
+                                DevNameLen = Len(NameLine)
 
                                 For i = 0 To DevNameLen + 10
-                                    S16 = S16 & "-"
+                                    DashLine = DashLine & "-"
                                 Next
 
                                 ' With no mask bit set nothing is written, but the header is still
                                 ' marked done below.
                                 If (Mk > 0) Then
-                                    PIsw.WriteLine(Line16)
-                                    PIsw.WriteLine(Line17)
-                                    PIsw.WriteLine(Line18)
-                                    PIsw.WriteLine(S16)
+                                    PIsw.WriteLine(NameLine)
+                                    PIsw.WriteLine(TitleLine)
+                                    PIsw.WriteLine(UnitLine)
+                                    PIsw.WriteLine(DashLine)
                                     PIsw.WriteLine(" ")
                                 End If
                             Else
