@@ -676,7 +676,7 @@ Partial Public Class MainForm
         Dim RecTime As String
         Dim i As Integer
         Dim k As Integer
-        Dim VolFlowLen As Integer
+        Dim ValueLen As Integer
 
 
         If PILogFileOpened Then
@@ -696,7 +696,7 @@ Partial Public Class MainForm
                             If (a > 0) Then
                                 Select Case i
                                     Case 0
-                                        VolFlowLen = Len(ComPorts.allPiDevices(AllPIDevIndexes(k)).VolFlow)
+                                        ValueLen = Len(ComPorts.allPiDevices(AllPIDevIndexes(k)).VolFlow)
 
                                         If (Mk > 0) Then
                                         End If
@@ -705,21 +705,21 @@ Partial Public Class MainForm
                                         ' longer ones. Example: with one value per device, 12.345
                                         ' is followed by three tabs and 123456.789 by two.
                                         If (TotalRecPVNumber = 1) Then
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab & vbTab
                                             End If
 
                                         ElseIf TotalRecPVNumber = 2 Then
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab
                                             End If
 
                                         Else
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab
@@ -729,7 +729,7 @@ Partial Public Class MainForm
 
                                         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
                                     Case 1
-                                        VolFlowLen = Len(ComPorts.allPiDevices(AllPIDevIndexes(k)).Total1Reading)
+                                        ValueLen = Len(ComPorts.allPiDevices(AllPIDevIndexes(k)).Total1Reading)
 
                                         If (Mk > 0) Then
 
@@ -737,21 +737,21 @@ Partial Public Class MainForm
                                         Line = Line & ComPorts.allPiDevices(AllPIDevIndexes(k)).Total1Reading
 
                                         If (TotalRecPVNumber = 1) Then
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab & vbTab
                                             End If
 
                                         ElseIf TotalRecPVNumber = 2 Then
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab
                                             End If
 
                                         Else
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab
@@ -761,28 +761,28 @@ Partial Public Class MainForm
                                         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
                                     Case 2
-                                        VolFlowLen = Len(ComPorts.allPiDevices(AllPIDevIndexes(k)).Total2Reading)
+                                        ValueLen = Len(ComPorts.allPiDevices(AllPIDevIndexes(k)).Total2Reading)
                                         If (Mk > 0) Then
 
                                         End If
                                         Line = Line & ComPorts.allPiDevices(AllPIDevIndexes(k)).Total2Reading
 
                                         If (TotalRecPVNumber = 1) Then
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab & vbTab
                                             End If
 
                                         ElseIf TotalRecPVNumber = 2 Then
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab
                                             End If
 
                                         Else
-                                            If VolFlowLen < 9 Then
+                                            If ValueLen < 9 Then
                                                 Line = Line & vbTab & vbTab
                                             Else
                                                 Line = Line & vbTab
