@@ -469,7 +469,7 @@ Partial Public Class MainForm
         Dim DevNum As Integer
         Dim CellId As Integer
 
-        Dim TotalUnitNonst As String
+        Dim TotalUnits As String
         Dim logTextString As String
         '------------------------------------------
         PITable.Columns.Add("Device", System.Type.GetType("System.String"))
@@ -508,11 +508,11 @@ Partial Public Class MainForm
                 '=======================================================================
                 '=======================================================================
 
-                TotalUnitNonst = GetTotalUnitsAllPI(DevNum)
-                DataRow.Item("Totalizer #1") = ComPorts.allPiDevices(DevNum).Total1Reading & " " & TotalUnitNonst
-                Totalizer(j).Text = ComPorts.allPiDevices(DevNum).Total1Reading & " " & TotalUnitNonst
-                DataRow.Item("Totalizer #2") = ComPorts.allPiDevices(DevNum).Total2Reading & " " & TotalUnitNonst
-                Totalizer2(j).Text = ComPorts.allPiDevices(DevNum).Total2Reading & " " & TotalUnitNonst
+                TotalUnits = GetTotalUnitsAllPI(DevNum)
+                DataRow.Item("Totalizer #1") = ComPorts.allPiDevices(DevNum).Total1Reading & " " & TotalUnits
+                Totalizer(j).Text = ComPorts.allPiDevices(DevNum).Total1Reading & " " & TotalUnits
+                DataRow.Item("Totalizer #2") = ComPorts.allPiDevices(DevNum).Total2Reading & " " & TotalUnits
+                Totalizer2(j).Text = ComPorts.allPiDevices(DevNum).Total2Reading & " " & TotalUnits
 
                 DataRow.Item("F Alarm") = ComPorts.allPiDevices(DevNum).FlowAlarmReading
                 FlowAlarm(j).Text = ComPorts.allPiDevices(DevNum).FlowAlarmReading
