@@ -53,7 +53,7 @@ Partial Public Class MainForm
     ''' calibration dialog and queues the device commands, then shows the dialog modally.
     ''' </summary>
     Private Sub AnalogOutCalibrationToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalogOutCalibrationToolStripMenuItem1.Click
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
 
@@ -68,10 +68,10 @@ Partial Public Class MainForm
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
         ' This is passed as MsgBox's third argument, the title, so the text appears in the title
         ' bar.
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
         ' Display message.
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
             'Port availability and State check
@@ -145,7 +145,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub GasTableCalibrationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GasTableCalibrationToolStripMenuItem.Click
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
         If UserPort1.PortOpen = False Then
@@ -159,9 +159,9 @@ Partial Public Class MainForm
         "Do You Want to perform Linearizer Table Calibration?"    ' Define message.
         style = MsgBoxStyle.DefaultButton2 Or _
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
             LTCalibration.ShowDialog()
@@ -172,7 +172,7 @@ Partial Public Class MainForm
     ''' The port is opened before the warning, so it stays open even if the user cancels.
     ''' </summary>
     Private Sub HWRS485AddressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HWRS485AddressToolStripMenuItem.Click
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
         Dim timecounter As Double = 100
@@ -183,7 +183,7 @@ Partial Public Class MainForm
             "Do You have only One ELMENIA Flow Meter connected to the RS-485 bus?"    ' Define message.
         style = MsgBoxStyle.DefaultButton2 Or _
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
         If UserPort1.PortOpen = False Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
@@ -193,7 +193,7 @@ Partial Public Class MainForm
         End If
 
         ' Display message.
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
             ' The dialog's AddressHold and the form's current address are both seeded from the
@@ -218,7 +218,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub TempSensorCalibrationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TempSensorCalibrationToolStripMenuItem.Click
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
         ' The port is opened before the prompt, so Cancel still leaves it open.
@@ -233,10 +233,10 @@ Partial Public Class MainForm
         "Do You Want to perform Temperature Sensor Calibration?"    ' Define message.
         style = MsgBoxStyle.DefaultButton2 Or _
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
         ' Display message.
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
 
@@ -254,7 +254,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub PressSensorCalibrationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
         If UserPort1.PortOpen = False Then
@@ -268,10 +268,10 @@ Partial Public Class MainForm
         "Do You Want to perform Pressure Sensor Calibration?"    ' Define message.
         style = MsgBoxStyle.DefaultButton2 Or _
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
         ' Display message.
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
 
@@ -300,7 +300,7 @@ Partial Public Class MainForm
     ''' SetSpanUsingPulsWidth = True, "mm,w" instead of "mm,c", and no "i,5000".
     ''' </summary>
     Private Sub PulseWidthToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PulseWidthToolStripMenuItem.Click
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
         Dim timecounter As Double = 100
@@ -309,7 +309,7 @@ Partial Public Class MainForm
         "Do You Want to perform Linearizer Table Initialization?"    ' Define message.
         style = MsgBoxStyle.DefaultButton2 Or _
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
         'Port availability and State check
         If UserPort1.PortOpen = False Then
@@ -323,7 +323,7 @@ Partial Public Class MainForm
         ' This is set before the prompt, so it holds "2000" whether or not the user proceeds.
         PulseMeasureIntervalHold = "2000"
         ' Display message.
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
             SetSpanActive = True
@@ -356,7 +356,7 @@ Partial Public Class MainForm
     ''' restarts flow measuring with "i,5000".
     ''' </summary>
     Private Sub PulseCountsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PulseCountsToolStripMenuItem.Click
-        Dim msg, defaultValue As String
+        Dim msg, title As String
         Dim style As MsgBoxStyle
         Dim response As MsgBoxResult
         Dim timecounter As Double = 100
@@ -365,7 +365,7 @@ Partial Public Class MainForm
         "Do You Want to perform Linearizer Table Initialization?"    ' Define message.
         style = MsgBoxStyle.DefaultButton2 Or _
                 MsgBoxStyle.Information Or MsgBoxStyle.OkCancel   ' define buttons and Title
-        defaultValue = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set default value.
+        title = "Click [OK] to Proceed, [Cancel] to Quit"             ' Set title.
 
         'Port availability and State check
         If UserPort1.PortOpen = False Then
@@ -377,7 +377,7 @@ Partial Public Class MainForm
 
         PulseMeasureIntervalHold = "2000"
         ' Display message.
-        response = MsgBox(msg, style, defaultValue)
+        response = MsgBox(msg, style, title)
 
         If response = MsgBoxResult.Ok Then
             SetSpanActive = True
