@@ -8,8 +8,6 @@ Imports System.Windows
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-#Region "Subroutines to be tested"
-
     ''' <summary>
     ''' This builds a one-row table for the device at CurDevInd, with 7 columns, or 9 when TPoption
     ''' is "Y". Controls are added to row 0 only, even when RowCount is larger.
@@ -21,7 +19,7 @@ Partial Public Class MainForm
         Dim OldMargin As System.Windows.Forms.Padding
         Dim LineIndex As Integer
         Dim UnitString As String = ""
-        Dim strTempWork As String
+        Dim EngUnit As String
 
         GroupBox1.Text = "Meter PI Data"
         GroupBox1.Visible = True
@@ -266,19 +264,19 @@ Partial Public Class MainForm
                            "g/hr", "kg/sec", "kg/min", "kg/hr", "Lb/sec", "Lb/min", "Lb/hr", "t/sec", "t/min", "t/hr", _
                            "User"})
             If CurDevInd >= 0 AndAlso Len(allGiDevices(CurDevInd).VolFlowUnits) > 0 Then
-                strTempWork = allGiDevices(CurDevInd).VolFlowUnits
+                EngUnit = allGiDevices(CurDevInd).VolFlowUnits
                 ' All spaces are removed so the stored unit can match a list entry, e.g. "L / min"
                 ' becomes "L/min". If the result is not in the list, no item is selected and the
                 ' handler exits on SelectedIndex < 0.
                 While True
-                    SpacePosition = InStr(strTempWork, " ")
+                    SpacePosition = InStr(EngUnit, " ")
                     ' A nonzero position counts as True, so a space is removed on every pass until
                     ' InStr returns 0.
-                    If SpacePosition Then strTempWork = Strings.Left(strTempWork, SpacePosition - 1) & Mid(strTempWork, SpacePosition + 1)
+                    If SpacePosition Then EngUnit = Strings.Left(EngUnit, SpacePosition - 1) & Mid(EngUnit, SpacePosition + 1)
                     If SpacePosition = 0 Then Exit While
                 End While
 
-                cboEngUnit(0).SelectedItem = strTempWork
+                cboEngUnit(0).SelectedItem = EngUnit
             Else
                 cboEngUnit(0).SelectedItem = "%"
             End If
@@ -383,8 +381,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub cboEngUnit_All_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
         Dim tmpString As String = " "
 
         ctrlTemp = FindFocussedControl(Me)
@@ -392,20 +390,20 @@ Partial Public Class MainForm
             ' The row is derived from the focused control's TabIndex, taking the unit picker as 54
             ' + 4 * row. For example, TabIndex 58 gives row 1. "/" yields a Double and the Integer
             ' assignment rounds to nearest with halves to even, so 60 gives 1.5 and then 2.
-            TemporalWork = (ctrlTemp.TabIndex - 54) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_EU_Index = TemporalInteger
-            strAllPI_EU_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 54) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_EU_Index = DevIndex
+            strAllPI_EU_Address = allGiDevices(DevIndex).RS845Address
 
-            If cboEngUnit(TemporalWork).SelectedIndex < 0 Then Exit Sub
-            If cboEngUnit(TemporalWork).SelectedIndex < 28 Then    'a Volumetric Unit was selected
-                If cboEngUnit(TemporalWork).SelectedItem.ToString <> allGiDevices(TemporalInteger).VolFlowUnits Then     'send the command only if the new value is different
-                    AllPI_EU_Value = cboEngUnit(TemporalWork).SelectedItem.ToString
+            If cboEngUnit(RowIndex).SelectedIndex < 0 Then Exit Sub
+            If cboEngUnit(RowIndex).SelectedIndex < 28 Then    'a Volumetric Unit was selected
+                If cboEngUnit(RowIndex).SelectedItem.ToString <> allGiDevices(DevIndex).VolFlowUnits Then     'send the command only if the new value is different
+                    AllPI_EU_Value = cboEngUnit(RowIndex).SelectedItem.ToString
                     EU_All_PI_Command = ""
                     AllPI_EU_Request = True
                 End If
             Else                        'a User Defined Unit was selected
-                AllPI_EU_Value = cboEngUnit(TemporalWork).SelectedItem.ToString
+                AllPI_EU_Value = cboEngUnit(RowIndex).SelectedItem.ToString
                 EU_All_PI_Command = "UD"
                 AllPI_EU_Request = True
             End If
@@ -459,8 +457,8 @@ Partial Public Class MainForm
 
     Private Sub Tot1_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
 
         ctrlTemp = FindFocussedControl(Me)
@@ -468,13 +466,13 @@ Partial Public Class MainForm
         If ctrlTemp.TabIndex >= 50 Then
             ' The totalizer 1 button is taken as TabIndex 51 + 4 * row, the same stride as the
             ' other row controls, with offset 51.
-            TemporalWork = (ctrlTemp.TabIndex - 51) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_TM1_Index = TemporalInteger
-            AllPI_TM1_RawIndex = TemporalWork
-            strAllPI_TM1_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 51) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_TM1_Index = DevIndex
+            AllPI_TM1_RawIndex = RowIndex
+            strAllPI_TM1_Address = allGiDevices(DevIndex).RS845Address
 
-            If Tot1OnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If Tot1OnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TM1_Value = "E"
             Else
                 AllPI_TM1_Value = "D"
@@ -490,19 +488,19 @@ Partial Public Class MainForm
 
     Private Sub Tot2_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
 
         ctrlTemp = FindFocussedControl(Me)
         If ctrlTemp.TabIndex >= 50 Then
-            TemporalWork = (ctrlTemp.TabIndex - 52) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_TM2_Index = TemporalInteger
-            AllPI_TM2_RawIndex = TemporalWork
-            strAllPI_TM2_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 52) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_TM2_Index = DevIndex
+            AllPI_TM2_RawIndex = RowIndex
+            strAllPI_TM2_Address = allGiDevices(DevIndex).RS845Address
 
-            If Tot2OnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If Tot2OnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TM2_Value = "E"
             Else
                 AllPI_TM2_Value = "D"
@@ -515,18 +513,18 @@ Partial Public Class MainForm
 
     Private Sub Alm_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
         ctrlTemp = FindFocussedControl(Me)
         If ctrlTemp.TabIndex >= 50 Then
-            TemporalWork = (ctrlTemp.TabIndex - 53) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_Alm_Index = TemporalInteger
-            AllPI_Alm_RawIndex = TemporalWork
-            strAllPI_Alm_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 53) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_Alm_Index = DevIndex
+            AllPI_Alm_RawIndex = RowIndex
+            strAllPI_Alm_Address = allGiDevices(DevIndex).RS845Address
 
-            If AlmOnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If AlmOnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_Alm_Value = "E"
             Else
                 AllPI_Alm_Value = "D"
@@ -538,18 +536,18 @@ Partial Public Class MainForm
     End Sub
     Private Sub TAlm_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrlTemp As Control
-        Dim TemporalInteger As Integer
-        Dim TemporalWork As Integer
+        Dim DevIndex As Integer
+        Dim RowIndex As Integer
 
         ctrlTemp = FindFocussedControl(Me)
         If ctrlTemp.TabIndex >= 50 Then
-            TemporalWork = (ctrlTemp.TabIndex - 55) / 4
-            TemporalInteger = AllPIDevIndexes(TemporalWork)
-            AllPI_TAlm_Index = TemporalInteger
-            AllPI_TAlm_RawIndex = TemporalWork
-            strAllPI_TAlm_Address = allGiDevices(TemporalInteger).RS845Address
+            RowIndex = (ctrlTemp.TabIndex - 55) / 4
+            DevIndex = AllPIDevIndexes(RowIndex)
+            AllPI_TAlm_Index = DevIndex
+            AllPI_TAlm_RawIndex = RowIndex
+            strAllPI_TAlm_Address = allGiDevices(DevIndex).RS845Address
 
-            If TAlmOnOff(TemporalWork).Text = "D" Then                      'determine if it is set for OFF or ON length of time
+            If TAlmOnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TAlm_Value = "E"
             Else
                 AllPI_TAlm_Value = "D"
@@ -620,8 +618,6 @@ Partial Public Class MainForm
         SyncAllActiveDev()
 
     End Sub
-
-#End Region
 
     Private Sub ZeroAdjustToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
         ZeroAdjustmentControl()
