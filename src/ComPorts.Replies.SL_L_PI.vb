@@ -24,13 +24,13 @@ Partial Public Class ComPorts 'Declare Partial Class
         Dim NoErr As Boolean = False
         Dim Delimeter As String = ":"
 
-        Dim blnSEL_Panel As Boolean = False
-        Dim blnSEM_Panel As Boolean = False
+        Dim SEL_PanelClosed As Boolean = False
+        Dim SEM_PanelClosed As Boolean = False
 
         ' These flags are True when no panel instance exists. Every "= False" test below therefore
         ' means "the panel is open", and UI writes are skipped when it is not.
-        blnSEL_Panel = (SEL_Panel.panelInstance Is Nothing)
-        blnSEM_Panel = (SEM_Panel.panelInstance Is Nothing)
+        SEL_PanelClosed = (SEL_Panel.panelInstance Is Nothing)
+        SEM_PanelClosed = (SEM_Panel.panelInstance Is Nothing)
         Select Case myCommandInfo.Arguments(0)
             Case "s"
                 ExpectCnt = 2
@@ -49,7 +49,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                             ' The raw text is stored even if it is not numeric. Only the display
                             ' value goes through Val, which yields 0 for non-numeric text.
                             allGiDevices(MainForm.CurDevInd).SEL_CI = SubStr
-                            If blnSEL_Panel = False Then
+                            If SEL_PanelClosed = False Then
                                 SEL_Panel.GetInstance.lblSEL_CI.Text = SubStr
                                 ' The spinner shows the stored number minus one, but never goes
                                 ' below zero. Example: "5" shows 4, "0" shows 0, "abc" shows 0.
@@ -69,7 +69,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                             SubStr = Mid(Data, b + 1) 'Can be a ASCII string or BLANK
                             If Len(SubStr) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).SEL_RC = SubStr
-                                If blnSEL_Panel = False Then
+                                If SEL_PanelClosed = False Then
                                     SEL_Panel.GetInstance.lblSEL_RC.Text = SubStr
                                 End If
                                 Cnt = Cnt + 1
@@ -105,7 +105,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                                 ' Text that is not hex makes CInt throw.
                                 SubStr = "&H" + Data
                                 ValMask = CInt(SubStr)
-                                If blnSEM_Panel = False Then
+                                If SEM_PanelClosed = False Then
                                     ' Only bits 0 to 15 are read, one checkbox per bit. Any higher
                                     ' bits in the reply are ignored.
                                     For i As Byte = 0 To 15
@@ -140,7 +140,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                             If Len(Data) > 0 Then
                                 SubStr = "&H" + Data
                                 ValMask = CInt(SubStr)
-                                If blnSEM_Panel = False Then
+                                If SEM_PanelClosed = False Then
                                     For i As Byte = 0 To 15
                                         AndMask = 1 << i
                                         Result = AndMask And ValMask
@@ -175,7 +175,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                         allGiDevices(MainForm.CurDevInd).SEL_Date = ""
                         allGiDevices(MainForm.CurDevInd).SEL_Time = ""
                         allGiDevices(MainForm.CurDevInd).SEL_Code = ""
-                        If blnSEL_Panel = False Then
+                        If SEL_PanelClosed = False Then
                             SEL_Panel.GetInstance.lblDate.Text = ""
                             SEL_Panel.GetInstance.lblTime.Text = ""
                             SEL_Panel.GetInstance.lblEventCode.Text = ""
@@ -197,7 +197,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                             SubStr = Left(Reply, b - 1)
                             allGiDevices(MainForm.CurDevInd).SEL_Date = SubStr
                             EL_FromEE.allELRecords(a).EL_Date = SubStr
-                            If blnSEL_Panel = False Then
+                            If SEL_PanelClosed = False Then
                                 SEL_Panel.GetInstance.lblDate.Text = SubStr
                             End If
 
@@ -208,7 +208,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                                 SubStr = Left(Data, b - 1)
                                 allGiDevices(MainForm.CurDevInd).SEL_Time = SubStr
                                 EL_FromEE.allELRecords(a).EL_Time = SubStr
-                                If blnSEL_Panel = False Then
+                                If SEL_PanelClosed = False Then
                                     SEL_Panel.GetInstance.lblTime.Text = SubStr
                                 End If
 
@@ -231,7 +231,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                                                 ' as an index into EventCodeDesc. A code outside
                                                 ' that array's bounds makes this line throw.
                                                 EL_FromEE.allELRecords(a).EventDescription = EventCodeDesc(CInt(Val(SubStr)))
-                                                If blnSEL_Panel = False Then
+                                                If SEL_PanelClosed = False Then
                                                     SEL_Panel.GetInstance.lblEventCode.Text = SubStr
                                                     SEL_Panel.GetInstance.lblEventDesc.Text = EventCodeDesc(CInt(Val(SubStr)))
                                                 End If
@@ -277,7 +277,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                                 ' The value is stored for every accepted reply. The radio buttons
                                 ' follow it only for the one-argument query form.
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If blnSEL_Panel = False Then
+                                    If SEL_PanelClosed = False Then
                                         If Data = "E" Then
                                             SEL_Panel.GetInstance.RadioButton1.Checked = True
                                             SEL_Panel.GetInstance.RadioButton2.Checked = False
@@ -325,10 +325,10 @@ Partial Public Class ComPorts 'Declare Partial Class
         Dim NoErr As Boolean = False
         Dim Delimeter As String = ":"
 
-        Dim blnLCD_Panel As Boolean = False
+        Dim LCD_PanelClosed As Boolean = False
 
         ' True when the LCD panel has not been created, so panel writes below are skipped.
-        blnLCD_Panel = (LCD_Panel.panelInstance Is Nothing)
+        LCD_PanelClosed = (LCD_Panel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
             Case "m"
@@ -340,7 +340,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                         Data = Mid(Reply, a + 1)
                         If Len(Data) > 0 Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If blnLCD_Panel = False Then
+                                If LCD_PanelClosed = False Then
                                     ' "S" selects the first combo entry. Any other non-empty value
                                     ' selects the second.
                                     If Data = "S" Then
@@ -372,7 +372,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                         Data = Mid(Reply, a + 1)
                         If Len(Data) > 0 Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If blnLCD_Panel = False Then
+                                If LCD_PanelClosed = False Then
                                     ' Val turns non-numeric text into 0. The result must still fit
                                     ' the spinner's Minimum..Maximum or the assignment throws.
                                     LCD_Panel.GetInstance.NumericUpDown1.Value = CInt(Val(Data))
@@ -401,7 +401,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                         If Len(Data) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_Contrast = Data
                             If myCommandInfo.NumOfArg = 1 Then
-                                If blnLCD_Panel = False Then
+                                If LCD_PanelClosed = False Then
                                     LCD_Panel.GetInstance.NumLCDContrast.Value = CInt(Val(Data))
                                 End If
                             End If
@@ -428,7 +428,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                         If Len(Data) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_BackLight = Data
                             If myCommandInfo.NumOfArg = 1 Then
-                                If blnLCD_Panel = False Then
+                                If LCD_PanelClosed = False Then
                                     LCD_Panel.GetInstance.NumLCD_BL.Value = CInt(Val(Data))
                                 End If
                             End If
@@ -455,7 +455,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                         If Len(Data) > 0 Then
                             ' The raw hex text is stored whether or not the panel is open.
                             allGiDevices(MainForm.CurDevInd).LCD_Mask = Data
-                            If blnLCD_Panel = False Then
+                            If LCD_PanelClosed = False Then
                                 SubStr = "&H" + Data
                                 If myCommandInfo.NumOfArg = 1 Then
                                     ' The value is read as hexadecimal, and only bits 0 to 3 drive
@@ -508,10 +508,10 @@ Partial Public Class ComPorts 'Declare Partial Class
         Dim i, a As Integer
         Dim NoErr As Boolean = False
         Dim ECol As Color
-        Dim blnCopyFilePanel As Boolean = False
+        Dim CopyFilePanelClosed As Boolean = False
 
         ExpectCnt = 5   'Five data fields
-        blnCopyFilePanel = (CopyFilePanel.panelInstance Is Nothing)
+        CopyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
         Sp = InStr(Reply, Delimeter)            'Find the first comma
         If Sp > 0 Then
             SubStr = Left(Reply, Sp - 1)
