@@ -503,7 +503,7 @@ Partial Public Class ComPorts 'Declare Partial Class
         Dim SubStr As String
         Dim Sp As Integer
         Dim Delimeter As String = ","
-        Dim EventLogRecord As String = vbNullString
+        Dim RestOfReply As String = vbNullString
         Dim ExpectCnt As Integer
         Dim i, a As Integer
         Dim NoErr As Boolean = False
@@ -518,34 +518,34 @@ Partial Public Class ComPorts 'Declare Partial Class
             allPiDevices(MainForm.CurDevInd).VolFlow = SubStr
             ' Each step cuts the consumed field and its comma off the front. The next InStr then
             ' finds the following comma.
-            EventLogRecord = Mid(Reply, Sp + 1)
+            RestOfReply = Mid(Reply, Sp + 1)
             Cnt += 1
             'comma #2
-            Sp = InStr(EventLogRecord, Delimeter) 'Find the second comma
+            Sp = InStr(RestOfReply, Delimeter) 'Find the second comma
             If Sp > 0 Then
-                SubStr = Left(EventLogRecord, Sp - 1)
+                SubStr = Left(RestOfReply, Sp - 1)
                 allPiDevices(MainForm.CurDevInd).Total1Reading = SubStr
-                EventLogRecord = Mid(EventLogRecord, Sp + 1)
+                RestOfReply = Mid(RestOfReply, Sp + 1)
                 Cnt += 1
                 'Comma #3
-                Sp = InStr(EventLogRecord, Delimeter) 'Find the third comma
+                Sp = InStr(RestOfReply, Delimeter) 'Find the third comma
                 If Sp > 0 Then
                     ' The third field is counted toward the five but is not stored.
-                    SubStr = Left(EventLogRecord, Sp - 1)
-                    EventLogRecord = Mid(EventLogRecord, Sp + 1)
+                    SubStr = Left(RestOfReply, Sp - 1)
+                    RestOfReply = Mid(RestOfReply, Sp + 1)
                     Cnt += 1
                     'Comma #4
-                    Sp = InStr(EventLogRecord, Delimeter) 'Find the fourth comma
+                    Sp = InStr(RestOfReply, Delimeter) 'Find the fourth comma
                     If Sp > 0 Then
-                        SubStr = Left(EventLogRecord, Sp - 1)
+                        SubStr = Left(RestOfReply, Sp - 1)
                         allPiDevices(MainForm.CurDevInd).FlowAlarmReading = SubStr
-                        EventLogRecord = Mid(EventLogRecord, Sp + 1)
+                        RestOfReply = Mid(RestOfReply, Sp + 1)
                         Cnt += 1
                         ' The last field is everything after the fourth comma, so any further
                         ' commas stay inside it. An empty remainder counts as a missing fifth
                         ' field.
-                        If Len(EventLogRecord) > 0 Then
-                            allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = EventLogRecord
+                        If Len(RestOfReply) > 0 Then
+                            allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = RestOfReply
                             Cnt += 1
                             ' Cycle bookkeeping runs only after all five fields were read
                             ' successfully. A bad reply returns early, so AllDev and CurDevInd do
