@@ -19,16 +19,16 @@ Partial Public Class ComPorts
         Dim tmpReply As String
         Dim returnVal As Boolean = False
         Dim tmpTerminat As String
-        Dim dlogPanelInstanceTmp As Boolean
+        Dim dataLogPanelClosed As Boolean
         Dim tmpStr As String
         Dim idx As Integer
 
         tmpTerminat = ":"
-        dlogPanelInstanceTmp = False
+        dataLogPanelClosed = False
         ' True means no DataLog_Panel instance exists. The state is read once so every branch
         ' tests the same value, and panel controls are written only when an instance already
         ' exists.
-        dlogPanelInstanceTmp = (DataLog_Panel.panelInstance Is Nothing)
+        dataLogPanelClosed = (DataLog_Panel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
 
@@ -44,7 +44,7 @@ Partial Public Class ComPorts
                         tmpReply = Mid(Reply, PSIndex + 1)
                         If (Len(tmpReply) > 0) Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dlogPanelInstanceTmp Then
+                                If Not dataLogPanelClosed Then
                                     ' Any value other than "E" selects RadioButton2, including
                                     ' unexpected values.
                                     If tmpReply = "E" Then
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                             ' so it is kept even with no panel open.
                             allGiDevices(MainForm.CurDevInd).PSP_Loop = tmpReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dlogPanelInstanceTmp Then
+                                If Not dataLogPanelClosed Then
                                     If tmpReply = "E" Then
                                         DataLog_Panel.GetInstance.RadioButton4.Checked = True
                                     Else
@@ -126,7 +126,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).PSP_RunFlag = False
                             End If
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dlogPanelInstanceTmp Then
+                                If Not dataLogPanelClosed Then
                                     If tmpReply = "R" Then
                                         DataLog_Panel.GetInstance.CheckBox1.Checked = True
                                     Else
@@ -188,7 +188,7 @@ Partial Public Class ComPorts
                                         ' exactly two arguments. Any other count stores the values
                                         ' without touching the panel.
                                         If myCommandInfo.NumOfArg = 2 Then
-                                            If Not dlogPanelInstanceTmp Then
+                                            If Not dataLogPanelClosed Then
                                                 DataLog_Panel.GetInstance.SPText(k).Text = PSPsetPoint(k)
                                                 DataLog_Panel.GetInstance.TimeText(k).Text = PSPtime(k)
                                             End If
@@ -229,7 +229,7 @@ Partial Public Class ComPorts
                         tmpReply = Mid(Reply, PSIndex + 1)
                         If (Len(tmpReply) > 0) Then
                             allGiDevices(MainForm.CurDevInd).PSP_Mask = tmpReply
-                            If Not dlogPanelInstanceTmp Then
+                            If Not dataLogPanelClosed Then
                                 ' The "&H" prefix makes CInt read the field as hexadecimal. For
                                 ' example "0005" is 5, which checks boxes 0 and 2. Only the low 16
                                 ' bits are mapped to chkMask.
@@ -475,12 +475,12 @@ Partial Public Class ComPorts
         Dim ParamIndex As Integer
         Dim returnVal As Boolean = False
         Dim tmpbool As Boolean
-        Dim calPanelInstanceTmp As Boolean
+        Dim calPanelClosed As Boolean
         Dim idx As Integer
 
 
-        calPanelInstanceTmp = False
-        calPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
+        calPanelClosed = False
+        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
         ' A flow reply carries one field, so one non-empty reply makes ParamIndex equal idx.
         idx = 1
 
@@ -538,20 +538,20 @@ Partial Public Class ComPorts
         Dim tmpString As String
         Dim returnVal As Boolean
         Dim tmpTerminator As String
-        Dim ParamIndexTmp As Boolean
-        Dim calPanelInstanceTmp As Boolean
-        Dim copyPanelInstanceTmp As Boolean
+        Dim gasTablePanelClosed As Boolean
+        Dim calPanelClosed As Boolean
+        Dim copyFilePanelClosed As Boolean
         Dim idx As Integer
         Dim fieldCount As Integer
 
         returnVal = False
         tmpTerminator = ":"
-        ParamIndexTmp = False
-        calPanelInstanceTmp = False
-        copyPanelInstanceTmp = False
-        ParamIndexTmp = (GasTablePanel.panelInstance Is Nothing)
-        calPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
-        copyPanelInstanceTmp = (CopyFilePanel.panelInstance Is Nothing)
+        gasTablePanelClosed = False
+        calPanelClosed = False
+        copyFilePanelClosed = False
+        gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
+        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
         idx = 1
 
         ParamIndex = InStr(Reply, tmpTerminator)
@@ -566,7 +566,7 @@ Partial Public Class ComPorts
                     ' The gas table panel is refreshed only for a command with no arguments. The
                     ' cutoff is stored whatever the argument count.
                     If myCommandInfo.NumOfArg = 0 Then
-                        If Not ParamIndexTmp Then
+                        If Not gasTablePanelClosed Then
                             GasTablePanel.GetInstance.txtLowFlowCutOff.Text = allGiDevices(MainForm.CurDevInd).LowFlowCutOff
                         End If
 
@@ -607,21 +607,21 @@ Partial Public Class ComPorts
         Dim ParamIndex As Integer
         Dim returnVal As Boolean
         Dim tmpTerminator As String
-        Dim calPanelInstanceTmp As Boolean
-        Dim copyPanelInstanceTmp As Boolean
+        Dim calPanelClosed As Boolean
+        Dim copyFilePanelClosed As Boolean
         Dim acqPanelInstanceTmp As Boolean
-        Dim gtbPanelInstanceTmp As Boolean
+        Dim gasTablePanelClosed As Boolean
         Dim fluidName As String
         Dim idx As Integer
         Dim fieldCount As Integer
 
         tmpTerminator = "S"
 
-        calPanelInstanceTmp = False
-        calPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
+        calPanelClosed = False
+        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
         acqPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
-        copyPanelInstanceTmp = (CopyFilePanel.panelInstance Is Nothing)
-        gtbPanelInstanceTmp = (GasTablePanel.panelInstance Is Nothing)
+        copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
+        gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
 
         idx = 1
 
@@ -658,11 +658,11 @@ Partial Public Class ComPorts
                                 End If
 
                             End If
-                            If Not copyPanelInstanceTmp Then
+                            If Not copyFilePanelClosed Then
                                 ' The "0#" format pads to two digits, giving "GT:04 Nitrogen".
                                 CopyFilePanel.GetInstance.lblFlowingFluid.Text = "GT:" & Format(CInt(Val(allGiDevices(MainForm.CurDevInd).GasTableNumber)) + 1, "0#") & " " & allGiDevices(MainForm.CurDevInd).FlowingFluid
                             End If
-                            If Not gtbPanelInstanceTmp Then
+                            If Not gasTablePanelClosed Then
 
                             End If
 
