@@ -11,7 +11,7 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_PS_Message(ByVal Reply As String) As Boolean
         Dim PSIndex As Integer
-        Dim intLen As Integer
+        Dim requiredFields As Integer
         Dim k As Integer
         Dim MaskStr As String
         Dim bmask As Integer
@@ -21,7 +21,7 @@ Partial Public Class ComPorts
         Dim tmpTerminat As String
         Dim dataLogPanelClosed As Boolean
         Dim tmpStr As String
-        Dim idx As Integer
+        Dim fieldCount As Integer
 
         tmpTerminat = ":"
         dataLogPanelClosed = False
@@ -33,7 +33,7 @@ Partial Public Class ComPorts
         Select Case myCommandInfo.Arguments(0)
 
             Case "m" 'Pressure Sensor Mode
-                intLen = 1
+                requiredFields = 1
 
                 ' InStr is 1-based and returns 0 when the text is missing. For "PSM:E" the colon
                 ' is at 4, the header is "PSM" and the data is "E".
@@ -55,7 +55,7 @@ Partial Public Class ComPorts
 
                                 End If
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -73,7 +73,7 @@ Partial Public Class ComPorts
 
 
             Case "l" 'Pressure Sensor Loop
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     tmpReply = Left(Reply, PSIndex - 1)
@@ -94,7 +94,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1is missing")
@@ -112,7 +112,7 @@ Partial Public Class ComPorts
 
 
             Case "c" 'Pressure Sensor Mode: Continual Run(Update)
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     tmpReply = Left(Reply, PSIndex - 1)
@@ -134,7 +134,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -153,7 +153,7 @@ Partial Public Class ComPorts
 
             Case "p" 'Pressure Sensor Set Point
 
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     ' The header must be "PSP" plus exactly two index characters before the colon.
@@ -204,7 +204,7 @@ Partial Public Class ComPorts
                                 End If
 
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -221,7 +221,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "a" 'Pressure Sensor Alarm Mask
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     tmpReply = Left(Reply, PSIndex - 1)
@@ -266,9 +266,9 @@ Partial Public Class ComPorts
 
         End Select
 
-        ' Only the m, l, c and p branches increment idx, so only they can return True. Any other
-        ' argument, including "a", returns False.
-        If idx = intLen Then
+        ' Only the m, l, c and p branches increment fieldCount, so only they can return True. Any
+        ' other argument, including "a", returns False.
+        If fieldCount = requiredFields Then
             returnVal = True
         End If
         Return returnVal
@@ -472,17 +472,18 @@ Partial Public Class ComPorts
 #Region "Process Reply: Flow"
     Friend Function Process_F_Message(ByVal Reply As String) As Boolean
 
-        Dim ParamIndex As Integer
+        Dim fieldCount As Integer
         Dim returnVal As Boolean = False
         Dim tmpbool As Boolean
         Dim calPanelClosed As Boolean
-        Dim idx As Integer
+        Dim requiredFields As Integer
 
 
         calPanelClosed = False
         calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
-        ' A flow reply carries one field, so one non-empty reply makes ParamIndex equal idx.
-        idx = 1
+        ' A flow reply carries one field, so one non-empty reply makes fieldCount equal
+        ' requiredFields.
+        requiredFields = 1
 
         If Len(Reply) > 0 Then
 
@@ -513,14 +514,14 @@ Partial Public Class ComPorts
             End If
 
 
-            ParamIndex = ParamIndex + 1
+            fieldCount = fieldCount + 1
         Else
             Console.WriteLine("Data Field is missing")
             Return returnVal
 
         End If
 
-        If (ParamIndex = idx) Then
+        If (fieldCount = requiredFields) Then
             returnVal = True 'All expected data have been reccived
 
         End If
@@ -541,7 +542,7 @@ Partial Public Class ComPorts
         Dim gasTablePanelClosed As Boolean
         Dim calPanelClosed As Boolean
         Dim copyFilePanelClosed As Boolean
-        Dim idx As Integer
+        Dim requiredFields As Integer
         Dim fieldCount As Integer
 
         returnVal = False
@@ -552,7 +553,7 @@ Partial Public Class ComPorts
         gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
         calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
         copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
-        idx = 1
+        requiredFields = 1
 
         ParamIndex = InStr(Reply, tmpTerminator)
         If ParamIndex > 0 Then
@@ -592,7 +593,7 @@ Partial Public Class ComPorts
             Return returnVal
         End If
 
-        If (fieldCount = idx) Then
+        If (fieldCount = requiredFields) Then
             returnVal = True
         End If
         Return returnVal
@@ -612,7 +613,7 @@ Partial Public Class ComPorts
         Dim acqPanelInstanceTmp As Boolean
         Dim gasTablePanelClosed As Boolean
         Dim fluidName As String
-        Dim idx As Integer
+        Dim requiredFields As Integer
         Dim fieldCount As Integer
 
         tmpTerminator = "S"
@@ -623,7 +624,7 @@ Partial Public Class ComPorts
         copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
         gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
 
-        idx = 1
+        requiredFields = 1
 
         If (myCommandInfo.NumOfArg <= 1) Then  'Command could have 0 or 1 argument
             ParamIndex = InStr(Reply, tmpTerminator)
@@ -714,7 +715,7 @@ Partial Public Class ComPorts
         End If
 
 
-        If (fieldCount = idx) Then
+        If (fieldCount = requiredFields) Then
             returnVal = True
         End If
         Return returnVal
