@@ -208,11 +208,11 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     Dim RetVal As Boolean = False
     Dim DumStr As String
     Dim Delimiter As String
-    Dim x As Boolean
-    Dim y As Double
+    Dim GasTablePanelClosed As Boolean
+    Dim ZeroPercent As Double
     Delimiter = ","
-    x = False
-    x = GasTablePanel.panelInstance Is Nothing
+    GasTablePanelClosed = False
+    GasTablePanelClosed = GasTablePanel.panelInstance Is Nothing
     '----- Z,N message processing Start-----------------------------
     Select Case myCommandInfo.Arguments(0)
       Case "n", "N"
@@ -298,13 +298,13 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
                     ' For example, 3000 gives (4095-3000)/40.95 = 26.74 %, 1000 gives 24.42 %, and
                     ' exactly 2047 is shown as 50 %.
                     If CInt(DumStr) > 2047 Then
-                      y = (4095 - CInt(DumStr)) / 40.95
+                      ZeroPercent = (4095 - CInt(DumStr)) / 40.95
                     ElseIf CInt(DumStr) < 2047 Then
-                      y = CInt(DumStr) / 40.95
+                      ZeroPercent = CInt(DumStr) / 40.95
                     Else
-                      y = 50
+                      ZeroPercent = 50
                     End If
-                    EL_FromEE.Label3.Text = Format(y, "##0.0#") & " %"
+                    EL_FromEE.Label3.Text = Format(ZeroPercent, "##0.0#") & " %"
                   End If
                 Else 'string is 0 length
                   Console.WriteLine("Zero value Argument is missing for Z,S command")
