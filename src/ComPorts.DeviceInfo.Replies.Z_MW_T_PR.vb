@@ -203,10 +203,10 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     'Procedure will process response from the serial port 
     ' and 
     'it parses out the IComCode and Zero Point value
-    Dim ComInput2 As String
+    Dim ReplyField As String
     Dim CommaIndx, NumOfArg As Integer
     Dim RetVal As Boolean = False
-    Dim DumStr As String
+    Dim ValueStr As String
     Dim Delimiter As String
     Dim GasTablePanelClosed As Boolean
     Dim ZeroPercent As Double
@@ -274,33 +274,33 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
             ' the code is "ZNI" and the value is "2100".
             CommaIndx = InStr(Reply, Delimiter, CompareMethod.Binary)
             If CommaIndx > 0 Then 'Found delimiter ','
-              ComInput2 = Left(Reply, CommaIndx - 1)
+              ReplyField = Left(Reply, CommaIndx - 1)
               ' The diagnostic label is written only while that form is loaded.
               If Diagnostic.FormCompLoaded Then
                 Diagnostic.lblDescr(3).Text = Reply 'COMMAND
               End If
-              If ComInput2 = "ZNI" Then
+              If ReplyField = "ZNI" Then
                 allPiDevices(MainForm.CurDevInd).AutoZeroStatus = "N"
                 If EL_FromEE.DoZeroNow_Active Then
                   EL_FromEE.Label5.Visible = True
                 End If
                 ' A reply of "ZNI," leaves an empty value and takes the missing-argument path.
-                DumStr = Mid(Reply, CommaIndx + 1)
-                If Len(DumStr) > 0 Then 'Verify 2nd argument exist
-                  allPiDevices(MainForm.CurDevInd).AutoZeroNowStatus = DumStr
+                ValueStr = Mid(Reply, CommaIndx + 1)
+                If Len(ValueStr) > 0 Then 'Verify 2nd argument exist
+                  allPiDevices(MainForm.CurDevInd).AutoZeroNowStatus = ValueStr
                   If EL_FromEE.DoZeroNow_Active Then
-                    EL_FromEE.lblDacZeroCounts.Text = DumStr
+                    EL_FromEE.lblDacZeroCounts.Text = ValueStr
                     EL_FromEE.lblDacZeroCounts.BackColor = Color.Beige
                     ' CInt throws on text that is not numeric, so the value must be a plain
                     ' integer that also fits the progress bar's range.
-                    EL_FromEE.ProgressBar1.Value = CInt(DumStr)
+                    EL_FromEE.ProgressBar1.Value = CInt(ValueStr)
                     ' Counts are shown as a percent of the distance to the nearer end of 0..4095.
                     ' For example, 3000 gives (4095-3000)/40.95 = 26.74 %, 1000 gives 24.42 %, and
                     ' exactly 2047 is shown as 50 %.
-                    If CInt(DumStr) > 2047 Then
-                      ZeroPercent = (4095 - CInt(DumStr)) / 40.95
-                    ElseIf CInt(DumStr) < 2047 Then
-                      ZeroPercent = CInt(DumStr) / 40.95
+                    If CInt(ValueStr) > 2047 Then
+                      ZeroPercent = (4095 - CInt(ValueStr)) / 40.95
+                    ElseIf CInt(ValueStr) < 2047 Then
+                      ZeroPercent = CInt(ValueStr) / 40.95
                     Else
                       ZeroPercent = 50
                     End If
@@ -344,16 +344,16 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
           NumOfArg = 1
           CommaIndx = InStr(Reply, Delimiter, CompareMethod.Binary)
           If CommaIndx > 0 Then 'Found delimiter ','
-            ComInput2 = Left(Reply, CommaIndx - 1)
+            ReplyField = Left(Reply, CommaIndx - 1)
             'Verify Z,V command
-            If ComInput2 = "ZV" Then
-              DumStr = Mid(Reply, CommaIndx + 1)
-              If Len(DumStr) > 0 Then 'Verify 2nd argument exist and validate
-                allPiDevices(MainForm.CurDevInd).ZeroValue = DumStr
+            If ReplyField = "ZV" Then
+              ValueStr = Mid(Reply, CommaIndx + 1)
+              If Len(ValueStr) > 0 Then 'Verify 2nd argument exist and validate
+                allPiDevices(MainForm.CurDevInd).ZeroValue = ValueStr
                 ' ZeroValue is stored before this check, so a value outside 0..4095 is kept in the
                 ' device state but not put on the control. CInt throws on non-numeric text.
-                If CInt(DumStr) >= 0 And CInt(DumStr) < 4096 Then
-                  EL_FromEE.NumericUpDown1.Value = (CInt(DumStr))
+                If CInt(ValueStr) >= 0 And CInt(ValueStr) < 4096 Then
+                  EL_FromEE.NumericUpDown1.Value = (CInt(ValueStr))
                 End If
               Else
                 Console.WriteLine("Second argument is missing for Z,V command")
@@ -384,10 +384,10 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     'Procedure will process response from the serial port 
     'and
     'it parses out the AlarmLimit Data
-    Dim ComInput2 As String
+    Dim ReplyField As String
     Dim CommaIndx, CommandIndex As Integer
     Dim RetVal As Boolean = False
-    Dim DumStr1, DumStr2 As String
+    Dim RestOfReply, DataStr As String
     Dim Delimiter As String
     Delimiter = ","
     ' CType throws if the sent argument is not numeric.
@@ -403,24 +403,24 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
         If Len(Reply) > 0 Then 'Verify Reply (2nd argument) exist
           CommaIndx = InStr(Reply, Delimiter, CompareMethod.Binary)
           If CommaIndx > 0 Then 'Found one delimiter ','
-            ComInput2 = Left(Reply, CommaIndx - 1)
-            If ComInput2 = "MW" Then
+            ReplyField = Left(Reply, CommaIndx - 1)
+            If ReplyField = "MW" Then
               ' Only the first two commas split the reply. For "MW,100,TAG,1" the index is "100"
               ' and the data is "TAG,1".
-              DumStr1 = Mid(Reply, CommaIndx + 1)
-              CommaIndx = InStr(DumStr1, Delimiter, CompareMethod.Binary)
+              RestOfReply = Mid(Reply, CommaIndx + 1)
+              CommaIndx = InStr(RestOfReply, Delimiter, CompareMethod.Binary)
               If CommaIndx > 0 Then 'Found second delimiter ','
-                ComInput2 = Left(DumStr1, CommaIndx - 1)
+                ReplyField = Left(RestOfReply, CommaIndx - 1)
                 ' A reply for a different index than the one sent is rejected; CInt throws if that
                 ' field is not numeric.
-                If CInt(ComInput2) = CommandIndex Then 'Received EE index matches
-                  DumStr2 = Mid(DumStr1, CommaIndx + 1)
-                  If Len(DumStr2) > 0 Then 'Verify 3rd argument exist
+                If CInt(ReplyField) = CommandIndex Then 'Received EE index matches
+                  DataStr = Mid(RestOfReply, CommaIndx + 1)
+                  If Len(DataStr) > 0 Then 'Verify 3rd argument exist
                     ' Of the accepted indexes, only 100 stores anything: the user-defined tag
                     ' name.
                     Select Case CommandIndex
                       Case 100
-                        allGiDevices(MainForm.CurDevInd).UserDefTagName = DumStr2
+                        allGiDevices(MainForm.CurDevInd).UserDefTagName = DataStr
                       Case Else
                         Return RetVal
                     End Select
@@ -431,7 +431,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
                 Else
                   If CommandIndex = 100 Then
                     'Label is different from the one is sent
-                    Console.WriteLine("Received EE Index: " & ComInput2 & " does not match with EE index in MW command: " & CommandIndex)
+                    Console.WriteLine("Received EE Index: " & ReplyField & " does not match with EE index in MW command: " & CommandIndex)
                   End If
                   Return RetVal
                 End If
