@@ -467,7 +467,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     Dim x As Integer
     Dim RetVal As Boolean = False
     Dim Count As Boolean = False
-    Dim Highcount As Integer = 1
+    Dim RequiredCount As Integer = 1
     ' An empty reply stores nothing.
     If Len(Reply) > 0 Then 'Verify Data (3rd argument) exist
       '-----to verify if PIupdate is active    
@@ -495,7 +495,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
       Console.WriteLine("Data Field is missing for T command")
       Return RetVal
     End If
-    If x = Highcount Then
+    If x = RequiredCount Then
       RetVal = True
     End If
     Return RetVal
@@ -512,7 +512,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
     Dim x As Integer
     Dim RetVal As Boolean = False
     Dim Count As Boolean = False
-    Dim Highcount As Integer = 1
+    Dim RequiredCount As Integer = 1
     If Len(Reply) > 0 Then 'Verify Data (3rd argument) exist
       '-----to verify if PIupdate is active    
       If MainForm.RunAllPIupdateActive = False Then
@@ -529,7 +529,7 @@ Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
       Console.WriteLine("Data Field is missing for TR command")
       Return RetVal
     End If
-    If x = Highcount Then
+    If x = RequiredCount Then
       RetVal = True
     End If
     Return RetVal
