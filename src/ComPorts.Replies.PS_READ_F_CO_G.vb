@@ -11,7 +11,7 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_PS_Message(ByVal Reply As String) As Boolean
         Dim PSIndex As Integer
-        Dim intLen As Integer
+        Dim requiredFields As Integer
         Dim k As Integer
         Dim MaskStr As String
         Dim bmask As Integer
@@ -19,21 +19,21 @@ Partial Public Class ComPorts
         Dim tmpReply As String
         Dim returnVal As Boolean = False
         Dim tmpTerminat As String
-        Dim dlogPanelInstanceTmp As Boolean
+        Dim dataLogPanelClosed As Boolean
         Dim tmpStr As String
-        Dim idx As Integer
+        Dim fieldCount As Integer
 
         tmpTerminat = ":"
-        dlogPanelInstanceTmp = False
+        dataLogPanelClosed = False
         ' True means no DataLog_Panel instance exists. The state is read once so every branch
         ' tests the same value, and panel controls are written only when an instance already
         ' exists.
-        dlogPanelInstanceTmp = (DataLog_Panel.panelInstance Is Nothing)
+        dataLogPanelClosed = (DataLog_Panel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
 
             Case "m" 'Pressure Sensor Mode
-                intLen = 1
+                requiredFields = 1
 
                 ' InStr is 1-based and returns 0 when the text is missing. For "PSM:E" the colon
                 ' is at 4, the header is "PSM" and the data is "E".
@@ -44,7 +44,7 @@ Partial Public Class ComPorts
                         tmpReply = Mid(Reply, PSIndex + 1)
                         If (Len(tmpReply) > 0) Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dlogPanelInstanceTmp Then
+                                If Not dataLogPanelClosed Then
                                     ' Any value other than "E" selects RadioButton2, including
                                     ' unexpected values.
                                     If tmpReply = "E" Then
@@ -55,7 +55,7 @@ Partial Public Class ComPorts
 
                                 End If
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -73,7 +73,7 @@ Partial Public Class ComPorts
 
 
             Case "l" 'Pressure Sensor Loop
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     tmpReply = Left(Reply, PSIndex - 1)
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                             ' so it is kept even with no panel open.
                             allGiDevices(MainForm.CurDevInd).PSP_Loop = tmpReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dlogPanelInstanceTmp Then
+                                If Not dataLogPanelClosed Then
                                     If tmpReply = "E" Then
                                         DataLog_Panel.GetInstance.RadioButton4.Checked = True
                                     Else
@@ -94,7 +94,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1is missing")
@@ -112,7 +112,7 @@ Partial Public Class ComPorts
 
 
             Case "c" 'Pressure Sensor Mode: Continual Run(Update)
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     tmpReply = Left(Reply, PSIndex - 1)
@@ -126,7 +126,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).PSP_RunFlag = False
                             End If
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dlogPanelInstanceTmp Then
+                                If Not dataLogPanelClosed Then
                                     If tmpReply = "R" Then
                                         DataLog_Panel.GetInstance.CheckBox1.Checked = True
                                     Else
@@ -134,7 +134,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -153,7 +153,7 @@ Partial Public Class ComPorts
 
             Case "p" 'Pressure Sensor Set Point
 
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     ' The header must be "PSP" plus exactly two index characters before the colon.
@@ -188,7 +188,7 @@ Partial Public Class ComPorts
                                         ' exactly two arguments. Any other count stores the values
                                         ' without touching the panel.
                                         If myCommandInfo.NumOfArg = 2 Then
-                                            If Not dlogPanelInstanceTmp Then
+                                            If Not dataLogPanelClosed Then
                                                 DataLog_Panel.GetInstance.SPText(k).Text = PSPsetPoint(k)
                                                 DataLog_Panel.GetInstance.TimeText(k).Text = PSPtime(k)
                                             End If
@@ -204,7 +204,7 @@ Partial Public Class ComPorts
                                 End If
 
                             End If
-                            idx = idx + 1
+                            fieldCount = fieldCount + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -221,7 +221,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "a" 'Pressure Sensor Alarm Mask
-                intLen = 1
+                requiredFields = 1
                 PSIndex = InStr(Reply, tmpTerminat)
                 If (PSIndex > 0) Then
                     tmpReply = Left(Reply, PSIndex - 1)
@@ -229,7 +229,7 @@ Partial Public Class ComPorts
                         tmpReply = Mid(Reply, PSIndex + 1)
                         If (Len(tmpReply) > 0) Then
                             allGiDevices(MainForm.CurDevInd).PSP_Mask = tmpReply
-                            If Not dlogPanelInstanceTmp Then
+                            If Not dataLogPanelClosed Then
                                 ' The "&H" prefix makes CInt read the field as hexadecimal. For
                                 ' example "0005" is 5, which checks boxes 0 and 2. Only the low 16
                                 ' bits are mapped to chkMask.
@@ -266,9 +266,9 @@ Partial Public Class ComPorts
 
         End Select
 
-        ' Only the m, l, c and p branches increment idx, so only they can return True. Any other
-        ' argument, including "a", returns False.
-        If idx = intLen Then
+        ' Only the m, l, c and p branches increment fieldCount, so only they can return True. Any
+        ' other argument, including "a", returns False.
+        If fieldCount = requiredFields Then
             returnVal = True
         End If
         Return returnVal
@@ -472,17 +472,18 @@ Partial Public Class ComPorts
 #Region "Process Reply: Flow"
     Friend Function Process_F_Message(ByVal Reply As String) As Boolean
 
-        Dim ParamIndex As Integer
+        Dim fieldCount As Integer
         Dim returnVal As Boolean = False
         Dim tmpbool As Boolean
-        Dim calPanelInstanceTmp As Boolean
-        Dim idx As Integer
+        Dim calPanelClosed As Boolean
+        Dim requiredFields As Integer
 
 
-        calPanelInstanceTmp = False
-        calPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
-        ' A flow reply carries one field, so one non-empty reply makes ParamIndex equal idx.
-        idx = 1
+        calPanelClosed = False
+        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        ' A flow reply carries one field, so one non-empty reply makes fieldCount equal
+        ' requiredFields.
+        requiredFields = 1
 
         If Len(Reply) > 0 Then
 
@@ -513,14 +514,14 @@ Partial Public Class ComPorts
             End If
 
 
-            ParamIndex = ParamIndex + 1
+            fieldCount = fieldCount + 1
         Else
             Console.WriteLine("Data Field is missing")
             Return returnVal
 
         End If
 
-        If (ParamIndex = idx) Then
+        If (fieldCount = requiredFields) Then
             returnVal = True 'All expected data have been reccived
 
         End If
@@ -538,21 +539,21 @@ Partial Public Class ComPorts
         Dim tmpString As String
         Dim returnVal As Boolean
         Dim tmpTerminator As String
-        Dim ParamIndexTmp As Boolean
-        Dim calPanelInstanceTmp As Boolean
-        Dim copyPanelInstanceTmp As Boolean
-        Dim idx As Integer
+        Dim gasTablePanelClosed As Boolean
+        Dim calPanelClosed As Boolean
+        Dim copyFilePanelClosed As Boolean
+        Dim requiredFields As Integer
         Dim fieldCount As Integer
 
         returnVal = False
         tmpTerminator = ":"
-        ParamIndexTmp = False
-        calPanelInstanceTmp = False
-        copyPanelInstanceTmp = False
-        ParamIndexTmp = (GasTablePanel.panelInstance Is Nothing)
-        calPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
-        copyPanelInstanceTmp = (CopyFilePanel.panelInstance Is Nothing)
-        idx = 1
+        gasTablePanelClosed = False
+        calPanelClosed = False
+        copyFilePanelClosed = False
+        gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
+        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
+        requiredFields = 1
 
         ParamIndex = InStr(Reply, tmpTerminator)
         If ParamIndex > 0 Then
@@ -566,7 +567,7 @@ Partial Public Class ComPorts
                     ' The gas table panel is refreshed only for a command with no arguments. The
                     ' cutoff is stored whatever the argument count.
                     If myCommandInfo.NumOfArg = 0 Then
-                        If Not ParamIndexTmp Then
+                        If Not gasTablePanelClosed Then
                             GasTablePanel.GetInstance.txtLowFlowCutOff.Text = allGiDevices(MainForm.CurDevInd).LowFlowCutOff
                         End If
 
@@ -592,7 +593,7 @@ Partial Public Class ComPorts
             Return returnVal
         End If
 
-        If (fieldCount = idx) Then
+        If (fieldCount = requiredFields) Then
             returnVal = True
         End If
         Return returnVal
@@ -607,23 +608,23 @@ Partial Public Class ComPorts
         Dim ParamIndex As Integer
         Dim returnVal As Boolean
         Dim tmpTerminator As String
-        Dim calPanelInstanceTmp As Boolean
-        Dim copyPanelInstanceTmp As Boolean
+        Dim calPanelClosed As Boolean
+        Dim copyFilePanelClosed As Boolean
         Dim acqPanelInstanceTmp As Boolean
-        Dim gtbPanelInstanceTmp As Boolean
+        Dim gasTablePanelClosed As Boolean
         Dim fluidName As String
-        Dim idx As Integer
+        Dim requiredFields As Integer
         Dim fieldCount As Integer
 
         tmpTerminator = "S"
 
-        calPanelInstanceTmp = False
-        calPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
+        calPanelClosed = False
+        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
         acqPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
-        copyPanelInstanceTmp = (CopyFilePanel.panelInstance Is Nothing)
-        gtbPanelInstanceTmp = (GasTablePanel.panelInstance Is Nothing)
+        copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
+        gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
 
-        idx = 1
+        requiredFields = 1
 
         If (myCommandInfo.NumOfArg <= 1) Then  'Command could have 0 or 1 argument
             ParamIndex = InStr(Reply, tmpTerminator)
@@ -658,11 +659,11 @@ Partial Public Class ComPorts
                                 End If
 
                             End If
-                            If Not copyPanelInstanceTmp Then
+                            If Not copyFilePanelClosed Then
                                 ' The "0#" format pads to two digits, giving "GT:04 Nitrogen".
                                 CopyFilePanel.GetInstance.lblFlowingFluid.Text = "GT:" & Format(CInt(Val(allGiDevices(MainForm.CurDevInd).GasTableNumber)) + 1, "0#") & " " & allGiDevices(MainForm.CurDevInd).FlowingFluid
                             End If
-                            If Not gtbPanelInstanceTmp Then
+                            If Not gasTablePanelClosed Then
 
                             End If
 
@@ -714,7 +715,7 @@ Partial Public Class ComPorts
         End If
 
 
-        If (fieldCount = idx) Then
+        If (fieldCount = requiredFields) Then
             returnVal = True
         End If
         Return returnVal
