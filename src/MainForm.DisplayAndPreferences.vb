@@ -280,7 +280,7 @@ Partial Public Class MainForm
         ' whether a setting has changed, it will only write the settings file
         ' if a field has changed.
 
-        Dim Validated As Boolean
+        Dim rs232Selected As Boolean
 
         ' With no port selected nothing is saved, not even settings unrelated to the port.
         If MyPortSettingsDialog.cmbPort.SelectedIndex > -1 Then
@@ -302,9 +302,9 @@ Partial Public Class MainForm
             My.Settings.PIlogMask = MyPortSettingsDialog.GetPIlogMask()
             My.Settings.PIlogHeader = MyPortSettingsDialog.CheckBox1.Checked
             ' Any interface item other than exactly "RS-232" is stored as RS-485.
-            Validated = (MyPortSettingsDialog.cmbInterfaceType.SelectedItem.ToString = "RS-232")
+            rs232Selected = (MyPortSettingsDialog.cmbInterfaceType.SelectedItem.ToString = "RS-232")
 
-            If Validated Then
+            If rs232Selected Then
                 My.Settings.InterfaceType = False
             Else
                 My.Settings.InterfaceType = True
