@@ -38,11 +38,11 @@ Partial Public Class MainForm
     Private Sub CreateRS485DatabaseFile()
         Const msg1 = "WARNING: Proceeding with this will Reset RS-485 Bus DataBase to default values! Default DataBase has entries only for four devices." & ControlChars.NewLine & "Do You Want to Reset RS-485 Bus DataBase?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
         Dim numberOfRecords As Integer
 
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             My.Settings.RS485Bus.Clear()
             'here we create default database containing four test devices
             Try
@@ -297,7 +297,7 @@ Partial Public Class MainForm
     Private Sub ExportConfigFile()
         Const msg1 = "You are about to Export Device original Calibration and Configuration Parameters!" & ControlChars.NewLine & "Do You Want to Export Configuration Parameters?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
 
         If Not UserPort1.PortOpen Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
@@ -309,8 +309,8 @@ Partial Public Class MainForm
         ' user cancels.
         ComPorts.SendComandToTxQueue("mr,95")             'Read Inst. Product Info (mr,95)
         ComPorts.SendComandToTxQueue("mr,1")             'Read Inst. Model Number (mr,1)
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             CF_Export.ShowDialog()
         End If
 
@@ -321,7 +321,7 @@ Partial Public Class MainForm
     Private Sub ImportConfigurationFile()
         Const msg1 = "WARNING: Proceeding with this may cause loosing of the Device original Calibration and Configuration Parameters!" & ControlChars.NewLine & "Do You Want to Import Configuration Parameters?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
 
         If Not UserPort1.PortOpen Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
@@ -331,8 +331,8 @@ Partial Public Class MainForm
         End If
         ComPorts.SendComandToTxQueue("mr,1")             'Read Inst. Model Number (mr,1)
         ComPorts.SendComandToTxQueue("mr,95")             'Read Inst. Product Info (mr,95)
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             CF_Import.ShowDialog()
         End If
     End Sub
@@ -343,7 +343,7 @@ Partial Public Class MainForm
     Private Sub EditConfiguration()
         Const msg1 = "WARNING: Proceeding with this may cause loosing of the Meter original Configuration Parameters!" & ControlChars.NewLine & "Do You Want to Edit Meter Configuration Parameters?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
         If Not UserPort1.PortOpen Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
             UserPort1.ReadyToTransmit = True
@@ -354,8 +354,8 @@ Partial Public Class MainForm
         ' In the production build this write is queued before the confirmation box, so it is sent
         ' whether or not the user continues.
         If ProductionVersion Then ComPorts.SendComandToTxQueue("mw,1000,1")
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             ' The flag is reset before each opening of the dialog, so it does not carry over from
             ' an earlier session.
             EditConfig.ReadyToReadEE = False
