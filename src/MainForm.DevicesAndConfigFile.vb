@@ -204,15 +204,15 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ToolStripComboBox1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
-        Dim tmp As Integer
-        tmp = ToolStripComboBox1.SelectedIndex
+        Dim newIndex As Integer
+        newIndex = ToolStripComboBox1.SelectedIndex
         ' Only RS-485 mode reacts to a new selection. With RS232 set, strCurrentAddress and
         ' CurDevInd keep their previous values.
         If Not RS232 Then
             ' The combo position is used directly as the index into allGiDevices, so combo items
             ' must stay in the same order as allGiDevices.
-            If Not ComPorts.allGiDevices(tmp).PresentOnBus Then
-                MessageBox.Show("Currently selected device [#: " & (tmp + 1).ToString() & "] is not enabled for RS-485 communication." & ControlChars.NewLine & "Make sure the device is actually connected to the RS-485 bus. Check RS-485 Bus Configuration settings!" & ControlChars.NewLine & "Click [OK] to continue.")
+            If Not ComPorts.allGiDevices(newIndex).PresentOnBus Then
+                MessageBox.Show("Currently selected device [#: " & (newIndex + 1).ToString() & "] is not enabled for RS-485 communication." & ControlChars.NewLine & "Make sure the device is actually connected to the RS-485 bus. Check RS-485 Bus Configuration settings!" & ControlChars.NewLine & "Click [OK] to continue.")
                 ' Reverting the selection raises SelectedIndexChanged again with the previous
                 ' index, so this handler re-enters before the next two lines run.
                 ToolStripComboBox1.SelectedIndex = CurDevIndexTmp
