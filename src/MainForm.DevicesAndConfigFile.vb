@@ -365,11 +365,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub rtbMonitor_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles rtbMonitor.KeyPress
-        Dim kpe As Integer
-
-        kpe = Asc(e.KeyChar)
         ' Only backspace (0x08) is forwarded to the port from this handler.
-        If kpe = &H8 Then UserPort1.WriteToComPort(ControlChars.Back)
+        If Asc(e.KeyChar) = &H8 Then UserPort1.WriteToComPort(ControlChars.Back)
 
     End Sub
 

@@ -275,7 +275,6 @@ Partial Public Class MainForm
         Dim tmp, sevenSegCode, EventCode As Integer
         Dim x, y As Integer
         Dim z As Byte
-        Dim tmpDesc As String
         tmp = 3
         sevenSegCode = 4
         ' An empty reading leaves the label colour as it was. "L" or "H" turns it red, and any
@@ -322,9 +321,8 @@ Partial Public Class MainForm
                             'dispaly code in a string buffer and flash
 
 
-                            tmpDesc = CStr(z + 1) & Chr(9) & EventCodeDesc(z) & vbCrLf
                             'Append Text to the Logging rich Txt box
-                            txtEvRegister.AppendText(tmpDesc)
+                            txtEvRegister.AppendText(CStr(z + 1) & Chr(9) & EventCodeDesc(z) & vbCrLf)
                             txtEvRegister.ScrollToCaret()
                             y = y + 1
                         End If
@@ -536,9 +534,7 @@ Partial Public Class MainForm
     End Function
 
     Private Sub cmdResetDER_Click(sender As System.Object, e As System.EventArgs) Handles cmdResetDER.Click
-        Dim sreadparam As String
-        sreadparam = "de,r"       'is needed to set the correct device address
-        SendComandToTxQueue(sreadparam)
+        SendComandToTxQueue("de,r")       'is needed to set the correct device address
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem1.Click
