@@ -495,7 +495,6 @@ Partial Public Class MainForm
         'After a carriage return is received by ProcessRxMessage this sub removes remaining cr characters, special characters, and
         'non-printing characters from the data for display purposes only
         Dim J As Integer
-        Dim Dater As String ' Filtered string out
         Dim datel As Integer
         Dim DaChar As Char
         Dim DateAsc As Integer
@@ -552,11 +551,10 @@ Partial Public Class MainForm
 
         'all Characters in the Rx stream that are needing to be filtered are removed
 
-        Dater = Data
         ' Text without a CR is only appended to strRxTerm, so fragments build up across calls
         ' until a CR arrives. Example: "12.5" followed by "3" & vbCr & vbLf gives the single reply
         ' "12.53" on the second call.
-        strRxTerm = strRxTerm & Dater
+        strRxTerm = strRxTerm & Data
         If blFlagCR Then
 
 
