@@ -495,9 +495,9 @@ Partial Public Class MainForm
         'After a carriage return is received by ProcessRxMessage this sub removes remaining cr characters, special characters, and
         'non-printing characters from the data for display purposes only
         Dim J As Integer
-        Dim datel As Integer
+        Dim dataLength As Integer
         Dim DaChar As Char
-        Dim DateAsc As Integer
+        Dim charCode As Integer
         Dim DaK As String
         DaK = ">"
 
@@ -536,13 +536,13 @@ Partial Public Class MainForm
             ToolStripStatusLabel5.Text = "EC:" & CommErrorCounter
         Loop
 
-        datel = Len(Data)
+        dataLength = Len(Data)
         ' From the end back, so a removal shifts only characters already looked at.
-        For J = datel To 1 Step -1
+        For J = dataLength To 1 Step -1
             DaChar = CChar(Mid$(Data, J, 1))
-            DateAsc = Asc(DaChar)
+            charCode = Asc(DaChar)
             'Instructs the Statement to look at a list of Characters needing to be Filtered Out
-            If DateAsc > 126 Or DateAsc < 32 Then
+            If charCode > 126 Or charCode < 32 Then
                 If J Then
                     Data = Strings.Left(Data, J - 1) & Mid$(Data, J + 1)
                 End If
