@@ -581,26 +581,26 @@ Partial Public Class MainForm
 
     Private Sub tmrRxTimeOut_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRxTimeOut.Tick
 
-        Dim mystring3, msg As String
+        Dim question, title As String
         Dim mint As Integer
         Dim mystyle As MsgBoxStyle
         Dim response As MsgBoxResult
-        Dim TmpTemp As String
+        Dim noReplyStatus As String
 
-        mystring3 = "Slave Responce Time Out!" & vbCrLf & "Do you want to continue?"
+        question = "Slave Responce Time Out!" & vbCrLf & "Do you want to continue?"
         mystyle = MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2
-        msg = "Communication Error"
+        title = "Communication Error"
 
         If RunAllPIupdateActive Then 'This is the All PI update from the RS485Bus Dialog
             If AllDevSynchronized Then
                 Try
 
 
-                    TmpTemp = "No Responce from Slave Device: " & CurDevInd.ToString & "  Address: " & strCurrentAddress
+                    noReplyStatus = "No Responce from Slave Device: " & CurDevInd.ToString & "  Address: " & strCurrentAddress
 
 
                     ComPorts.allPiDevices(CurDevInd).AllPIErrorCounter += 1
-                    DisplayStatus(TmpTemp, Color.Red)
+                    DisplayStatus(noReplyStatus, Color.Red)
 
                     ' The device is dropped on its third miss counted in AllPIErrorCounter. After
                     ' the first and second misses polling just moves on to the next device.
@@ -711,7 +711,7 @@ Partial Public Class MainForm
         ' at 0 or less, every timeout takes this branch.
         If CommErrorCounter >= savedNumOfErrors Then
             If SyncAllActive Then
-                mystring3 = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf & "Do you want to continue All Devices Synchronization?"
+                question = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf & "Do you want to continue All Devices Synchronization?"
 
                 ' A progress bar at its maximum means Sync All had already reached the last
                 ' device. Sync All ends here and the device selected before it (CurDevIndexTmp) is
@@ -729,7 +729,7 @@ Partial Public Class MainForm
                 ' answer, except that the device is not marked off the bus.
                 If savedErrorRep Then
 
-                    response = MsgBox(mystring3, mystyle, msg)
+                    response = MsgBox(question, mystyle, title)
 
                     If response = vbYes Then
                         ' A Yes answer sets the queue tail back to 0 (shown as TQ:0) before the
@@ -771,11 +771,11 @@ Partial Public Class MainForm
 
             Else
                 If SyncCurrentActive Then
-                    mystring3 = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf _
+                    question = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf _
                     & "Do you want to continue Device Synchronization?"
 
                     If savedErrorRep Then
-                        response = MsgBox(mystring3, mystyle, msg)
+                        response = MsgBox(question, mystyle, title)
                         If response = vbYes Then
                             UserPort1.ReadyToTransmit = True
                         Else
