@@ -100,9 +100,9 @@ Partial Public Class MainForm
         ' limit of 10000 and 12000 characters, half is 5000 and the selection starts at 7001 and
         ' runs to the end. The text must be longer than half the limit; otherwise the start is
         ' negative and Select throws.
-        Dim MyTempMaximumTextBoxLength As Integer = maximumTextBoxLength \ 2
+        Dim keptLength As Integer = maximumTextBoxLength \ 2
 
-        rtbMonitor.Select(rtbMonitor.TextLength - MyTempMaximumTextBoxLength + 1, MyTempMaximumTextBoxLength)
+        rtbMonitor.Select(rtbMonitor.TextLength - keptLength + 1, keptLength)
 
         MyTempRichTextBox.Rtf = rtbMonitor.SelectedRtf
         ' Clear and the Rtf assignment both raise TextChanged, so ProcessTextboxInput runs for
@@ -160,7 +160,7 @@ Partial Public Class MainForm
     Private Sub UpdatePI_Mask(ByVal logMask As Integer)
 
         Dim MyBitMask As Integer
-        Dim MyReturn As Integer
+        Dim maskedBit As Integer
         Dim i As Byte = 0
         Dim NumOfSavedPI_Bits As Integer = 0
 
@@ -169,11 +169,11 @@ Partial Public Class MainForm
             ' Bits 0 to 6 of logMask map to CheckBox2, 3, 8, 5, 6, 4 and 7 in that order, and
             ' higher bits are ignored. Example: 5 (binary 101) checks CheckBox2 and CheckBox8.
             MyBitMask = 1 << i 'https://msdn.microsoft.com/en-us/library/e37x0w58.aspx
-            MyReturn = MyBitMask And logMask
+            maskedBit = MyBitMask And logMask
 
             ' Boxes are only ever checked here, never cleared. A zero bit leaves an already
             ' checked box as it is.
-            If MyReturn > 0 Then
+            If maskedBit > 0 Then
                 Select Case i
 
                     Case 0
