@@ -40,7 +40,7 @@ Partial Public Class MainForm
             'See if the PILog data is enabled
             If MyPortSettingsDialog.CheckBox1.Checked Then
                 ' The heading goes out on the first refresh after a file is opened;
-                ' OpenPIdataLofFile clears this flag. The units row uses the device current at
+                ' OpenPIdataLogFile clears this flag. The units row uses the device current at
                 ' that moment.
                 If PILogFileHeader = False Then
                     If IsNothing(PIlogStream) = False Then 'Okay to write to the Log file
@@ -538,9 +538,9 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        OpenPIdataLofFile()
+        OpenPIdataLogFile()
     End Sub
-    Private Sub OpenPIdataLofFile()
+    Private Sub OpenPIdataLogFile()
         Dim i As Integer
         Dim saveFileDialog1 As New SaveFileDialog()
         Dim s1 As String = "/"
@@ -729,7 +729,7 @@ Partial Public Class MainForm
         OpenCloseAlarmLogFile()
     End Sub
     Private Sub OpenToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles OpenToolStripButton.Click
-        OpenPIdataLofFile()
+        OpenPIdataLogFile()
     End Sub
 
     Private Sub ToolStripButton2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton2.Click
