@@ -88,7 +88,6 @@ Partial Public Class MainForm
 
     Private Sub OpenCloseAlarmLogFile()
         Dim ofd As New SaveFileDialog()
-        Dim FileName As String
         Dim ind As Integer
         Dim FName As String
         Dim DevName As String
@@ -117,15 +116,13 @@ Partial Public Class MainForm
             Else
                 TimeString = DateTime.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
-            FileName = TimeString
-            FName = FileName
+            FName = TimeString
             Do
                 ' Only the text after the last ":" is kept. For example, "A:B:C" becomes "C".
                 ind = InStr(FName, ":")
                 If ind Then FName = Mid(FName, ind + 1)
             Loop Until ind = 0
-            FileName = FName
-            ofd.FileName = FileName & "_AlarmLog"
+            ofd.FileName = FName & "_AlarmLog"
             ' Cancelling the dialog leaves every alarm-log field and caption unchanged.
             If ofd.ShowDialog = DialogResult.OK Then
                 Try

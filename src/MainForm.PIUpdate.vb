@@ -550,8 +550,6 @@ Partial Public Class MainForm
             saveFileDialog1.FilterIndex = 1
             saveFileDialog1.RestoreDirectory = True
             PILogFileHeader = False
-            Dim sFName_LocalTmp As String
-
             Dim sFileName As String = allGiDevices(CurDevInd).SerialNumber
             ' Every "*" is removed from the serial number before it is used in a file name.
             Do
@@ -565,8 +563,7 @@ Partial Public Class MainForm
             Else
                 sFileName = Date.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
-            sFName_LocalTmp = sFileName
-            Dim sFilName_localA As String = sFName_LocalTmp
+            Dim sFilName_localA As String = sFileName
             ' Only the text after the last ":" is kept. The timestamp uses "-", so any colon comes
             ' from the serial. "AB:12*3" becomes "123_" plus the timestamp.
             Do
@@ -575,8 +572,7 @@ Partial Public Class MainForm
                     sFilName_localA = Mid(sFilName_localA, t + 1)
                 End If
             Loop Until t = 0
-            sFName_LocalTmp = sFilName_localA
-            saveFileDialog1.FileName = sFName_LocalTmp & "_PILog"
+            saveFileDialog1.FileName = sFilName_localA & "_PILog"
             If saveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Try
                     ' OpenFile on a save dialog creates the chosen file, or empties it if it
