@@ -91,7 +91,7 @@ Partial Public Class MainForm
         Dim ind As Integer
         Dim FName As String
         Dim DevName As String
-        Dim TimeString As String
+        Dim stampedName As String
         Const FileString = "/"
         ' This one routine toggles the log. AlarmLogFileOpened decides whether it opens a new file
         ' or closes the current one.
@@ -112,11 +112,11 @@ Partial Public Class MainForm
                 ' The name is the serial, an underscore, then the local time as
                 ' month-day-year_hour-minute-second with hyphens. With an empty serial, the
                 ' leading underscore is dropped.
-                TimeString = DevName & DateTime.Now.ToString("_MM-dd-yyyy_HH-mm-ss")
+                stampedName = DevName & DateTime.Now.ToString("_MM-dd-yyyy_HH-mm-ss")
             Else
-                TimeString = DateTime.Now.ToString("MM-dd-yyyy_HH-mm-ss")
+                stampedName = DateTime.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
-            FName = TimeString
+            FName = stampedName
             Do
                 ' Only the text after the last ":" is kept. For example, "A:B:C" becomes "C".
                 ind = InStr(FName, ":")

@@ -563,16 +563,16 @@ Partial Public Class MainForm
             Else
                 sFileName = Date.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
-            Dim sFilName_localA As String = sFileName
+            Dim sDialogName As String = sFileName
             ' Only the text after the last ":" is kept. The timestamp uses "-", so any colon comes
             ' from the serial. "AB:12*3" becomes "123_" plus the timestamp.
             Do
-                t = InStr(sFilName_localA, ":")
+                t = InStr(sDialogName, ":")
                 If t <> 0 Then
-                    sFilName_localA = Mid(sFilName_localA, t + 1)
+                    sDialogName = Mid(sDialogName, t + 1)
                 End If
             Loop Until t = 0
-            saveFileDialog1.FileName = sFilName_localA & "_PILog"
+            saveFileDialog1.FileName = sDialogName & "_PILog"
             If saveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Try
                     ' OpenFile on a save dialog creates the chosen file, or empties it if it
