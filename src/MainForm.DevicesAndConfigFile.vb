@@ -87,7 +87,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OpenCloseAlarmLogFile()
-        Dim ofd As New SaveFileDialog()
+        Dim saveDialog As New SaveFileDialog()
         Dim ind As Integer
         Dim FName As String
         Dim DevName As String
@@ -96,9 +96,9 @@ Partial Public Class MainForm
         ' This one routine toggles the log. AlarmLogFileOpened decides whether it opens a new file
         ' or closes the current one.
         If Not AlarmLogFileOpened Then
-            ofd.Filter = "ELMENIA Alarm Log Files (*.PAL)|*.pal|All Files (*.*)|*.*"
-            ofd.FilterIndex = 1
-            ofd.RestoreDirectory = True
+            saveDialog.Filter = "ELMENIA Alarm Log Files (*.PAL)|*.pal|All Files (*.*)|*.*"
+            saveDialog.FilterIndex = 1
+            saveDialog.RestoreDirectory = True
             DevName = ComPorts.allGiDevices(CurDevInd).SerialNumber
             Do
                 ' Every "*" is removed from the serial number because Windows does not allow it in
@@ -122,20 +122,20 @@ Partial Public Class MainForm
                 ind = InStr(FName, ":")
                 If ind Then FName = Mid(FName, ind + 1)
             Loop Until ind = 0
-            ofd.FileName = FName & "_AlarmLog"
+            saveDialog.FileName = FName & "_AlarmLog"
             ' Cancelling the dialog leaves every alarm-log field and caption unchanged.
-            If ofd.ShowDialog = DialogResult.OK Then
+            If saveDialog.ShowDialog = DialogResult.OK Then
                 Try
-                    AlarmLogStream = ofd.OpenFile()
+                    AlarmLogStream = saveDialog.OpenFile()
                     If (AlarmLogStream IsNot Nothing) Then
                         ALsw = New StreamWriter(AlarmLogStream)
-                        AlarmLogFileName = ofd.FileName
+                        AlarmLogFileName = saveDialog.FileName
                         AlarmLogFileOpened = True
                         mnuFile_Read.Text = "Close Alarm Log File"
                         ToolStripButton11.Text = "Close"
                         ToolStripButton11.Checked = True
                     Else
-                        MessageBox.Show("Error opening File: " & ofd.FileName & "   Can not open!")
+                        MessageBox.Show("Error opening File: " & saveDialog.FileName & "   Can not open!")
 
                     End If
                 Catch ex As Exception

@@ -648,7 +648,7 @@ Partial Public Class MainForm
     Private Sub tmrPIRecord_Tick(sender As System.Object, e As System.EventArgs) Handles tmrPIRecord.Tick
         Dim tmp, tmp2, count, x As Integer
         Dim sSampleData As String = ""
-        Dim PrefixstString As String
+        Dim timeStampPrefix As String
 
         ' A row is written only while a file is open and recording is on. A mask with no bits set
         ' writes nothing.
@@ -661,7 +661,7 @@ Partial Public Class MainForm
                     count = 0   'reset data count variable
                     sSampleData = ""
                     'get current date and time
-                    PrefixstString = Date.Now().ToString("MM/dd/yyyy HH:mm:ss") & Chr(9)
+                    timeStampPrefix = Date.Now().ToString("MM/dd/yyyy HH:mm:ss") & Chr(9)
                     ' Columns follow the same bit order as the heading. Each column adds one or
                     ' two tabs so values sit under their heading. With mask 3 a row reads date,
                     ' tab, flow, two tabs, M total.
@@ -703,7 +703,7 @@ Partial Public Class MainForm
                     Next
                     'write the sample data string to the file
                     If count > 0 Then
-                        sSampleData = PrefixstString & sSampleData
+                        sSampleData = timeStampPrefix & sSampleData
                         PIsw.WriteLine(sSampleData)
                     End If
                 Else
