@@ -353,7 +353,7 @@ Partial Public Class MainForm
             ' The port name is picked by combo box index, so cmbPort must list ports in
             ' myPortNames order and have a selection. An index of -1 fails.
             UserPort1.SelectedPort.PortName = ComPorts.myPortNames(MyPortSettingsDialog.cmbPort.SelectedIndex)
-            myColor = ToolStripStatus_TQ.BackColor
+            tqBackColor = ToolStripStatus_TQ.BackColor
 
             If (MyPortSettingsDialog.chkOpenComPortOnStartup.Checked = True) Then
 
@@ -570,7 +570,7 @@ Partial Public Class MainForm
             UserPort1.ReadyToTransmit = True
 
             lblRs.Text = strRxTerm
-            ToolStripStatus_TQ.BackColor = myColor
+            ToolStripStatus_TQ.BackColor = tqBackColor
             Debug.Print("Filtered - " & strRxTerm)
             strRxTerm = ""
 

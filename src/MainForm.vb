@@ -97,7 +97,7 @@ Partial Public Class MainForm
     Private IncomingBuffer As String = ""
     Private strRxTerm As String = ""
     Private blFlagCR As Boolean
-    Private myColor As Color
+    Private tqBackColor As Color
     Private AccessFormMarshalDelegate1 As AccessFormMarshalDelegate
     Private monitorTextLength As Integer
 
