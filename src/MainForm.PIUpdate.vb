@@ -10,7 +10,7 @@ Partial Public Class MainForm
         Dim myDataTable As New DataTable
         Dim myDataItem(1, 1) As String
         Dim i, j, x As Integer
-        Dim tmp As Integer
+        Dim bitMask As Integer
         Dim sDateTime, sDateTimeUnits, sUnderScoreLine, sWriteAL As String
 
         ' If setting the label throws, the device index falls back to 0 and the label is set again
@@ -55,8 +55,8 @@ Partial Public Class MainForm
                         ' padding here must stay in step with the sample rows written in
                         ' tmrPIRecord_Tick.
                         For i = 0 To 6
-                            tmp = 1 << i
-                            x = tmp And savedPIlogMask
+                            bitMask = 1 << i
+                            x = bitMask And savedPIlogMask
                             If x > 0 Then
                                 Select Case i
                                     Case 0 'flow rate
@@ -646,7 +646,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tmrPIRecord_Tick(sender As System.Object, e As System.EventArgs) Handles tmrPIRecord.Tick
-        Dim tmp, tmp2, count, x As Integer
+        Dim bitMask, bitIndex, count, x As Integer
         Dim sSampleData As String = ""
         Dim timeStampPrefix As String
 
@@ -665,11 +665,11 @@ Partial Public Class MainForm
                     ' Columns follow the same bit order as the heading. Each column adds one or
                     ' two tabs so values sit under their heading. With mask 3 a row reads date,
                     ' tab, flow, two tabs, M total.
-                    For tmp2 = 0 To 6
-                        tmp = 1 << tmp2
-                        x = tmp And savedPIlogMask
+                    For bitIndex = 0 To 6
+                        bitMask = 1 << bitIndex
+                        x = bitMask And savedPIlogMask
                         If x > 0 Then
-                            Select Case tmp2
+                            Select Case bitIndex
                                 Case 0 'flow rate
                                     If count > 0 Then sSampleData = sSampleData & Chr(9)
                                     sSampleData = sSampleData & allPiDevices(CurDevInd).VolFlow
