@@ -38,11 +38,11 @@ Partial Public Class MainForm
     Private Sub CreateRS485DatabaseFile()
         Const msg1 = "WARNING: Proceeding with this will Reset RS-485 Bus DataBase to default values! Default DataBase has entries only for four devices." & ControlChars.NewLine & "Do You Want to Reset RS-485 Bus DataBase?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
         Dim numberOfRecords As Integer
 
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             My.Settings.RS485Bus.Clear()
             'here we create default database containing four test devices
             Try
@@ -87,19 +87,18 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OpenCloseAlarmLogFile()
-        Dim ofd As New SaveFileDialog()
-        Dim FileName As String
+        Dim saveDialog As New SaveFileDialog()
         Dim ind As Integer
         Dim FName As String
         Dim DevName As String
-        Dim TimeString As String
+        Dim stampedName As String
         Const FileString = "/"
         ' This one routine toggles the log. AlarmLogFileOpened decides whether it opens a new file
         ' or closes the current one.
         If Not AlarmLogFileOpened Then
-            ofd.Filter = "ELMENIA Alarm Log Files (*.PAL)|*.pal|All Files (*.*)|*.*"
-            ofd.FilterIndex = 1
-            ofd.RestoreDirectory = True
+            saveDialog.Filter = "ELMENIA Alarm Log Files (*.PAL)|*.pal|All Files (*.*)|*.*"
+            saveDialog.FilterIndex = 1
+            saveDialog.RestoreDirectory = True
             DevName = ComPorts.allGiDevices(CurDevInd).SerialNumber
             Do
                 ' Every "*" is removed from the serial number because Windows does not allow it in
@@ -113,32 +112,30 @@ Partial Public Class MainForm
                 ' The name is the serial, an underscore, then the local time as
                 ' month-day-year_hour-minute-second with hyphens. With an empty serial, the
                 ' leading underscore is dropped.
-                TimeString = DevName & DateTime.Now.ToString("_MM-dd-yyyy_HH-mm-ss")
+                stampedName = DevName & DateTime.Now.ToString("_MM-dd-yyyy_HH-mm-ss")
             Else
-                TimeString = DateTime.Now.ToString("MM-dd-yyyy_HH-mm-ss")
+                stampedName = DateTime.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
-            FileName = TimeString
-            FName = FileName
+            FName = stampedName
             Do
                 ' Only the text after the last ":" is kept. For example, "A:B:C" becomes "C".
                 ind = InStr(FName, ":")
                 If ind Then FName = Mid(FName, ind + 1)
             Loop Until ind = 0
-            FileName = FName
-            ofd.FileName = FileName & "_AlarmLog"
+            saveDialog.FileName = FName & "_AlarmLog"
             ' Cancelling the dialog leaves every alarm-log field and caption unchanged.
-            If ofd.ShowDialog = DialogResult.OK Then
+            If saveDialog.ShowDialog = DialogResult.OK Then
                 Try
-                    AlarmLogStream = ofd.OpenFile()
+                    AlarmLogStream = saveDialog.OpenFile()
                     If (AlarmLogStream IsNot Nothing) Then
                         ALsw = New StreamWriter(AlarmLogStream)
-                        AlarmLogFileName = ofd.FileName
+                        AlarmLogFileName = saveDialog.FileName
                         AlarmLogFileOpened = True
                         mnuFile_Read.Text = "Close Alarm Log File"
                         ToolStripButton11.Text = "Close"
                         ToolStripButton11.Checked = True
                     Else
-                        MessageBox.Show("Error opening File: " & ofd.FileName & "   Can not open!")
+                        MessageBox.Show("Error opening File: " & saveDialog.FileName & "   Can not open!")
 
                     End If
                 Catch ex As Exception
@@ -204,15 +201,15 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ToolStripComboBox1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
-        Dim tmp As Integer
-        tmp = ToolStripComboBox1.SelectedIndex
+        Dim newIndex As Integer
+        newIndex = ToolStripComboBox1.SelectedIndex
         ' Only RS-485 mode reacts to a new selection. With RS232 set, strCurrentAddress and
         ' CurDevInd keep their previous values.
         If Not RS232 Then
             ' The combo position is used directly as the index into allGiDevices, so combo items
             ' must stay in the same order as allGiDevices.
-            If Not ComPorts.allGiDevices(tmp).PresentOnBus Then
-                MessageBox.Show("Currently selected device [#: " & (tmp + 1).ToString() & "] is not enabled for RS-485 communication." & ControlChars.NewLine & "Make sure the device is actually connected to the RS-485 bus. Check RS-485 Bus Configuration settings!" & ControlChars.NewLine & "Click [OK] to continue.")
+            If Not ComPorts.allGiDevices(newIndex).PresentOnBus Then
+                MessageBox.Show("Currently selected device [#: " & (newIndex + 1).ToString() & "] is not enabled for RS-485 communication." & ControlChars.NewLine & "Make sure the device is actually connected to the RS-485 bus. Check RS-485 Bus Configuration settings!" & ControlChars.NewLine & "Click [OK] to continue.")
                 ' Reverting the selection raises SelectedIndexChanged again with the previous
                 ' index, so this handler re-enters before the next two lines run.
                 ToolStripComboBox1.SelectedIndex = CurDevIndexTmp
@@ -297,7 +294,7 @@ Partial Public Class MainForm
     Private Sub ExportConfigFile()
         Const msg1 = "You are about to Export Device original Calibration and Configuration Parameters!" & ControlChars.NewLine & "Do You Want to Export Configuration Parameters?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
 
         If Not UserPort1.PortOpen Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
@@ -309,8 +306,8 @@ Partial Public Class MainForm
         ' user cancels.
         ComPorts.SendComandToTxQueue("mr,95")             'Read Inst. Product Info (mr,95)
         ComPorts.SendComandToTxQueue("mr,1")             'Read Inst. Model Number (mr,1)
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             CF_Export.ShowDialog()
         End If
 
@@ -321,7 +318,7 @@ Partial Public Class MainForm
     Private Sub ImportConfigurationFile()
         Const msg1 = "WARNING: Proceeding with this may cause loosing of the Device original Calibration and Configuration Parameters!" & ControlChars.NewLine & "Do You Want to Import Configuration Parameters?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
 
         If Not UserPort1.PortOpen Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
@@ -331,8 +328,8 @@ Partial Public Class MainForm
         End If
         ComPorts.SendComandToTxQueue("mr,1")             'Read Inst. Model Number (mr,1)
         ComPorts.SendComandToTxQueue("mr,95")             'Read Inst. Product Info (mr,95)
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             CF_Import.ShowDialog()
         End If
     End Sub
@@ -343,7 +340,7 @@ Partial Public Class MainForm
     Private Sub EditConfiguration()
         Const msg1 = "WARNING: Proceeding with this may cause loosing of the Meter original Configuration Parameters!" & ControlChars.NewLine & "Do You Want to Edit Meter Configuration Parameters?"
         Const msg2 = "Click [OK] to Proceed, [Cancel] to Quit"
-        Dim CDRbusResp As MsgBoxResult
+        Dim answer As MsgBoxResult
         If Not UserPort1.PortOpen Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
             UserPort1.ReadyToTransmit = True
@@ -354,8 +351,8 @@ Partial Public Class MainForm
         ' In the production build this write is queued before the confirmation box, so it is sent
         ' whether or not the user continues.
         If ProductionVersion Then ComPorts.SendComandToTxQueue("mw,1000,1")
-        CDRbusResp = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
-        If CDRbusResp = MsgBoxResult.Ok Then
+        answer = MsgBox(msg1, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, msg2)
+        If answer = MsgBoxResult.Ok Then
             ' The flag is reset before each opening of the dialog, so it does not carry over from
             ' an earlier session.
             EditConfig.ReadyToReadEE = False
@@ -365,11 +362,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub rtbMonitor_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles rtbMonitor.KeyPress
-        Dim kpe As Integer
-
-        kpe = Asc(e.KeyChar)
         ' Only backspace (0x08) is forwarded to the port from this handler.
-        If kpe = &H8 Then UserPort1.WriteToComPort(ControlChars.Back)
+        If Asc(e.KeyChar) = &H8 Then UserPort1.WriteToComPort(ControlChars.Back)
 
     End Sub
 

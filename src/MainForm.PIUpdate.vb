@@ -10,7 +10,7 @@ Partial Public Class MainForm
         Dim myDataTable As New DataTable
         Dim myDataItem(1, 1) As String
         Dim i, j, x As Integer
-        Dim tmp As Integer
+        Dim bitMask As Integer
         Dim sDateTime, sDateTimeUnits, sUnderScoreLine, sWriteAL As String
 
         ' If setting the label throws, the device index falls back to 0 and the label is set again
@@ -40,7 +40,7 @@ Partial Public Class MainForm
             'See if the PILog data is enabled
             If MyPortSettingsDialog.CheckBox1.Checked Then
                 ' The heading goes out on the first refresh after a file is opened;
-                ' OpenPIdataLofFile clears this flag. The units row uses the device current at
+                ' OpenPIdataLogFile clears this flag. The units row uses the device current at
                 ' that moment.
                 If PILogFileHeader = False Then
                     If IsNothing(PIlogStream) = False Then 'Okay to write to the Log file
@@ -55,8 +55,8 @@ Partial Public Class MainForm
                         ' padding here must stay in step with the sample rows written in
                         ' tmrPIRecord_Tick.
                         For i = 0 To 6
-                            tmp = 1 << i
-                            x = tmp And savedPIlogMask
+                            bitMask = 1 << i
+                            x = bitMask And savedPIlogMask
                             If x > 0 Then
                                 Select Case i
                                     Case 0 'flow rate
@@ -275,7 +275,6 @@ Partial Public Class MainForm
         Dim tmp, sevenSegCode, EventCode As Integer
         Dim x, y As Integer
         Dim z As Byte
-        Dim tmpDesc As String
         tmp = 3
         sevenSegCode = 4
         ' An empty reading leaves the label colour as it was. "L" or "H" turns it red, and any
@@ -322,9 +321,8 @@ Partial Public Class MainForm
                             'dispaly code in a string buffer and flash
 
 
-                            tmpDesc = CStr(z + 1) & Chr(9) & EventCodeDesc(z) & vbCrLf
                             'Append Text to the Logging rich Txt box
-                            txtEvRegister.AppendText(tmpDesc)
+                            txtEvRegister.AppendText(CStr(z + 1) & Chr(9) & EventCodeDesc(z) & vbCrLf)
                             txtEvRegister.ScrollToCaret()
                             y = y + 1
                         End If
@@ -536,15 +534,13 @@ Partial Public Class MainForm
     End Function
 
     Private Sub cmdResetDER_Click(sender As System.Object, e As System.EventArgs) Handles cmdResetDER.Click
-        Dim sreadparam As String
-        sreadparam = "de,r"       'is needed to set the correct device address
-        SendComandToTxQueue(sreadparam)
+        SendComandToTxQueue("de,r")       'is needed to set the correct device address
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        OpenPIdataLofFile()
+        OpenPIdataLogFile()
     End Sub
-    Private Sub OpenPIdataLofFile()
+    Private Sub OpenPIdataLogFile()
         Dim i As Integer
         Dim saveFileDialog1 As New SaveFileDialog()
         Dim s1 As String = "/"
@@ -554,8 +550,6 @@ Partial Public Class MainForm
             saveFileDialog1.FilterIndex = 1
             saveFileDialog1.RestoreDirectory = True
             PILogFileHeader = False
-            Dim sFName_LocalTmp As String
-
             Dim sFileName As String = allGiDevices(CurDevInd).SerialNumber
             ' Every "*" is removed from the serial number before it is used in a file name.
             Do
@@ -569,18 +563,16 @@ Partial Public Class MainForm
             Else
                 sFileName = Date.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
-            sFName_LocalTmp = sFileName
-            Dim sFilName_localA As String = sFName_LocalTmp
+            Dim sDialogName As String = sFileName
             ' Only the text after the last ":" is kept. The timestamp uses "-", so any colon comes
             ' from the serial. "AB:12*3" becomes "123_" plus the timestamp.
             Do
-                t = InStr(sFilName_localA, ":")
+                t = InStr(sDialogName, ":")
                 If t <> 0 Then
-                    sFilName_localA = Mid(sFilName_localA, t + 1)
+                    sDialogName = Mid(sDialogName, t + 1)
                 End If
             Loop Until t = 0
-            sFName_LocalTmp = sFilName_localA
-            saveFileDialog1.FileName = sFName_LocalTmp & "_PILog"
+            saveFileDialog1.FileName = sDialogName & "_PILog"
             If saveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Try
                     ' OpenFile on a save dialog creates the chosen file, or empties it if it
@@ -654,9 +646,9 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tmrPIRecord_Tick(sender As System.Object, e As System.EventArgs) Handles tmrPIRecord.Tick
-        Dim tmp, tmp2, count, x As Integer
+        Dim bitMask, bitIndex, count, x As Integer
         Dim sSampleData As String = ""
-        Dim PrefixstString As String
+        Dim timeStampPrefix As String
 
         ' A row is written only while a file is open and recording is on. A mask with no bits set
         ' writes nothing.
@@ -669,15 +661,15 @@ Partial Public Class MainForm
                     count = 0   'reset data count variable
                     sSampleData = ""
                     'get current date and time
-                    PrefixstString = Date.Now().ToString("MM/dd/yyyy HH:mm:ss") & Chr(9)
+                    timeStampPrefix = Date.Now().ToString("MM/dd/yyyy HH:mm:ss") & Chr(9)
                     ' Columns follow the same bit order as the heading. Each column adds one or
                     ' two tabs so values sit under their heading. With mask 3 a row reads date,
                     ' tab, flow, two tabs, M total.
-                    For tmp2 = 0 To 6
-                        tmp = 1 << tmp2
-                        x = tmp And savedPIlogMask
+                    For bitIndex = 0 To 6
+                        bitMask = 1 << bitIndex
+                        x = bitMask And savedPIlogMask
                         If x > 0 Then
-                            Select Case tmp2
+                            Select Case bitIndex
                                 Case 0 'flow rate
                                     If count > 0 Then sSampleData = sSampleData & Chr(9)
                                     sSampleData = sSampleData & allPiDevices(CurDevInd).VolFlow
@@ -711,7 +703,7 @@ Partial Public Class MainForm
                     Next
                     'write the sample data string to the file
                     If count > 0 Then
-                        sSampleData = PrefixstString & sSampleData
+                        sSampleData = timeStampPrefix & sSampleData
                         PIsw.WriteLine(sSampleData)
                     End If
                 Else
@@ -733,7 +725,7 @@ Partial Public Class MainForm
         OpenCloseAlarmLogFile()
     End Sub
     Private Sub OpenToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles OpenToolStripButton.Click
-        OpenPIdataLofFile()
+        OpenPIdataLogFile()
     End Sub
 
     Private Sub ToolStripButton2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton2.Click

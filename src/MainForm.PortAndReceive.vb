@@ -100,9 +100,9 @@ Partial Public Class MainForm
         ' limit of 10000 and 12000 characters, half is 5000 and the selection starts at 7001 and
         ' runs to the end. The text must be longer than half the limit; otherwise the start is
         ' negative and Select throws.
-        Dim MyTempMaximumTextBoxLength As Integer = maximumTextBoxLength \ 2
+        Dim keptLength As Integer = maximumTextBoxLength \ 2
 
-        rtbMonitor.Select(rtbMonitor.TextLength - MyTempMaximumTextBoxLength + 1, MyTempMaximumTextBoxLength)
+        rtbMonitor.Select(rtbMonitor.TextLength - keptLength + 1, keptLength)
 
         MyTempRichTextBox.Rtf = rtbMonitor.SelectedRtf
         ' Clear and the Rtf assignment both raise TextChanged, so ProcessTextboxInput runs for
@@ -160,7 +160,7 @@ Partial Public Class MainForm
     Private Sub UpdatePI_Mask(ByVal logMask As Integer)
 
         Dim MyBitMask As Integer
-        Dim MyReturn As Integer
+        Dim maskedBit As Integer
         Dim i As Byte = 0
         Dim NumOfSavedPI_Bits As Integer = 0
 
@@ -169,11 +169,11 @@ Partial Public Class MainForm
             ' Bits 0 to 6 of logMask map to CheckBox2, 3, 8, 5, 6, 4 and 7 in that order, and
             ' higher bits are ignored. Example: 5 (binary 101) checks CheckBox2 and CheckBox8.
             MyBitMask = 1 << i 'https://msdn.microsoft.com/en-us/library/e37x0w58.aspx
-            MyReturn = MyBitMask And logMask
+            maskedBit = MyBitMask And logMask
 
             ' Boxes are only ever checked here, never cleared. A zero bit leaves an already
             ' checked box as it is.
-            If MyReturn > 0 Then
+            If maskedBit > 0 Then
                 Select Case i
 
                     Case 0
@@ -353,7 +353,7 @@ Partial Public Class MainForm
             ' The port name is picked by combo box index, so cmbPort must list ports in
             ' myPortNames order and have a selection. An index of -1 fails.
             UserPort1.SelectedPort.PortName = ComPorts.myPortNames(MyPortSettingsDialog.cmbPort.SelectedIndex)
-            myColor = ToolStripStatus_TQ.BackColor
+            tqBackColor = ToolStripStatus_TQ.BackColor
 
             If (MyPortSettingsDialog.chkOpenComPortOnStartup.Checked = True) Then
 
@@ -495,10 +495,9 @@ Partial Public Class MainForm
         'After a carriage return is received by ProcessRxMessage this sub removes remaining cr characters, special characters, and
         'non-printing characters from the data for display purposes only
         Dim J As Integer
-        Dim Dater As String ' Filtered string out
-        Dim datel As Integer
+        Dim dataLength As Integer
         Dim DaChar As Char
-        Dim DateAsc As Integer
+        Dim charCode As Integer
         Dim DaK As String
         DaK = ">"
 
@@ -537,13 +536,13 @@ Partial Public Class MainForm
             ToolStripStatusLabel5.Text = "EC:" & CommErrorCounter
         Loop
 
-        datel = Len(Data)
+        dataLength = Len(Data)
         ' From the end back, so a removal shifts only characters already looked at.
-        For J = datel To 1 Step -1
+        For J = dataLength To 1 Step -1
             DaChar = CChar(Mid$(Data, J, 1))
-            DateAsc = Asc(DaChar)
+            charCode = Asc(DaChar)
             'Instructs the Statement to look at a list of Characters needing to be Filtered Out
-            If DateAsc > 126 Or DateAsc < 32 Then
+            If charCode > 126 Or charCode < 32 Then
                 If J Then
                     Data = Strings.Left(Data, J - 1) & Mid$(Data, J + 1)
                 End If
@@ -552,11 +551,10 @@ Partial Public Class MainForm
 
         'all Characters in the Rx stream that are needing to be filtered are removed
 
-        Dater = Data
         ' Text without a CR is only appended to strRxTerm, so fragments build up across calls
         ' until a CR arrives. Example: "12.5" followed by "3" & vbCr & vbLf gives the single reply
         ' "12.53" on the second call.
-        strRxTerm = strRxTerm & Dater
+        strRxTerm = strRxTerm & Data
         If blFlagCR Then
 
 
@@ -572,7 +570,7 @@ Partial Public Class MainForm
             UserPort1.ReadyToTransmit = True
 
             lblRs.Text = strRxTerm
-            ToolStripStatus_TQ.BackColor = myColor
+            ToolStripStatus_TQ.BackColor = tqBackColor
             Debug.Print("Filtered - " & strRxTerm)
             strRxTerm = ""
 
@@ -583,26 +581,26 @@ Partial Public Class MainForm
 
     Private Sub tmrRxTimeOut_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRxTimeOut.Tick
 
-        Dim mystring3, msg As String
+        Dim question, title As String
         Dim mint As Integer
         Dim mystyle As MsgBoxStyle
         Dim response As MsgBoxResult
-        Dim TmpTemp As String
+        Dim noReplyStatus As String
 
-        mystring3 = "Slave Responce Time Out!" & vbCrLf & "Do you want to continue?"
+        question = "Slave Responce Time Out!" & vbCrLf & "Do you want to continue?"
         mystyle = MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2
-        msg = "Communication Error"
+        title = "Communication Error"
 
         If RunAllPIupdateActive Then 'This is the All PI update from the RS485Bus Dialog
             If AllDevSynchronized Then
                 Try
 
 
-                    TmpTemp = "No Responce from Slave Device: " & CurDevInd.ToString & "  Address: " & strCurrentAddress
+                    noReplyStatus = "No Responce from Slave Device: " & CurDevInd.ToString & "  Address: " & strCurrentAddress
 
 
                     ComPorts.allPiDevices(CurDevInd).AllPIErrorCounter += 1
-                    DisplayStatus(TmpTemp, Color.Red)
+                    DisplayStatus(noReplyStatus, Color.Red)
 
                     ' The device is dropped on its third miss counted in AllPIErrorCounter. After
                     ' the first and second misses polling just moves on to the next device.
@@ -713,7 +711,7 @@ Partial Public Class MainForm
         ' at 0 or less, every timeout takes this branch.
         If CommErrorCounter >= savedNumOfErrors Then
             If SyncAllActive Then
-                mystring3 = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf & "Do you want to continue All Devices Synchronization?"
+                question = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf & "Do you want to continue All Devices Synchronization?"
 
                 ' A progress bar at its maximum means Sync All had already reached the last
                 ' device. Sync All ends here and the device selected before it (CurDevIndexTmp) is
@@ -731,7 +729,7 @@ Partial Public Class MainForm
                 ' answer, except that the device is not marked off the bus.
                 If savedErrorRep Then
 
-                    response = MsgBox(mystring3, mystyle, msg)
+                    response = MsgBox(question, mystyle, title)
 
                     If response = vbYes Then
                         ' A Yes answer sets the queue tail back to 0 (shown as TQ:0) before the
@@ -773,11 +771,11 @@ Partial Public Class MainForm
 
             Else
                 If SyncCurrentActive Then
-                    mystring3 = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf _
+                    question = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf _
                     & "Do you want to continue Device Synchronization?"
 
                     If savedErrorRep Then
-                        response = MsgBox(mystring3, mystyle, msg)
+                        response = MsgBox(question, mystyle, title)
                         If response = vbYes Then
                             UserPort1.ReadyToTransmit = True
                         Else
