@@ -94,7 +94,7 @@ Public Class BusSettingsDialog
             ActiveDeviceNumber = 0
             For i = 0 To .RS485BusTable.Rows.Count - 1
                 ComPorts.allGiDevices(i).PresentOnBus = .RS485BusTable.Rows(i)("Active").ToString <> "0"
-                ComPorts.allGiDevices(i).RS845Address = .RS485BusTable.Rows(i)("Address").ToString
+                ComPorts.allGiDevices(i).RS485Address = .RS485BusTable.Rows(i)("Address").ToString
                 If ComPorts.allGiDevices(i).PresentOnBus Then ActiveDeviceNumber += 1
             Next
             ' A device removed is off the bus (synchronising looks at all records).

@@ -61,7 +61,7 @@ Partial Public Class ComPorts
     Dim FlowAlarmLatch As Boolean 'K
     Dim FlowAlarmLatchCode As String 'K
     Dim TempAlarmLatchCode As String 'R
-    Dim RS845Address As String
+    Dim RS485Address As String
     Dim HighTempAlarmLimit As String
     Dim LowTempAlarmLimit As String
     Dim TempAlarmDelay As String

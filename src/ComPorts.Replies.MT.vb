@@ -346,7 +346,7 @@ Partial Public Class ComPorts
                                             ' the device index, whose bus address is used for the
                                             ' next read by tmrAllPIRead.
                                             MainForm.CurDevInd = MainForm.AllPIDevIndexes(MainForm.AllDev)
-                                            MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address
+                                            MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address
                                             MainForm.tmrAllPIRead.Start()
                                         End If
                                     End If

@@ -589,7 +589,7 @@ Partial Public Class ComPorts 'Declare Partial Class
                                     ' the timer is restarted, so the next read goes to that
                                     ' device.
                                     MainForm.CurDevInd = MainForm.AllPIDevIndexes(MainForm.AllDev)
-                                    MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address
+                                    MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address
                                     MainForm.tmrAllPIRead.Start()
                                 End If
                             End If

@@ -476,7 +476,7 @@ Partial Public Class MainForm
             ' This restores the device that was selected before all-device polling and re-reads
             ' its bus address.
             CurDevInd = CurDevIndexTmp
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         End If
     End Sub
  

@@ -336,7 +336,7 @@ Partial Public Class MainForm
                         TotalActiveDev += 1
                         BusSettingsDialog.ActiveDeviceNumber += 1
                         ComPorts.allGiDevices(Cntr).PresentOnBus = True
-                        ComPorts.allGiDevices(Cntr).RS845Address = row.Item("Address").ToString
+                        ComPorts.allGiDevices(Cntr).RS485Address = row.Item("Address").ToString
                     End If
 
                     Cntr += 1
@@ -616,7 +616,7 @@ Partial Public Class MainForm
                         End If
 
                         CurDevInd = AllPIDevIndexes(AllDev)
-                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
 
                     Else
 
@@ -674,7 +674,7 @@ Partial Public Class MainForm
 
                         ' Retrieve the address of the current device being handled.
                         If (CurDevInd >= 0 And CurDevInd < 64) Then ' Check to see if device index in range.
-                            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                         End If
 
 
@@ -721,7 +721,7 @@ Partial Public Class MainForm
                     SyncAllActive = False
 
                     CurDevInd = CurDevIndexTmp
-                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
 
                 End If
 
@@ -743,7 +743,7 @@ Partial Public Class MainForm
                         SyncAllActive = False
 
                         CurDevInd = CurDevIndexTmp
-                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
 
                         lblStanby.Text = ""
                         MenuStrip1.Enabled = True
@@ -758,7 +758,7 @@ Partial Public Class MainForm
                     SyncAllActive = False
 
                     CurDevInd = CurDevIndexTmp
-                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                     lblStanby.Text = ""
                     MenuStrip1.Enabled = True
                     ToolStrip1.Enabled = True

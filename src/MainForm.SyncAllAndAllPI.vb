@@ -165,7 +165,7 @@ Partial Public Class MainForm
             ' The user's selected device is saved here and restored when the run ends.
             CurDevIndexTmp = CurDevInd
             CurDevInd = 0
-            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
             ' If device 0 is absent nothing is queued and the timer moves on. When it is present
             ' the timer is not started here.
             If ComPorts.allGiDevices(CurDevInd).PresentOnBus Then
@@ -208,7 +208,7 @@ Partial Public Class MainForm
 
         ' Advance first, because the device at the old CurDevInd was handled by the previous step.
         CurDevInd = CurDevInd + 1
-        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
         '-----------------------------------------------------------
         If CurDevInd <= LastIndex Then
 
@@ -240,7 +240,7 @@ Partial Public Class MainForm
             SyncAllActive = False
             ' Restores the selection saved when the run started.
             CurDevInd = CurDevIndexTmp
-            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
             lblStanby.Text = ""
             MenuStrip1.Enabled = True
             ToolStrip1.Enabled = True
@@ -446,7 +446,7 @@ Partial Public Class MainForm
                 ' With no device answering the table stays empty and nothing is polled.
                 If TotalPIDev > 0 Then
                     CurDevInd = AllPIDevIndexes(AllDev)
-                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
 
                     tmrAllPIRead.Start()
                 End If

@@ -411,7 +411,7 @@ Partial Public Class MainForm
 
                             AllPI_SP_Index = j
 
-                            strAllPI_SP_Address = allGiDevices(j).RS845Address
+                            strAllPI_SP_Address = allGiDevices(j).RS485Address
 
                             ' Val reads only the leading numeric part, so "12.5x" gives 12.5. The
                             ' Double is then stored as text.
@@ -457,7 +457,7 @@ Partial Public Class MainForm
                     allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text)
                     ' The address is stored before queuing; the command text itself carries only
                     ' the value.
-                    strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = allGiDevices(CurDevInd).RS485Address
                     SendComandToTxQueue("s" & "," & allPiDevices(CurDevInd).SetPoint)
                     Exit Sub
 

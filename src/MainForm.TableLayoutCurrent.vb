@@ -393,7 +393,7 @@ Partial Public Class MainForm
             RowIndex = (ctrlTemp.TabIndex - 54) / 4
             DevIndex = AllPIDevIndexes(RowIndex)
             AllPI_EU_Index = DevIndex
-            strAllPI_EU_Address = allGiDevices(DevIndex).RS845Address
+            strAllPI_EU_Address = allGiDevices(DevIndex).RS485Address
 
             If cboEngUnit(RowIndex).SelectedIndex < 0 Then Exit Sub
             If cboEngUnit(RowIndex).SelectedIndex < 28 Then    'a Volumetric Unit was selected
@@ -470,7 +470,7 @@ Partial Public Class MainForm
             DevIndex = AllPIDevIndexes(RowIndex)
             AllPI_TM1_Index = DevIndex
             AllPI_TM1_RawIndex = RowIndex
-            strAllPI_TM1_Address = allGiDevices(DevIndex).RS845Address
+            strAllPI_TM1_Address = allGiDevices(DevIndex).RS485Address
 
             If Tot1OnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TM1_Value = "E"
@@ -498,7 +498,7 @@ Partial Public Class MainForm
             DevIndex = AllPIDevIndexes(RowIndex)
             AllPI_TM2_Index = DevIndex
             AllPI_TM2_RawIndex = RowIndex
-            strAllPI_TM2_Address = allGiDevices(DevIndex).RS845Address
+            strAllPI_TM2_Address = allGiDevices(DevIndex).RS485Address
 
             If Tot2OnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TM2_Value = "E"
@@ -522,7 +522,7 @@ Partial Public Class MainForm
             DevIndex = AllPIDevIndexes(RowIndex)
             AllPI_Alm_Index = DevIndex
             AllPI_Alm_RawIndex = RowIndex
-            strAllPI_Alm_Address = allGiDevices(DevIndex).RS845Address
+            strAllPI_Alm_Address = allGiDevices(DevIndex).RS485Address
 
             If AlmOnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_Alm_Value = "E"
@@ -545,7 +545,7 @@ Partial Public Class MainForm
             DevIndex = AllPIDevIndexes(RowIndex)
             AllPI_TAlm_Index = DevIndex
             AllPI_TAlm_RawIndex = RowIndex
-            strAllPI_TAlm_Address = allGiDevices(DevIndex).RS845Address
+            strAllPI_TAlm_Address = allGiDevices(DevIndex).RS485Address
 
             If TAlmOnOff(RowIndex).Text = "D" Then                      'determine if it is set for OFF or ON length of time
                 AllPI_TAlm_Value = "E"

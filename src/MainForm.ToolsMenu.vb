@@ -198,8 +198,8 @@ Partial Public Class MainForm
         If response = MsgBoxResult.Ok Then
             ' The dialog's AddressHold and the form's current address are both seeded from the
             ' selected device before it opens.
-            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
-            HW_RS485Find.AddressHold = ComPorts.allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
+            HW_RS485Find.AddressHold = ComPorts.allGiDevices(CurDevInd).RS485Address
             HW_RS485Find.ShowDialog()
         End If
 

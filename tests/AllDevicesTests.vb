@@ -13,7 +13,7 @@ Public Class AllDevicesTests
         Run(Sub()
                 For i = 0 To 63
                     ComPorts.allGiDevices(i).PresentOnBus = i < 3
-                    ComPorts.allGiDevices(i).RS845Address = (11 + i).ToString()
+                    ComPorts.allGiDevices(i).RS485Address = (11 + i).ToString()
                 Next
                 f.strCurrentAddress = "11"
                 f.CurDevInd = 0
@@ -111,7 +111,7 @@ Public Class AllDevicesTests
                     For i = 0 To 63
                         ComPorts.allGiDevices(i).PresentOnBus = i = 0
                     Next
-                    ComPorts.allGiDevices(0).RS845Address = "15"
+                    ComPorts.allGiDevices(0).RS485Address = "15"
                     f.CurDevInd = 0
                     f.RunPIUpdateAllToolStripMenuItem.PerformClick()
                 End Sub)
@@ -122,7 +122,7 @@ Public Class AllDevicesTests
         Finally
             Run(Sub()
                     If f.RunAllPIupdateActive Then f.RunPIUpdateAllToolStripMenuItem.PerformClick()
-                    ComPorts.allGiDevices(0).RS845Address = "11"
+                    ComPorts.allGiDevices(0).RS485Address = "11"
                 End Sub)
             Assert.True(WaitIdle(f))
             PortSettings(f, Sub(dlg) dlg.chkErrorRep.Checked = False)

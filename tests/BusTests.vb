@@ -118,7 +118,7 @@ Public Class BusTests
         Dim timeOut = Run(Function() f.tmrRxTimeOut.Interval)
         Run(Sub()
                 f.tmrRxTimeOut.Interval = 300
-                ComPorts.allGiDevices(0).RS845Address = "09"
+                ComPorts.allGiDevices(0).RS485Address = "09"
             End Sub)
         Post(Sub() f.HWRS485AddressToolStripMenuItem.PerformClick())
         Assert.Contains("only One ELMENIA Flow Meter", Answer("Click [OK] to Proceed", "OK"))

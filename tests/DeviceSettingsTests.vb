@@ -22,7 +22,7 @@ Public Class DeviceSettingsTests
         Dim f = OpenPort(rs485:=True)
         Run(Sub()
                 GetType(T).GetField("panelInstance").SetValue(Nothing, Nothing)
-                ComPorts.allGiDevices(1) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS845Address = "12", .TPoption = tp, .VolFlowUnits = "L/min"}
+                ComPorts.allGiDevices(1) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS485Address = "12", .TPoption = tp, .VolFlowUnits = "L/min"}
                 f.strCurrentAddress = "12"
                 f.CurDevInd = 1
             End Sub)

@@ -100,7 +100,7 @@ Public Class MainWindowTests
         Run(Sub()
                 For i = 0 To 3
                     ComPorts.allGiDevices(i).PresentOnBus = i < 2
-                    ComPorts.allGiDevices(i).RS845Address = CStr(11 + i)
+                    ComPorts.allGiDevices(i).RS485Address = CStr(11 + i)
                     ComPorts.allGiDevices(i).SerialNumber = ""
                 Next
                 f.SynchroniseAllToolStripMenuItem.PerformClick()

@@ -9,7 +9,7 @@ Public Class SerialTests
     Public Sub SynchroniseCurrentFillsTheDeviceRecord()
         Dim f = OpenPort(rs485:=True)
         Run(Sub()
-                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS845Address = "11"}
+                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS485Address = "11"}
                 f.strCurrentAddress = "11"
                 f.CurDevInd = 0
                 f.SynchroniseCurrentToolStripMenuItem.PerformClick()
@@ -30,7 +30,7 @@ Public Class SerialTests
     Public Sub UnitAndTimeBaseRepliesAreStoredAsTheMeterSendsThem()
         Dim f = OpenPort(rs485:=True)
         Run(Sub()
-                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS845Address = "11"}
+                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS485Address = "11"}
                 f.strCurrentAddress = "11"
                 f.CurDevInd = 0
                 ' a unit with a further argument is answered "U:L/min"; the time base is read

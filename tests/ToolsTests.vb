@@ -11,7 +11,7 @@ Public Class ToolsTests
     Private Shared Function Meter() As MainForm
         Dim f = OpenPort(rs485:=False)
         Run(Sub()
-                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS845Address = "11"}
+                ComPorts.allGiDevices(0) = New ComPorts.DeviceGeneralInfo With {.PresentOnBus = True, .RS485Address = "11"}
                 f.CurDevInd = 0
                 ComPorts.SendComandToTxQueue("mi")
                 ComPorts.SendComandToTxQueue("u")
