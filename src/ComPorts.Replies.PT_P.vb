@@ -642,11 +642,11 @@ Partial Public Class ComPorts
         If Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex) = 0 Then
             Return Val(PFS_Value) * 100
         Else
-            ' Otherwise the value is multiplied by FullScaleFlow and by the myDblArray entry at
+            ' Otherwise the value is multiplied by FullScaleFlow and by the VolFlowUnitFactors entry at
             ' the unit index. For example, 0.5 × 200 × factor gives 100 × factor. CInt rounds the
             ' index to the nearest integer, with halves going to even. The array must hold an
             ' entry at that index, or an IndexOutOfRangeException is thrown.
-            Return Val(PFS_Value) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)))
+            Return Val(PFS_Value) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * VolFlowUnitFactors(CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)))
         End If
     End Function
 

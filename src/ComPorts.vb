@@ -15,7 +15,7 @@ Partial Public Class ComPorts
     ''' where each value is 60, 60 and 24 times the one before it. Example: 1.66E-05, 0.001, 0.06,
     ''' 1.44.
     ''' </summary>
-    Friend myDblArray() As Double = New Double() _
+    Friend VolFlowUnitFactors() As Double = New Double() _
      {0, 0.0166666, 1, 60, 1440, _
       1.66E-05, 0.001, 0.06, 1.44, _
       0.0005886, 0.035315, 2.1189, 50.8536, _
