@@ -185,7 +185,7 @@ Partial Public Class ComPorts
                         If FC_sAPP = "STD" Then
                             ' There are three update modes. With no sync and no all-PI update, the
                             ' current device and the status bar are updated. During sync alone,
-                            ' they are updated only when CurDevIndexTmp equals CurDevInd. During
+                            ' they are updated only when SelectedDevInd equals CurDevInd. During
                             ' the all-PI update, the blocks further down decide.
                             If Not MainForm.SyncAllActive And Not MainForm.RunAllPIupdateActive Then
                                 allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "S"
@@ -194,7 +194,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).TPoption = "Y"
                                 MainForm.TempSensorCalibrationToolStripMenuItem.Enabled = True
                             ElseIf Not MainForm.RunAllPIupdateActive Then
-                                If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                     allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "S"
                                     MainForm.ToolStripStatusLabel17.Text = "FC:" & FC_sAPP
                                     MainForm.ToolStripStatusLabel16.Text = "T/P: Yes"
@@ -216,7 +216,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).TPoption = "Y"
                                 MainForm.TempSensorCalibrationToolStripMenuItem.Enabled = True
                             ElseIf Not MainForm.RunAllPIupdateActive Then
-                                If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                     allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "A"
                                     MainForm.ToolStripStatusLabel17.Text = "FC:" & FC_sAPP
                                     MainForm.ToolStripStatusLabel16.Text = "T/P: Yes"
@@ -241,7 +241,7 @@ Partial Public Class ComPorts
                                 Else
                                     allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "A"
                                 End If
-                                If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                     If FC_sAPP = "STD" Then
                                         allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "S"
                                     Else
@@ -368,7 +368,7 @@ Partial Public Class ComPorts
                             allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
                             MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                         ElseIf Not MainForm.RunAllPIupdateActive Then
-                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                 allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
                                 MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                             End If
@@ -376,7 +376,7 @@ Partial Public Class ComPorts
                         If MainForm.RunAllPIupdateActive Then
                             If Not MainForm.AllDevSynchronized Then
                                 allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
-                                If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                     allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
                                     MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                                 End If
@@ -387,7 +387,7 @@ Partial Public Class ComPorts
                             ' and the status bar follows only when that device is the one shown.
                             ' Then the request and its command text are cleared.
                             If MainForm.AllPI_EU_Request Then ' forced read of device parameters for All PI devices 
-                                If MainForm.CurDevIndexTmp = MainForm.AllPI_EU_Index Then
+                                If MainForm.SelectedDevInd = MainForm.AllPI_EU_Index Then
                                     allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = ELMENIAReply
                                     MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                                 Else
@@ -465,7 +465,7 @@ Partial Public Class ComPorts
                                             allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = UD_sBAS
                                             allGiDevices(MainForm.CurDevInd).UDUnitKfactor = UD_sKF
                                         ElseIf Not MainForm.RunAllPIupdateActive Then
-                                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                                 allGiDevices(MainForm.CurDevInd).VolFlowUnits = sU
                                                 MainForm.ToolStripStatusLabel13.Text = "EU:" & sU    'new for EU
                                                 allGiDevices(MainForm.CurDevInd).UDUnitUseDensity = ELMENIAReply
@@ -478,7 +478,7 @@ Partial Public Class ComPorts
                                         ' density fields are not kept.
                                         If MainForm.RunAllPIupdateActive Then
                                             If Not MainForm.AllDevSynchronized Then
-                                                If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                                If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                                     allGiDevices(MainForm.CurDevInd).VolFlowUnits = sU
                                                     MainForm.ToolStripStatusLabel13.Text = "EU:" & sU    'new for EU
                                                 End If
@@ -486,7 +486,7 @@ Partial Public Class ComPorts
                                         End If
                                         If MainForm.RunAllPIupdateActive Then
                                             If MainForm.AllPI_EU_Request Then ' forced read of device parameters for All PI devices 
-                                                If MainForm.CurDevIndexTmp = MainForm.AllPI_EU_Index Then
+                                                If MainForm.SelectedDevInd = MainForm.AllPI_EU_Index Then
                                                     allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = sU
                                                     MainForm.ToolStripStatusLabel13.Text = "EU:" & sU    'new for EU
                                                 End If
@@ -510,7 +510,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).VolFlowUnits = ELMENIAReply
                                 MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply    'new for EU
                             End If
-                            If MainForm.CurDevIndexTmp = MainForm.AllPI_EU_Index Then
+                            If MainForm.SelectedDevInd = MainForm.AllPI_EU_Index Then
                                 allGiDevices(MainForm.AllPI_EU_Index).VolFlowUnits = ELMENIAReply
                                 MainForm.ToolStripStatusLabel13.Text = "EU:" & ELMENIAReply
                             End If

@@ -161,19 +161,19 @@ Partial Public Class ComPorts
 
                 ' The status bar changes in two cases. The first is when neither an all-device
                 ' update nor a sync is running. The second is during a sync, when the reply
-                ' belongs to the device being shown (CurDevIndexTmp). During an all-device update
+                ' belongs to the device being shown (SelectedDevInd). During an all-device update
                 ' without a sync it is left alone.
                 If (MainForm.RunAllPIupdateActive = False) Then
                     If MainForm.SyncAllActive = False Then
                         MainForm.ToolStripStatusLabel12.Text = "FS: " + FSflowRounded + " L/min"
                     Else
-                        If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                        If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                             MainForm.ToolStripStatusLabel12.Text = "FS: " + FSflowRounded + " L/min"
                         End If
                     End If
                 Else
                     If MainForm.SyncAllActive = True Then
-                        If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                        If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                             MainForm.ToolStripStatusLabel12.Text = "FS: " + FSflowRounded + " L/min"
                         End If
                     End If
@@ -210,7 +210,7 @@ Partial Public Class ComPorts
                                 MainForm.TempSensorCalibrationToolStripMenuItem.Enabled = False
                             End If
                         Else
-                            If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                            If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                 MainForm.ToolStripStatusLabel16.Text = "RTD: " + FSStr
                                 If FSStr = "Y" Then
                                     MainForm.ReadTemperatureToolStripMenuItem.Enabled = True
@@ -221,7 +221,7 @@ Partial Public Class ComPorts
                         End If
                     Else
                         If MainForm.SyncAllActive = True Then
-                            If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                            If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                 MainForm.ToolStripStatusLabel16.Text = "RTD: " + FSStr
                                 If FSStr = "Y" Then
                                     MainForm.ReadTemperatureToolStripMenuItem.Enabled = True
@@ -285,13 +285,13 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             Else
-                                If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                     MainForm.ToolStripStatusLabel17.Text = "FO: " + FSStr
                                 End If
                             End If
                         Else
                             If MainForm.SyncAllActive = True Then
-                                If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                     MainForm.ToolStripStatusLabel17.Text = "FO: " + FSStr
                                 End If
                             End If
@@ -349,13 +349,13 @@ Partial Public Class ComPorts
                                         End If
                                     End If
                                 Else
-                                    If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                    If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                         MainForm.ToolStripStatusLabel10.Text = "TO: " + FSStr
                                     End If
                                 End If
                             Else
                                 If MainForm.SyncAllActive = True Then
-                                    If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                    If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                         MainForm.ToolStripStatusLabel10.Text = "TO: " + FSStr
                                     End If
                                 End If

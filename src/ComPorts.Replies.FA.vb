@@ -62,7 +62,7 @@ Partial Public Class ComPorts
                                     MainForm.ToolStripStatusLabel14.Text = "FA:" + s
                                 Else
                                     allGiDevices(MainForm.CurDevInd).FlowAlarmMode = s
-                                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         MainForm.ToolStripStatusLabel14.Text = "FA:" + s
                                     End If
                                 End If
@@ -91,14 +91,14 @@ Partial Public Class ComPorts
                                 If i > 0 Then
                                     s = Microsoft.VisualBasic.Left(Str, i - 1)
                                     ' During sync-all the low limit is stored only when
-                                    ' CurDevIndexTmp equals CurDevInd. The mode above is stored in
+                                    ' SelectedDevInd equals CurDevInd. The mode above is stored in
                                     ' either case.
                                     If MainForm.SyncAllActive = False Then
 
                                         allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit = Val(s)
 
                                     Else
-                                        If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                        If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                             allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit = Val(s)
 
                                         End If
@@ -127,7 +127,7 @@ Partial Public Class ComPorts
                                             allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit = Val(s)
 
                                         Else
-                                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                                 allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit = Val(s)
 
                                             End If
@@ -154,7 +154,7 @@ Partial Public Class ComPorts
 
                                                 ' The delay is stored as raw text. Unlike the limits
                                                 ' and latch, it is written even during sync-all when
-                                                ' CurDevIndexTmp differs from CurDevInd.
+                                                ' SelectedDevInd differs from CurDevInd.
                                                 allGiDevices(MainForm.CurDevInd).FlowAlarmDelay = s
 
                                                 If panelClosed = False Then
@@ -205,7 +205,7 @@ Partial Public Class ComPorts
 
                                                         allGiDevices(MainForm.CurDevInd).FlowAlarmLatchCode = s
                                                     Else
-                                                        If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                                        If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                                             Select Case CType(s, Integer)
 
                                                                 Case 0
@@ -394,7 +394,7 @@ Partial Public Class ComPorts
                                         MainForm.AlmOnOff(MainForm.AllPI_Alm_RawIndex).BackColor = Color.GreenYellow
                                         MainForm.AlmOnOff(MainForm.AllPI_Alm_RawIndex).Text = "E"
                                     End If
-                                    If MainForm.CurDevIndexTmp = MainForm.AllPI_Alm_Index Then
+                                    If MainForm.SelectedDevInd = MainForm.AllPI_Alm_Index Then
                                         MainForm.ToolStripStatusLabel14.Text = "FA:" + allGiDevices(MainForm.AllPI_Alm_Index).FlowAlarmMode
                                     End If
                                     MainForm.AllPI_Alm_Request = False
@@ -403,14 +403,14 @@ Partial Public Class ComPorts
 
                                 ' Outside the all-devices update the mode is always stored under
                                 ' CurDevInd. Sync-all only limits the status label to the device
-                                ' matching CurDevIndexTmp.
+                                ' matching SelectedDevInd.
                                 allGiDevices(MainForm.CurDevInd).FlowAlarmMode = Str
 
                                 If MainForm.SyncAllActive = False Then
 
                                     MainForm.ToolStripStatusLabel14.Text = "FA:" + allGiDevices(MainForm.CurDevInd).FlowAlarmMode
                                 Else
-                                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         MainForm.ToolStripStatusLabel14.Text = "FA:" + allGiDevices(MainForm.CurDevInd).FlowAlarmMode
                                     End If
                                 End If

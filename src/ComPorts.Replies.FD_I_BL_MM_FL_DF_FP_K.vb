@@ -476,7 +476,7 @@ Partial Public Class ComPorts
 
                     ' When the two indexes differ, the record is still updated but the status
                     ' label keeps its current text.
-                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                         MainForm.ToolStripStatusLabel10.Text = "Function: " & Reply2
                     End If
 

@@ -446,9 +446,9 @@ Partial Public Class ComPorts
                         If Len(str) > 0 Then
                             'Save the Data Field
                             allGiDevices(MainForm.CurDevInd).FullScaleFlow = str
-                            ' The status bar is updated only when CurDevIndexTmp equals CurDevInd,
+                            ' The status bar is updated only when SelectedDevInd equals CurDevInd,
                             ' whatever NumOfArg is. The stored value is updated in every case.
-                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                 ' For "CF:100" the label reads "FS: 100 L/min".
                                 MainForm.ToolStripStatusLabel12.Text = "FS: " & str & " L/min"
                             End If
@@ -483,7 +483,7 @@ Partial Public Class ComPorts
                         If Len(str) > 0 Then
                             'Save the Data Field
                             allGiDevices(MainForm.CurDevInd).PowerOnDelay = str
-                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                 ' For "CP:5" the label reads "POD: 5".
                                 MainForm.ToolStripStatusLabel11.Text = "POD: " & str
                             End If
@@ -524,7 +524,7 @@ Partial Public Class ComPorts
                         If Len(str) > 0 Then
                             'Save the Data Field
                             allGiDevices(MainForm.CurDevInd).LowFlowCutOff = str
-                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                 ' For "CL:5" the label reads "LF CutOff: 5%FS".
                                 MainForm.ToolStripStatusLabel15.Text = "LF CutOff: " & str & "%FS"
                             End If

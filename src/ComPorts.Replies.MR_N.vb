@@ -129,19 +129,19 @@ Partial Public Class ComPorts
                         If Len(Reply) > 5 Then
                             allGiDevices(MainForm.CurDevInd).SerialNumber = Reply
                             ' During a sync-all the status bar shows only the serial of the device
-                            ' at CurDevIndexTmp. During a run-all update without sync-all it is
+                            ' at SelectedDevInd. During a run-all update without sync-all it is
                             ' not updated at all.
                             If MainForm.RunAllPIupdateActive = False Then
                                 If MainForm.SyncAllActive = False Then
                                     MainForm.ToolStripStatusLabel6.Text = "S/N: " & Reply
                                 Else
-                                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         MainForm.ToolStripStatusLabel6.Text = "S/N: " & Reply
                                     End If
                                 End If
                             Else
                                 If MainForm.SyncAllActive Then
-                                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         MainForm.ToolStripStatusLabel6.Text = "S/N: " & Reply
                                     End If
                                 End If

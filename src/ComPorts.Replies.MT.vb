@@ -77,13 +77,13 @@ Partial Public Class ComPorts
                                 TmpHold = Left$(Reply, (i - 1))
                                 ' Both branches store the mode. During a sync of all devices, the
                                 ' status label changes only when the device replying is the one
-                                ' shown (CurDevIndexTmp).
+                                ' shown (SelectedDevInd).
                                 If MainForm.SyncAllActive = False Then
                                     allGiDevices(MainForm.CurDevInd).Total1Mode = TmpHold
                                     MainForm.ToolStripStatusLabel15.Text = "MT:" + TmpHold
                                 Else
                                     allGiDevices(MainForm.CurDevInd).Total1Mode = TmpHold
-                                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then MainForm.ToolStripStatusLabel15.Text = "MT:" + TmpHold
+                                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then MainForm.ToolStripStatusLabel15.Text = "MT:" + TmpHold
                                 End If
                                 If Total1PanelClosed = False Then
                                     If TmpHold = "E" Then
@@ -216,7 +216,7 @@ Partial Public Class ComPorts
                                             MainForm.Tot1OnOff(MainForm.AllPI_TM1_RawIndex).BackColor = Color.GreenYellow
                                             MainForm.Tot1OnOff(MainForm.AllPI_TM1_RawIndex).Text = "E"
                                         End If
-                                        If MainForm.CurDevIndexTmp = MainForm.AllPI_TM1_Index Then MainForm.ToolStripStatusLabel15.Text = "MT:" + allGiDevices(MainForm.AllPI_TM1_Index).Total1Mode
+                                        If MainForm.SelectedDevInd = MainForm.AllPI_TM1_Index Then MainForm.ToolStripStatusLabel15.Text = "MT:" + allGiDevices(MainForm.AllPI_TM1_Index).Total1Mode
                                         MainForm.AllPI_TM1_Request = False
                                     End If
                                 Else

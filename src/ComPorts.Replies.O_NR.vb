@@ -93,7 +93,7 @@ Partial Public Class ComPorts
                                             ' During a sync-all run, the device record is written
                                             ' only when the device being synced is the current
                                             ' one. The panel below is updated in both cases.
-                                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                                 allGiDevices(MainForm.CurDevInd).DigOptOut1 = Val_str
                                                 MainForm.ToolStripStatusLabel11.Text = "O:" + allGiDevices(MainForm.CurDevInd).DigOptOut1 + "," + allGiDevices(MainForm.CurDevInd).DigOptOut2
                                             End If
@@ -106,7 +106,7 @@ Partial Public Class ComPorts
                                             allGiDevices(MainForm.CurDevInd).DigOptOut2 = Val_str
                                             MainForm.ToolStripStatusLabel11.Text = "O:" + allGiDevices(MainForm.CurDevInd).DigOptOut1 + "," + allGiDevices(MainForm.CurDevInd).DigOptOut2
                                         Else
-                                            If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                            If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                                 allGiDevices(MainForm.CurDevInd).DigOptOut2 = Val_str
                                                 MainForm.ToolStripStatusLabel11.Text = "O:" + allGiDevices(MainForm.CurDevInd).DigOptOut1 + "," + allGiDevices(MainForm.CurDevInd).DigOptOut2
                                             End If

@@ -650,8 +650,8 @@ Partial Public Class ComPorts
 
                             Else
                                 ' During a sync, only the device whose index matches
-                                ' CurDevIndexTmp is written.
-                                If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                ' SelectedDevInd is written.
+                                If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                     allGiDevices(MainForm.CurDevInd).GasTableNumber = tmpString
                                     fluidName = Mid(fluidName, ParamIndex + 1)
                                     allGiDevices(MainForm.CurDevInd).FlowingFluid = fluidName
@@ -703,7 +703,7 @@ Partial Public Class ComPorts
                     allGiDevices(MainForm.CurDevInd).GasTableNumber = fluidName
 
                 Else
-                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                         allGiDevices(MainForm.CurDevInd).GasTableNumber = fluidName
                     End If
                 End If

@@ -50,13 +50,13 @@ Partial Public Class ComPorts
                                 DataField = Left(DataStr, PosC - 1)
                                 ' The record is written in both modes. During sync-all the status
                                 ' line changes only when the device being synced is the one shown
-                                ' (CurDevIndexTmp).
+                                ' (SelectedDevInd).
                                 If MainForm.SyncAllActive = False Then
                                     allGiDevices(MainForm.CurDevInd).Total2Mode = DataField 'Set Integrator #2 value
                                     MainForm.ToolStripStatusLabel18.Text = "PT:" & DataField
                                 Else
                                     allGiDevices(MainForm.CurDevInd).Total2Mode = DataField
-                                    If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                    If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         MainForm.ToolStripStatusLabel18.Text = "PT:" & DataField
                                     End If
                                 End If
@@ -82,7 +82,7 @@ Partial Public Class ComPorts
                                         allGiDevices(MainForm.CurDevInd).StartTotal2atFlow = Val(DataField)
                                     Else
                                         allGiDevices(MainForm.CurDevInd).StartTotal2atFlow = Val(DataField)
-                                        If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
+                                        If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         End If
                                     End If
                                     If Total2PanelIsNull = False Then
@@ -179,7 +179,7 @@ Partial Public Class ComPorts
                                             MainForm.Tot2OnOff(MainForm.AllPI_TM2_RawIndex).Text = "E"
                                         End If
 
-                                        If MainForm.CurDevIndexTmp = MainForm.AllPI_TM2_Index Then
+                                        If MainForm.SelectedDevInd = MainForm.AllPI_TM2_Index Then
                                             MainForm.ToolStripStatusLabel18.Text = "PT:" & allGiDevices(MainForm.AllPI_TM2_Index).Total2Mode
                                         End If
                                         MainForm.AllPI_TM2_Request = False

@@ -54,12 +54,12 @@ Partial Public Class ComPorts
                                 If (MainForm.SyncAllActive = False) Then
                                     ' The mode is stored in both cases. Sync mode only decides
                                     ' whether the status bar shows it, which happens only for the
-                                    ' selected device (CurDevIndexTmp).
+                                    ' selected device (SelectedDevInd).
                                     allGiDevices(MainForm.CurDevInd).TempAlarmMode = Value
                                     MainForm.ToolStripStatusLabel19.Text = "TA:" & Value
                                 Else
                                     allGiDevices(MainForm.CurDevInd).TempAlarmMode = Value
-                                    If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                    If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                         MainForm.ToolStripStatusLabel19.Text = "TA:" & Value
                                     End If
                                 End If
@@ -135,7 +135,7 @@ Partial Public Class ComPorts
                                                             Else
                                                                 ' In sync mode the latch is only recorded when the
                                                                 ' reply belongs to the selected device.
-                                                                If (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                                                If (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                                                     Select Case CInt(Value)
                                                                         Case 0
                                                                             allGiDevices(MainForm.CurDevInd).TempAlarmLatch = False
@@ -284,14 +284,14 @@ Partial Public Class ComPorts
                                             MainForm.TAlmOnOff(MainForm.AllPI_TAlm_RawIndex).BackColor = Color.GreenYellow
                                             MainForm.TAlmOnOff(MainForm.AllPI_TAlm_RawIndex).Text = "E"
                                         End If
-                                        If (MainForm.CurDevIndexTmp = MainForm.AllPI_TAlm_Index) Then MainForm.ToolStripStatusLabel19.Text = "TA:" & allGiDevices(MainForm.AllPI_TAlm_Index).TempAlarmMode
+                                        If (MainForm.SelectedDevInd = MainForm.AllPI_TAlm_Index) Then MainForm.ToolStripStatusLabel19.Text = "TA:" & allGiDevices(MainForm.AllPI_TAlm_Index).TempAlarmMode
                                         MainForm.AllPI_TAlm_Request = False
                                     End If
                                 Else
                                     allGiDevices(MainForm.CurDevInd).TempAlarmMode = TempStr
                                     If (MainForm.SyncAllActive = False) Then
                                         MainForm.ToolStripStatusLabel19.Text = "TA:" & allGiDevices(MainForm.CurDevInd).TempAlarmMode
-                                    ElseIf (MainForm.CurDevIndexTmp = MainForm.CurDevInd) Then
+                                    ElseIf (MainForm.SelectedDevInd = MainForm.CurDevInd) Then
                                         MainForm.ToolStripStatusLabel19.Text = "TA:" & allGiDevices(MainForm.CurDevInd).TempAlarmMode
                                     End If
                                 End If

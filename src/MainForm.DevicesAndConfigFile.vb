@@ -10,7 +10,7 @@ Partial Public Class MainForm
     ''' This is the last combo index accepted as present on the bus. A rejected selection reverts to
     ''' it.
     ''' </summary>
-    Friend CurDevIndexTmp As Integer
+    Friend SelectedDevInd As Integer
     ''' <summary>
     ''' This value is compared in milliseconds against the 200 ms floor for the PI read timer.
     ''' </summary>
@@ -212,15 +212,15 @@ Partial Public Class MainForm
                 MessageBox.Show("Currently selected device [#: " & (newIndex + 1).ToString() & "] is not enabled for RS-485 communication." & ControlChars.NewLine & "Make sure the device is actually connected to the RS-485 bus. Check RS-485 Bus Configuration settings!" & ControlChars.NewLine & "Click [OK] to continue.")
                 ' Reverting the selection raises SelectedIndexChanged again with the previous
                 ' index, so this handler re-enters before the next two lines run.
-                ToolStripComboBox1.SelectedIndex = CurDevIndexTmp
+                ToolStripComboBox1.SelectedIndex = SelectedDevInd
                 strCurrentAddress = CStr(ToolStripComboBox1.SelectedItem())
-                CurDevInd = CurDevIndexTmp
+                CurDevInd = SelectedDevInd
             Else
                 strCurrentAddress = CStr(ToolStripComboBox1.SelectedItem())
                 CurDevInd = ToolStripComboBox1.SelectedIndex
                 ' This records the last index that passed the PresentOnBus check, so a later
                 ' rejected choice can fall back to it.
-                CurDevIndexTmp = CurDevInd
+                SelectedDevInd = CurDevInd
                 ToolStripStatusLabel7.Text = "Current Device: " & ToolStripComboBox1.SelectedIndex + 1
                 ' FormLoaded keeps selections made while the form is still loading from queuing a
                 ' sync.

@@ -475,7 +475,7 @@ Partial Public Class MainForm
             tmrAllPIRecord.Enabled = False
             ' This restores the device that was selected before all-device polling and re-reads
             ' its bus address.
-            CurDevInd = CurDevIndexTmp
+            CurDevInd = SelectedDevInd
             strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         End If
     End Sub

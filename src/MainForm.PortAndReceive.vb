@@ -244,7 +244,7 @@ Partial Public Class MainForm
         TableLayoutPanel1.Width = 750
 
 
-        CurDevIndexTmp = CurDevInd
+        SelectedDevInd = CurDevInd
         GlobalTotalizerRequest = ""
         GlobalAlarmRequest = ""
         GlobalPTotalizerRequest = ""
@@ -714,13 +714,13 @@ Partial Public Class MainForm
                 question = "No Responce from Slave Device: " & CurDevInd + 1 & "  Address: " & strCurrentAddress & vbCrLf & "Do you want to continue All Devices Synchronization?"
 
                 ' A progress bar at its maximum means Sync All had already reached the last
-                ' device. Sync All ends here and the device selected before it (CurDevIndexTmp) is
+                ' device. Sync All ends here and the device selected before it (SelectedDevInd) is
                 ' restored.
                 If ProgressBar1.Value > (ProgressBar1.Maximum - 1) Then 'at end without a failure
 
                     SyncAllActive = False
 
-                    CurDevInd = CurDevIndexTmp
+                    CurDevInd = SelectedDevInd
                     strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
 
                 End If
@@ -742,7 +742,7 @@ Partial Public Class MainForm
                         ComPorts.allPiDevices(CurDevInd).ActuallyOnBus = False
                         SyncAllActive = False
 
-                        CurDevInd = CurDevIndexTmp
+                        CurDevInd = SelectedDevInd
                         strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
 
                         lblStanby.Text = ""
@@ -757,7 +757,7 @@ Partial Public Class MainForm
                 Else
                     SyncAllActive = False
 
-                    CurDevInd = CurDevIndexTmp
+                    CurDevInd = SelectedDevInd
                     strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                     lblStanby.Text = ""
                     MenuStrip1.Enabled = True

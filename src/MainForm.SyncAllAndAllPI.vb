@@ -163,7 +163,7 @@ Partial Public Class MainForm
             '------------------------------------------------------------------------
             SyncAllActive = True
             ' The user's selected device is saved here and restored when the run ends.
-            CurDevIndexTmp = CurDevInd
+            SelectedDevInd = CurDevInd
             CurDevInd = 0
             strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
             ' If device 0 is absent nothing is queued and the timer moves on. When it is present
@@ -239,7 +239,7 @@ Partial Public Class MainForm
         Else
             SyncAllActive = False
             ' Restores the selection saved when the run started.
-            CurDevInd = CurDevIndexTmp
+            CurDevInd = SelectedDevInd
             strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
             lblStanby.Text = ""
             MenuStrip1.Enabled = True
@@ -440,7 +440,7 @@ Partial Public Class MainForm
                 End If
                 '----------------------------------------------------------------------------------------
                 AllDevSynchronized = True
-                CurDevIndexTmp = CurDevInd
+                SelectedDevInd = CurDevInd
 
                 AllDev = 0
                 ' With no device answering the table stays empty and nothing is polled.
@@ -640,8 +640,8 @@ Partial Public Class MainForm
                     Tot1OnOff(j).Text = "E"
                 End If
             Next
-            ' The start percentage comes from the device in CurDevIndexTmp, not from each row.
-            ToolStripStatusLabel15.Text = "MT:" & GlobalTotalizerRequest & "," & CStr(ComPorts.allGiDevices(CurDevIndexTmp).StartTotal1atFlow) & "%FS"
+            ' The start percentage comes from the device in SelectedDevInd, not from each row.
+            ToolStripStatusLabel15.Text = "MT:" & GlobalTotalizerRequest & "," & CStr(ComPorts.allGiDevices(SelectedDevInd).StartTotal1atFlow) & "%FS"
             GlobalTotalizerRequest = ""
         End If
 
