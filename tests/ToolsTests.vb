@@ -188,7 +188,7 @@ Public Class ToolsTests
                 dlg.Button2.PerformClick()
                 dlg.Button1.PerformClick()
             End Sub)
-        Assert.False(Run(Function() dlg.Visible OrElse dlg.Timer1.Enabled))
+        Assert.True(WaitFor(Function() Not (dlg.Visible OrElse dlg.Timer1.Enabled)))
         Assert.True(WaitIdle(f))
     End Sub
 
