@@ -28,15 +28,15 @@ Partial Public Class ComPorts
         Dim Result As Integer = 0, ELMENIAReply As Integer, intELMENIAReply_L As Integer
         Dim parsedOK As Boolean = False
         Dim delimiter As String = ":"
-        Dim fucPanelClosed As Boolean = False
-        Dim aerPanelClosed As Boolean = False
+        Dim FUC_PanelClosed As Boolean = False
+        Dim AER_PanelClosed As Boolean = False
         Dim fieldText As String
         Const allGoodFlag = 1
         Dim D_sFields As String
 
         ' True when no AER_Panel is open; the register labels are drawn only when this is False.
-        aerPanelClosed = (AER_Panel.panelInstance Is Nothing)
-        fucPanelClosed = (FUC_Panel.panelInstance Is Nothing)  'find device SN
+        AER_PanelClosed = (AER_Panel.panelInstance Is Nothing)
+        FUC_PanelClosed = (FUC_Panel.panelInstance Is Nothing)  'find device SN
         'find ":" position
         pos = InStr(Reply, delimiter)
         If pos > 0 Then
@@ -65,7 +65,7 @@ Partial Public Class ComPorts
                             End If
                             ELMENIAReply = CInt(Temp)
 
-                            If Not aerPanelClosed Then
+                            If Not AER_PanelClosed Then
                                 'Display Register states as 10 labels
                                 Dim flipBitLoop As Byte
                                 Dim bitVal As Integer
@@ -103,7 +103,7 @@ Partial Public Class ComPorts
                                 D_sFields = Microsoft.VisualBasic.Mid(D_sFields, posL + 1)
                                 If Len(D_sFields) > 0 Then
                                     allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = D_sFields
-                                    If Not fucPanelClosed Then
+                                    If Not FUC_PanelClosed Then
                                     End If
                                 Else
                                     Console.WriteLine("Argument#4 is missing for 'D' command")
@@ -123,12 +123,12 @@ Partial Public Class ComPorts
                         Select Case myCommandInfo.Arguments(0)
                             Case "E", "e"
                                 allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = "E"
-                                If Not fucPanelClosed Then
+                                If Not FUC_PanelClosed Then
                                 End If
 
                             Case "D", "d"
                                 allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = "D"
-                                If Not fucPanelClosed Then
+                                If Not FUC_PanelClosed Then
                                 End If
                         End Select
 
@@ -165,11 +165,11 @@ Partial Public Class ComPorts
         Dim Result As Integer = 0
         Dim parsedOK As Boolean = False
         Dim delimiter As String = " "
-        Dim fucPanelClosed As Boolean = False
+        Dim FUC_PanelClosed As Boolean = False
         Dim FC_sAPP As String
         Const allGoodFlag = 1
 
-        fucPanelClosed = (FUC_Panel.panelInstance Is Nothing)
+        FUC_PanelClosed = (FUC_Panel.panelInstance Is Nothing)
         '*******
         'find " " position
         pos = InStr(Reply, delimiter)
@@ -252,7 +252,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).TPoption = "Y"
                             End If
                         End If
-                        If Not fucPanelClosed Then
+                        If Not FUC_PanelClosed Then
                         End If
                     Else    'for application other than "s"
 
@@ -293,7 +293,7 @@ Partial Public Class ComPorts
                         MainForm.ToolStripStatusLabel17.Text = "FC:STD"
                         MainForm.TempSensorCalibrationToolStripMenuItem.Enabled = False
 
-                        If Not fucPanelClosed Then
+                        If Not FUC_PanelClosed Then
                         End If
                     Else
                         allGiDevices(MainForm.CurDevInd).TPoption = "N"    'new addition - adjust T/P flag only

@@ -22,10 +22,10 @@ Partial Public Class ComPorts
         Dim argCount As Integer
         Dim delimiter As String = ":"
 
-        Dim fftPanelClosed As Boolean = False
+        Dim FFT_DSP_PanelClosed As Boolean = False
         ' True when no FFT DSP panel instance exists. Every panel write below is then skipped,
         ' while the values are still stored in allGiDevices.
-        fftPanelClosed = (FFT_DSP_Panel.panelInstance Is Nothing)
+        FFT_DSP_PanelClosed = (FFT_DSP_Panel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
             Case "a"
@@ -50,7 +50,7 @@ Partial Public Class ComPorts
                             allGiDevices(MainForm.CurDevInd).FFT_AttMode = txtData
                             'If number of arguments is one then simulate user's actions and update values in FFT DSP Panel 
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not fftPanelClosed Then
+                                If Not FFT_DSP_PanelClosed Then
                                     ' Any value other than "A" selects "Manual" in the combo box.
                                     If txtData = "A" Then
                                         FFT_DSP_Panel.GetInstance.ComboBox2.SelectedItem = "Automatic"
@@ -68,7 +68,7 @@ Partial Public Class ComPorts
                                 'Update FFT Target Level
                                 allGiDevices(MainForm.CurDevInd).FFT_TargetLevel = txtData
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not fftPanelClosed Then
+                                    If Not FFT_DSP_PanelClosed Then
                                         ' Val reads only the leading number and gives 0 for
                                         ' non-numeric text, so "abc" passes this check as 0.
                                         ' FFT_TargetLevel was already stored above, so it keeps
@@ -122,7 +122,7 @@ Partial Public Class ComPorts
                                 If Val(txtData) >= 0 And Val(txtData) <= 5 Then
                                     allGiDevices(MainForm.CurDevInd).FFT_SampleRate = txtData
                                     If myCommandInfo.NumOfArg = 1 Then
-                                        If Not fftPanelClosed Then
+                                        If Not FFT_DSP_PanelClosed Then
                                             FFT_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = Val(txtData)
                                         End If
                                     End If
@@ -130,7 +130,7 @@ Partial Public Class ComPorts
                                     'Save the second Data Field
                                     txtData = Microsoft.VisualBasic.Mid(str, ind + 1)
                                     If Len(txtData) > 0 Then
-                                        If Not fftPanelClosed Then
+                                        If Not FFT_DSP_PanelClosed Then
                                             ' The second field is only shown on the panel. It is
                                             ' not stored in allGiDevices.
                                             FFT_DSP_Panel.GetInstance.lblSR.Text = txtData
@@ -181,7 +181,7 @@ Partial Public Class ComPorts
                             If (Val(str) >= 0 And Val(str) <= 4095) Then
                                 allGiDevices(MainForm.CurDevInd).FFT_TriggerLevel = str
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not fftPanelClosed Then
+                                    If Not FFT_DSP_PanelClosed Then
                                         FFT_DSP_Panel.GetInstance.numFFTtrigLevel.Value = CInt(Val(str))
                                     End If
                                 End If
@@ -217,7 +217,7 @@ Partial Public Class ComPorts
                             If (Val(str) >= 0 And Val(str) <= 4095) Then
                                 allGiDevices(MainForm.CurDevInd).FFT_NoizeThresh = str
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not fftPanelClosed Then
+                                    If Not FFT_DSP_PanelClosed Then
                                         FFT_DSP_Panel.GetInstance.numFFT_MNT.Value = CInt(Val(str))
                                     End If
                                 End If
@@ -252,7 +252,7 @@ Partial Public Class ComPorts
                             If (str = "E" Or str = "D") Then
                                 allGiDevices(MainForm.CurDevInd).FFT_Mode = str
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not fftPanelClosed Then
+                                    If Not FFT_DSP_PanelClosed Then
                                         If str = "E" Then
                                             FFT_DSP_Panel.GetInstance.RadioButton1.Checked = True
                                         Else
@@ -290,7 +290,7 @@ Partial Public Class ComPorts
                             If (str = "E" Or str = "D") Then
                                 allGiDevices(MainForm.CurDevInd).FFT_DampingMode = str
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not fftPanelClosed Then
+                                    If Not FFT_DSP_PanelClosed Then
                                         If str = "E" Then
                                             FFT_DSP_Panel.GetInstance.RadioButton4.Checked = True
                                         Else
@@ -340,11 +340,11 @@ Partial Public Class ComPorts
         Dim totalArgs As Integer
         Dim argCount As Integer
         Dim delimiter As String = ":"
-        Dim calPanelClosed As Boolean = False
+        Dim CalibrationPanelClosed As Boolean = False
 
         ' True when no calibration panel instance exists. CalibrationPanel writes guarded by this
         ' flag are then skipped.
-        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        CalibrationPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
             Case "o"
@@ -365,7 +365,7 @@ Partial Public Class ComPorts
                             txtData = Microsoft.VisualBasic.Left(str, ind - 1)
                             allGiDevices(MainForm.CurDevInd).LowFreqCutOff = txtData
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not calPanelClosed Then
+                                If Not CalibrationPanelClosed Then
                                 End If
                                 ' The EditConfig text boxes at index 9 and 10 receive the low and
                                 ' high cut-off. They are written only while ReadyToReadEE is True.
@@ -380,7 +380,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).HighFreqCutOff = txtData
                                 'If number of arguments is one then simulate user's actions and update values in Calibration Panel 
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not calPanelClosed Then
+                                    If Not CalibrationPanelClosed Then
                                         CalibrationPanel.GetInstance.txtHFcutOff.Text = txtData
                                     End If
                                     If EditConfig.ReadyToReadEE = True Then 'Only editConfig form exists 
@@ -417,7 +417,7 @@ Partial Public Class ComPorts
                             'Save the first Data Field
                             allGiDevices(MainForm.CurDevInd).DeviceFunction = str
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not calPanelClosed Then
+                                If Not CalibrationPanelClosed Then
                                 End If
                             End If
                             argCount += 1
@@ -454,7 +454,7 @@ Partial Public Class ComPorts
                             End If
                             'If number of arguments is one then simulate user's actions and update values in Calibration Panel 
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not calPanelClosed Then
+                                If Not CalibrationPanelClosed Then
                                     CalibrationPanel.GetInstance.txtFSrange.Text = str
                                 End If
                             End If
@@ -489,7 +489,7 @@ Partial Public Class ComPorts
                             End If
                             'If number of arguments is one then simulate user's actions and update values in Calibration Panel 
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not calPanelClosed Then
+                                If Not CalibrationPanelClosed Then
                                     ' CInt throws for non-numeric text, where the other branches
                                     ' use Val. The exception leaves this function, and the value
                                     ' has already been stored.
@@ -530,7 +530,7 @@ Partial Public Class ComPorts
                             End If
                             'If number of arguments is one then simulate user's actions and update values in Calibration Panel 
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not calPanelClosed Then
+                                If Not CalibrationPanelClosed Then
                                     CalibrationPanel.GetInstance.txtLowFlowCO.Text = str
                                 End If
                             End If
@@ -560,7 +560,7 @@ Partial Public Class ComPorts
                             'Save the Data Field
 
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not calPanelClosed Then
+                                If Not CalibrationPanelClosed Then
                                     CalibrationPanel.GetInstance.lblCalTimer.Text = str
                                 End If
                             Else
@@ -609,10 +609,10 @@ Partial Public Class ComPorts
         Dim totalArgs As Integer
         Dim argCount As Integer
         Dim delimiter As String = ":"
-        Dim gdPanelClosed As Boolean = False
+        Dim GD_PanelClosed As Boolean = False
 
         ' True when no gas-data panel instance exists. Panel writes are then skipped.
-        gdPanelClosed = (GD_Panel.panelInstance Is Nothing)
+        GD_PanelClosed = (GD_Panel.panelInstance Is Nothing)
 
 
         ' Four comma-separated fields are expected after "GD:".
@@ -633,7 +633,7 @@ Partial Public Class ComPorts
                     ' The molecular weight is stored as received, with no range check.
                     allGiDevices(MainForm.CurDevInd).GD_MolWaight = txtData
                     If myCommandInfo.NumOfArg = 0 Then
-                        If Not gdPanelClosed Then
+                        If Not GD_PanelClosed Then
                             GD_Panel.GetInstance.TextBox1.Text = txtData
                         End If
                     End If
@@ -647,7 +647,7 @@ Partial Public Class ComPorts
                         txtData = Microsoft.VisualBasic.Left(str, ind - 1)
                         allGiDevices(MainForm.CurDevInd).GD_CritTempF = txtData
                         If myCommandInfo.NumOfArg = 0 Then
-                            If Not gdPanelClosed Then
+                            If Not GD_PanelClosed Then
                                 GD_Panel.GetInstance.TextBox2.Text = txtData
                             End If
                         End If
@@ -660,7 +660,7 @@ Partial Public Class ComPorts
                             txtData = Microsoft.VisualBasic.Left(str, ind - 1)
                             allGiDevices(MainForm.CurDevInd).GD_CritPresPSIA = txtData
                             If myCommandInfo.NumOfArg = 0 Then
-                                If Not gdPanelClosed Then
+                                If Not GD_PanelClosed Then
                                     GD_Panel.GetInstance.TextBox3.Text = txtData
                                 End If
                             End If
@@ -674,7 +674,7 @@ Partial Public Class ComPorts
                             'Save the forth Data Field (until the end of the string)
                             If Len(txtData) > 0 Then
                                 If myCommandInfo.NumOfArg = 0 Then
-                                    If Not gdPanelClosed Then
+                                    If Not GD_PanelClosed Then
                                         GD_Panel.GetInstance.TextBox4.Text = txtData
                                     End If
                                 End If

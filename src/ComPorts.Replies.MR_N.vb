@@ -22,10 +22,10 @@ Partial Public Class ComPorts
         Dim reply_MR As String
 
         Dim txtboxisNothing As Boolean = False
-        Dim lcdPanelClosed As Boolean = False
+        Dim LCD_PanelClosed As Boolean = False
         Dim myform6Null As Boolean = False
-        Dim fucPanelClosed As Boolean = False
-        Dim gasTablePanelClosed As Boolean = False
+        Dim FUC_PanelClosed As Boolean = False
+        Dim GasTablePanelClosed As Boolean = False
 
         Dim timeValue As Double
 
@@ -113,14 +113,14 @@ Partial Public Class ComPorts
                 End If
 
                 ' Each flag records whether that panel's singleton is open. Note that
-                ' txtboxisNothing belongs to CopyFilePanel, lcdPanelClosed to LCD_Panel, myform6Null
-                ' to FindDirectoriesPanel, fucPanelClosed to FUC_Panel and gasTablePanelClosed to
+                ' txtboxisNothing belongs to CopyFilePanel, LCD_PanelClosed to LCD_Panel, myform6Null
+                ' to FindDirectoriesPanel, FUC_PanelClosed to FUC_Panel and GasTablePanelClosed to
                 ' GasTablePanel. A panel is only written to when it exists.
                 txtboxisNothing = CopyFilePanel.panelInstance Is Nothing
-                lcdPanelClosed = LCD_Panel.panelInstance Is Nothing
+                LCD_PanelClosed = LCD_Panel.panelInstance Is Nothing
                 myform6Null = FindDirectoriesPanel.panelInstance Is Nothing
-                fucPanelClosed = FUC_Panel.panelInstance Is Nothing
-                gasTablePanelClosed = GasTablePanel.panelInstance Is Nothing
+                FUC_PanelClosed = FUC_Panel.panelInstance Is Nothing
+                GasTablePanelClosed = GasTablePanel.panelInstance Is Nothing
                 ' The address is matched as text, so "01" would not match "1". Unmatched addresses
                 ' are ignored.
                 Select Case myCommandInfo.Arguments(0)
@@ -172,7 +172,7 @@ Partial Public Class ComPorts
 
                     Case "100"
                         If Len(Reply) > 0 Then
-                            If fucPanelClosed = False Then
+                            If FUC_PanelClosed = False Then
                                 ' The tag name is stored only while FUC_Panel is open; the other
                                 ' addresses store their value regardless.
                                 allGiDevices(MainForm.CurDevInd).UserDefTagName = Reply
@@ -265,7 +265,7 @@ Partial Public Class ComPorts
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).FD_at_STD = Reply
                             If txtboxisNothing = False Then CopyFilePanel.GetInstance.lblDeviceFunction.Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
-                            If gasTablePanelClosed = False Then
+                            If GasTablePanelClosed = False Then
                             End If
                             EE_ProcessSuccessful = True
                         Else
@@ -305,7 +305,7 @@ Partial Public Class ComPorts
                             allGiDevices(MainForm.CurDevInd).CalibrationFluidName = Reply
                             If txtboxisNothing = False Then
                             End If
-                            If gasTablePanelClosed = False Then
+                            If GasTablePanelClosed = False Then
                             End If
                             EE_ProcessSuccessful = True
                         Else
@@ -319,7 +319,7 @@ Partial Public Class ComPorts
                             ' stored as well.
                             If Val(Reply) >= 0 And Val(Reply) < 3 Then
                                 allGiDevices(MainForm.CurDevInd).FlowReadingAveraging = Reply
-                                If fucPanelClosed = False Then
+                                If FUC_PanelClosed = False Then
                                 End If
                             End If
                         Else
@@ -330,10 +330,10 @@ Partial Public Class ComPorts
                     Case "95"
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).FlowingFluid = Reply
-                            If gasTablePanelClosed = False Then
+                            If GasTablePanelClosed = False Then
                                 GasTablePanel.GetInstance.txtOperatingFluidName.Text = allGiDevices(MainForm.CurDevInd).FlowingFluid
                             End If
-                            If fucPanelClosed = False Then
+                            If FUC_PanelClosed = False Then
                             End If
                             If EditConfig.ReadyToReadEE Then
                                 EditConfig.txtBoxes(7).Text = Reply
@@ -352,7 +352,7 @@ Partial Public Class ComPorts
                     Case "61"
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).CalibrationFactor = Reply
-                            If gasTablePanelClosed = False Then
+                            If GasTablePanelClosed = False Then
                                 GasTablePanel.GetInstance.txtKalfactor.Text = allGiDevices(MainForm.CurDevInd).CalibrationFactor
                             End If
                         Else
@@ -380,7 +380,7 @@ Partial Public Class ComPorts
                             If EditConfig.ReadyToReadEE Then
                                 EditConfig.txtBoxes(12).Text = Reply
                             End If
-                            If gasTablePanelClosed = False Then
+                            If GasTablePanelClosed = False Then
                             End If
                         Else
                             Console.WriteLine("Data not valid: " & Reply)
@@ -390,7 +390,7 @@ Partial Public Class ComPorts
                     Case "28"
                         If Len(Reply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_Mask = Reply
-                            If lcdPanelClosed = False Then
+                            If LCD_PanelClosed = False Then
                                 ' CInt throws on a reply that is not a whole number. Only bits 0
                                 ' to 12 are shown and higher bits are ignored. For example, mask 5
                                 ' checks boxes 0 and 2 and clears the rest.

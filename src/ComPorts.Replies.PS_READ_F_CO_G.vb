@@ -19,16 +19,16 @@ Partial Public Class ComPorts
         Dim tmpReply As String
         Dim returnVal As Boolean = False
         Dim tmpTerminat As String
-        Dim dataLogPanelClosed As Boolean
+        Dim DataLog_PanelClosed As Boolean
         Dim tmpStr As String
         Dim fieldCount As Integer
 
         tmpTerminat = ":"
-        dataLogPanelClosed = False
+        DataLog_PanelClosed = False
         ' True means no DataLog_Panel instance exists. The state is read once so every branch
         ' tests the same value, and panel controls are written only when an instance already
         ' exists.
-        dataLogPanelClosed = (DataLog_Panel.panelInstance Is Nothing)
+        DataLog_PanelClosed = (DataLog_Panel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
 
@@ -44,7 +44,7 @@ Partial Public Class ComPorts
                         tmpReply = Mid(Reply, PSIndex + 1)
                         If (Len(tmpReply) > 0) Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dataLogPanelClosed Then
+                                If Not DataLog_PanelClosed Then
                                     ' Any value other than "E" selects RadioButton2, including
                                     ' unexpected values.
                                     If tmpReply = "E" Then
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                             ' so it is kept even with no panel open.
                             allGiDevices(MainForm.CurDevInd).PSP_Loop = tmpReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dataLogPanelClosed Then
+                                If Not DataLog_PanelClosed Then
                                     If tmpReply = "E" Then
                                         DataLog_Panel.GetInstance.RadioButton4.Checked = True
                                     Else
@@ -126,7 +126,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).PSP_RunFlag = False
                             End If
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not dataLogPanelClosed Then
+                                If Not DataLog_PanelClosed Then
                                     If tmpReply = "R" Then
                                         DataLog_Panel.GetInstance.CheckBox1.Checked = True
                                     Else
@@ -188,7 +188,7 @@ Partial Public Class ComPorts
                                         ' exactly two arguments. Any other count stores the values
                                         ' without touching the panel.
                                         If myCommandInfo.NumOfArg = 2 Then
-                                            If Not dataLogPanelClosed Then
+                                            If Not DataLog_PanelClosed Then
                                                 DataLog_Panel.GetInstance.SPText(k).Text = PSPsetPoint(k)
                                                 DataLog_Panel.GetInstance.TimeText(k).Text = PSPtime(k)
                                             End If
@@ -229,7 +229,7 @@ Partial Public Class ComPorts
                         tmpReply = Mid(Reply, PSIndex + 1)
                         If (Len(tmpReply) > 0) Then
                             allGiDevices(MainForm.CurDevInd).PSP_Mask = tmpReply
-                            If Not dataLogPanelClosed Then
+                            If Not DataLog_PanelClosed Then
                                 ' The "&H" prefix makes CInt read the field as hexadecimal. For
                                 ' example "0005" is 5, which checks boxes 0 and 2. Only the low 16
                                 ' bits are mapped to chkMask.
@@ -475,12 +475,12 @@ Partial Public Class ComPorts
         Dim fieldCount As Integer
         Dim returnVal As Boolean = False
         Dim tmpbool As Boolean
-        Dim calPanelClosed As Boolean
+        Dim CalibrationPanelClosed As Boolean
         Dim requiredFields As Integer
 
 
-        calPanelClosed = False
-        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        CalibrationPanelClosed = False
+        CalibrationPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
         ' A flow reply carries one field, so one non-empty reply makes fieldCount equal
         ' requiredFields.
         requiredFields = 1
@@ -539,20 +539,20 @@ Partial Public Class ComPorts
         Dim tmpString As String
         Dim returnVal As Boolean
         Dim tmpTerminator As String
-        Dim gasTablePanelClosed As Boolean
-        Dim calPanelClosed As Boolean
-        Dim copyFilePanelClosed As Boolean
+        Dim GasTablePanelClosed As Boolean
+        Dim CalibrationPanelClosed As Boolean
+        Dim CopyFilePanelClosed As Boolean
         Dim requiredFields As Integer
         Dim fieldCount As Integer
 
         returnVal = False
         tmpTerminator = ":"
-        gasTablePanelClosed = False
-        calPanelClosed = False
-        copyFilePanelClosed = False
-        gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
-        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
-        copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
+        GasTablePanelClosed = False
+        CalibrationPanelClosed = False
+        CopyFilePanelClosed = False
+        GasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
+        CalibrationPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        CopyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
         requiredFields = 1
 
         ParamIndex = InStr(Reply, tmpTerminator)
@@ -567,7 +567,7 @@ Partial Public Class ComPorts
                     ' The gas table panel is refreshed only for a command with no arguments. The
                     ' cutoff is stored whatever the argument count.
                     If myCommandInfo.NumOfArg = 0 Then
-                        If Not gasTablePanelClosed Then
+                        If Not GasTablePanelClosed Then
                             GasTablePanel.GetInstance.txtLowFlowCutOff.Text = allGiDevices(MainForm.CurDevInd).LowFlowCutOff
                         End If
 
@@ -608,21 +608,21 @@ Partial Public Class ComPorts
         Dim ParamIndex As Integer
         Dim returnVal As Boolean
         Dim tmpTerminator As String
-        Dim calPanelClosed As Boolean
-        Dim copyFilePanelClosed As Boolean
+        Dim CalibrationPanelClosed As Boolean
+        Dim CopyFilePanelClosed As Boolean
         Dim acqPanelInstanceTmp As Boolean
-        Dim gasTablePanelClosed As Boolean
+        Dim GasTablePanelClosed As Boolean
         Dim fluidName As String
         Dim requiredFields As Integer
         Dim fieldCount As Integer
 
         tmpTerminator = "S"
 
-        calPanelClosed = False
-        calPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
+        CalibrationPanelClosed = False
+        CalibrationPanelClosed = (CalibrationPanel.panelInstance Is Nothing)
         acqPanelInstanceTmp = (CalibrationPanel.panelInstance Is Nothing)
-        copyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
-        gasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
+        CopyFilePanelClosed = (CopyFilePanel.panelInstance Is Nothing)
+        GasTablePanelClosed = (GasTablePanel.panelInstance Is Nothing)
 
         requiredFields = 1
 
@@ -659,11 +659,11 @@ Partial Public Class ComPorts
                                 End If
 
                             End If
-                            If Not copyFilePanelClosed Then
+                            If Not CopyFilePanelClosed Then
                                 ' The "0#" format pads to two digits, giving "GT:04 Nitrogen".
                                 CopyFilePanel.GetInstance.lblFlowingFluid.Text = "GT:" & Format(CInt(Val(allGiDevices(MainForm.CurDevInd).GasTableNumber)) + 1, "0#") & " " & allGiDevices(MainForm.CurDevInd).FlowingFluid
                             End If
-                            If Not gasTablePanelClosed Then
+                            If Not GasTablePanelClosed Then
 
                             End If
 

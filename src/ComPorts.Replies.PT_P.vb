@@ -18,18 +18,18 @@ Partial Public Class ComPorts
         Dim DataField, Delim As String
         Dim DataStr As String
 
-        Dim Total1PanelIsNull As Boolean
-        Dim Total2PanelIsNull As Boolean
+        Dim Total1PanelClosed As Boolean
+        Dim Total2PanelClosed As Boolean
 
         Delim = ":"  'Init
 
-        Total1PanelIsNull = False
-        Total2PanelIsNull = False
+        Total1PanelClosed = False
+        Total2PanelClosed = False
 
         ' Panel existence is sampled once before parsing, so every later panel update in this call
         ' uses the same snapshot.
-        Total1PanelIsNull = (Total1Panel.panelInstance Is Nothing)
-        Total2PanelIsNull = (Total2Panel.panelInstance Is Nothing)
+        Total1PanelClosed = (Total1Panel.panelInstance Is Nothing)
+        Total2PanelClosed = (Total2Panel.panelInstance Is Nothing)
 
 
         Select Case myCommandInfo.Arguments(0)
@@ -62,7 +62,7 @@ Partial Public Class ComPorts
                                 End If
                                 ' Any mode other than "E" clears the radio button, so an
                                 ' unexpected value reads as disabled.
-                                If Total2PanelIsNull = False Then
+                                If Total2PanelClosed = False Then
                                     Select Case DataField
                                         Case "E"
                                             Total2Panel.GetInstance.RadioButton1.Checked = True
@@ -85,7 +85,7 @@ Partial Public Class ComPorts
                                         If MainForm.SelectedDevInd = MainForm.CurDevInd Then
                                         End If
                                     End If
-                                    If Total2PanelIsNull = False Then
+                                    If Total2PanelClosed = False Then
                                         ' The Double is turned into text implicitly, using the
                                         ' current culture's number format. This differs from Val,
                                         ' which always parses with '.'.
@@ -103,7 +103,7 @@ Partial Public Class ComPorts
                                         Delim = "/"                  'IN this field next delimiter is '/'
 
                                         allGiDevices(MainForm.CurDevInd).Total2VolLimit = Val(DataField)
-                                        If Total2PanelIsNull = False Then
+                                        If Total2PanelClosed = False Then
                                             ' The panel shows the raw reply text, while the record
                                             ' holds the Val result. The two can differ when the
                                             ' field has trailing characters.
@@ -192,7 +192,7 @@ Partial Public Class ComPorts
 
                                 ' The panel follows the stored mode of CurDevInd, not the reply
                                 ' text itself.
-                                If Total2PanelIsNull = False Then
+                                If Total2PanelClosed = False Then
                                     Select Case allGiDevices(MainForm.CurDevInd).Total2Mode
                                         Case "E"
                                             Total2Panel.GetInstance.RadioButton1.Checked = True
@@ -253,7 +253,7 @@ Partial Public Class ComPorts
                                 ' record, not converted to a number.
                                 allPiDevices(MainForm.CurDevInd).Total2Reading = DataStr  'Set Meas reading  
 
-                                If Total2PanelIsNull = False Then
+                                If Total2PanelClosed = False Then
                                     Total2Panel.GetInstance.lblToalReading.Text = DataStr
                                 End If
 
@@ -289,7 +289,7 @@ Partial Public Class ComPorts
                                 ' Val turns empty or non-numeric text into 0, so a malformed echo
                                 ' stores a zero limit.
                                 allGiDevices(MainForm.CurDevInd).Total2VolLimit = Val(DataStr)
-                                If Total2PanelIsNull = False Then
+                                If Total2PanelClosed = False Then
                                     Total2Panel.GetInstance.txtAlarmLFL.Text = allGiDevices(MainForm.CurDevInd).Total2VolLimit
                                 End If
                             Else
@@ -317,7 +317,7 @@ Partial Public Class ComPorts
                                 ' This is stored through Val, like the start-flow field of the
                                 ' PT,S reply.
                                 allGiDevices(MainForm.CurDevInd).StartTotal2atFlow = Val(DataStr)
-                                If Total2PanelIsNull = False Then
+                                If Total2PanelClosed = False Then
                                     Total2Panel.GetInstance.txtAlarmHFL.Text = allGiDevices(MainForm.CurDevInd).StartTotal2atFlow
                                 End If
 
@@ -348,7 +348,7 @@ Partial Public Class ComPorts
                         ' readings use.
                         allPiDevices(MainForm.CurDevInd).Total2Reading = "0.0"
 
-                        If Total2PanelIsNull = False Then
+                        If Total2PanelClosed = False Then
                             Total2Panel.GetInstance.lblToalReading.Text = "0.0"
                         End If
                     Else
