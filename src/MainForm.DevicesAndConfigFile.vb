@@ -59,6 +59,10 @@ Partial Public Class MainForm
                 ComPorts.allGiDevices(2).PresentOnBus = False
                 ComPorts.allGiDevices(3).PresentOnBus = False
                 RS485BusTable = BusSettingsDialog.GetBusTable()   'load device data
+                ' The default devices take their addresses, and no device past them is on the bus.
+                For i = 0 To UBound(ComPorts.allGiDevices)
+                    If i < RS485BusTable.Rows.Count Then ComPorts.allGiDevices(i).RS485Address = RS485BusTable.Rows(i)("Address").ToString Else ComPorts.allGiDevices(i).PresentOnBus = False
+                Next
                 If TableExsist Then
                     numberOfRecords = RS485BusTable.Rows.Count
                     'Now that we have the number of active devices, lets fill the Combo Box with those devices

@@ -44,9 +44,27 @@ Public Class BusTests
     <Fact>
     Public Sub CreateRs485DbResetsTheBus()
         Dim f = OpenPort(rs485:=True)
-        Run(Sub() ComPorts.allGiDevices(1).PresentOnBus = True)
+        ' device 1 had been moved to address 10, and a fifth device was on the bus
+        Run(Sub()
+                ComPorts.allGiDevices(1).PresentOnBus = True
+                ComPorts.allGiDevices(0).RS485Address = "10"
+                ComPorts.allGiDevices(4).PresentOnBus = True
+                ComPorts.allGiDevices(4).RS485Address = "15"
+                ComPorts.allGiDevices(0).SerialNumber = ""
+            End Sub)
         DefaultBus(f)
         AssertBus(f, {"1,11,ELMENIA #1,1", "2,12,ELMENIA #2,0", "3,13,ELMENIA #3,0", "4,14,ELMENIA #4,0"})
+        ' Synchronize All then talks to meter 11 alone.
+        Dim sent As New SentLines()
+        Try
+            Run(Sub() f.SynchroniseAllToolStripMenuItem.PerformClick())
+            Assert.True(WaitFor(Function() ComPorts.allGiDevices(0).SerialNumber = "EL14001211" AndAlso Not f.SyncAllActive, 30000))
+            Assert.True(WaitIdle(f))
+        Finally
+            sent.Dispose()
+        End Try
+        Assert.NotEmpty(sent)
+        Assert.All(sent, Sub(t) Assert.StartsWith("!11,", t))
     End Sub
 
     <Fact>
