@@ -42,6 +42,9 @@ Partial Public Class MainForm
             Label10.Location = New Point(730, 13)
             Label10.Visible = True
             Label11.Visible = True
+            ' The box and form widen as for a temperature meter in Run PI Update (Current).
+            Me.Width = 910
+            GroupBox1.Width = 880
         Else
             TableLayoutPanel1.ColumnCount = 7
             TableLayoutPanel1.Size = New Size(740, 25)

@@ -81,6 +81,28 @@ Public Class AllDevicesTests
     End Sub
 
     <Fact>
+    Public Sub TemperatureAlarmButtonIsSeenAndSwitchesThatMeterOnly()
+        Dim f = StartAll()
+        ' Row 2's T.Alarm button lies inside the table, the box and the window, and the Temp. and
+        ' T.Alarm headings inside the box.
+        Assert.True(Run(Function()
+                            Dim r = f.TAlmOnOff(1).RectangleToScreen(f.TAlmOnOff(1).ClientRectangle)
+                            Return New Control() {f.TableLayoutPanel1, f.GroupBox1, f}.All(Function(c) c.RectangleToScreen(c.ClientRectangle).Contains(r)) AndAlso
+                                f.GroupBox1.ClientRectangle.Contains(f.Label10.Bounds) AndAlso f.GroupBox1.ClientRectangle.Contains(f.Label11.Bounds)
+                        End Function))
+        Dim modes = Run(Function() Enumerable.Range(0, 3).Select(Function(j) f.TAlmOnOff(j).Text).ToArray())
+        Dim switched = If(modes(1) = "D", "E", "D")
+        Run(Sub()
+                f.ActiveControl = f.TAlmOnOff(1)
+                f.TAlmOnOff(1).PerformClick()
+            End Sub)
+        Assert.True(WaitFor(Function() f.TAlmOnOff(1).Text = switched AndAlso Not f.AllPI_TAlm_Request))
+        StopAll(f)
+        Assert.Equal({modes(0), switched, modes(2)}, OnMeters(f, "ta,s", Function(d) d.TempAlarmMode))
+        OnMeters(f, "ta," & modes(1), Function(d) d.TempAlarmMode)
+    End Sub
+
+    <Fact>
     Public Sub GlobalCommandChangesEveryMeterOnce()
         Dim f = StartAll()
         Dim sent As New SentLines()
